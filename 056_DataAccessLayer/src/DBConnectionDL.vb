@@ -1,0 +1,7 @@
+Public Class DBConnectionDL
+    Public Shared WriteOnly Property SetConnectionString() As String
+        Set(ByVal value As String)
+            SQLHelper.strConnectionString = value
+        End Set
+    End Property
+End Class
