@@ -745,6 +745,12 @@ Public Enum BudgetRefType
     AdminExpensesBill = 12
     HRMobilebill = 13
     VoucherAddEditDelete = 14
+    Contractor = 15
+    RABill = 16
+    WODetailId = 17
+    ' Ref_Id is a work-order detail id under both names: RaiseWorkOrderDL consumes with WODetailId
+    ' and WODL recovers the same detail with WORKORDER_DETAIL.
+    WORKORDER_DETAIL = WODetailId
 End Enum
 
 ''' <summary>

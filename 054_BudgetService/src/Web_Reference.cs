@@ -628,6 +628,542 @@ namespace BudgetService {
             }
         }
     }
+    
+    /// <remarks/>
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.1532.0")]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://schemas.datacontract.org/2004/07/HighriseResponse")]
+    public class BudgetLockResponse : BaseResponse {
+        
+        private int use_BudgetLockField;
+        
+        private bool use_BudgetLockFieldSpecified;
+        
+        /// <remarks/>
+        public int Use_BudgetLock {
+            get {
+                return this.use_BudgetLockField;
+            }
+            set {
+                this.use_BudgetLockField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool Use_BudgetLockSpecified {
+            get {
+                return this.use_BudgetLockFieldSpecified;
+            }
+            set {
+                this.use_BudgetLockFieldSpecified = value;
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.1532.0")]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://schemas.datacontract.org/2004/07/HighriseResponse")]
+    public class BudgetHeaderResponse : BaseResponse {
+    }
+    
+    /// <remarks/>
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.1532.0")]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://schemas.datacontract.org/2004/07/HighriseResponse")]
+    public class BudgetBalanceResponse : BaseResponse {
+        
+        private BalanceBudgetEntity[] lstBalanceBudgetField;
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlArrayAttribute(IsNullable=true)]
+        [System.Xml.Serialization.XmlArrayItemAttribute(Namespace="http://schemas.datacontract.org/2004/07/HighriseEntity.BudgetManagement")]
+        public BalanceBudgetEntity[] lstBalanceBudget {
+            get {
+                return this.lstBalanceBudgetField;
+            }
+            set {
+                this.lstBalanceBudgetField = value;
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.1532.0")]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://schemas.datacontract.org/2004/07/HighriseEntity.BudgetManagement")]
+    public class BalanceBudgetEntity {
+        
+        private string clientMessageField;
+        
+        private bool isSuccessField;
+        
+        private bool isSuccessFieldSpecified;
+        
+        private decimal release_Balance_BudgetField;
+        
+        private bool release_Balance_BudgetFieldSpecified;
+        
+        private System.DateTime validTill_DateField;
+        
+        private bool validTill_DateFieldSpecified;
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(IsNullable=true)]
+        public string ClientMessage {
+            get {
+                return this.clientMessageField;
+            }
+            set {
+                this.clientMessageField = value;
+            }
+        }
+        
+        /// <remarks/>
+        public bool IsSuccess {
+            get {
+                return this.isSuccessField;
+            }
+            set {
+                this.isSuccessField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool IsSuccessSpecified {
+            get {
+                return this.isSuccessFieldSpecified;
+            }
+            set {
+                this.isSuccessFieldSpecified = value;
+            }
+        }
+        
+        /// <remarks/>
+        public decimal Release_Balance_Budget {
+            get {
+                return this.release_Balance_BudgetField;
+            }
+            set {
+                this.release_Balance_BudgetField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool Release_Balance_BudgetSpecified {
+            get {
+                return this.release_Balance_BudgetFieldSpecified;
+            }
+            set {
+                this.release_Balance_BudgetFieldSpecified = value;
+            }
+        }
+        
+        /// <remarks/>
+        public System.DateTime ValidTill_Date {
+            get {
+                return this.validTill_DateField;
+            }
+            set {
+                this.validTill_DateField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool ValidTill_DateSpecified {
+            get {
+                return this.validTill_DateFieldSpecified;
+            }
+            set {
+                this.validTill_DateFieldSpecified = value;
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.6.1532.0")]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://schemas.datacontract.org/2004/07/HighriseEntity.BudgetManagement")]
+    public class BudgetConsumeRecovery {
+        
+        private decimal amountField;
+        
+        private bool amountFieldSpecified;
+        
+        private string compNameField;
+        
+        private int ref_IdField;
+        
+        private bool ref_IdFieldSpecified;
+        
+        private int ref_TypeField;
+        
+        private bool ref_TypeFieldSpecified;
+        
+        private string remarkField;
+        
+        private int taskNoField;
+        
+        private bool taskNoFieldSpecified;
+        
+        private string userNameField;
+        
+        private int wB_IdField;
+        
+        private bool wB_IdFieldSpecified;
+        
+        /// <remarks/>
+        public decimal Amount {
+            get {
+                return this.amountField;
+            }
+            set {
+                this.amountField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool AmountSpecified {
+            get {
+                return this.amountFieldSpecified;
+            }
+            set {
+                this.amountFieldSpecified = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(IsNullable=true)]
+        public string CompName {
+            get {
+                return this.compNameField;
+            }
+            set {
+                this.compNameField = value;
+            }
+        }
+        
+        /// <remarks/>
+        public int Ref_Id {
+            get {
+                return this.ref_IdField;
+            }
+            set {
+                this.ref_IdField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool Ref_IdSpecified {
+            get {
+                return this.ref_IdFieldSpecified;
+            }
+            set {
+                this.ref_IdFieldSpecified = value;
+            }
+        }
+        
+        /// <remarks/>
+        public int Ref_Type {
+            get {
+                return this.ref_TypeField;
+            }
+            set {
+                this.ref_TypeField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool Ref_TypeSpecified {
+            get {
+                return this.ref_TypeFieldSpecified;
+            }
+            set {
+                this.ref_TypeFieldSpecified = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(IsNullable=true)]
+        public string Remark {
+            get {
+                return this.remarkField;
+            }
+            set {
+                this.remarkField = value;
+            }
+        }
+        
+        /// <remarks/>
+        public int TaskNo {
+            get {
+                return this.taskNoField;
+            }
+            set {
+                this.taskNoField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool TaskNoSpecified {
+            get {
+                return this.taskNoFieldSpecified;
+            }
+            set {
+                this.taskNoFieldSpecified = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(IsNullable=true)]
+        public string UserName {
+            get {
+                return this.userNameField;
+            }
+            set {
+                this.userNameField = value;
+            }
+        }
+        
+        /// <remarks/>
+        public int WB_Id {
+            get {
+                return this.wB_IdField;
+            }
+            set {
+                this.wB_IdField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlIgnoreAttribute()]
+        public bool WB_IdSpecified {
+            get {
+                return this.wB_IdFieldSpecified;
+            }
+            set {
+                this.wB_IdFieldSpecified = value;
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    public delegate void GetBudgetConfigCompletedEventHandler(object sender, GetBudgetConfigCompletedEventArgs e);
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    public class GetBudgetConfigCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        internal GetBudgetConfigCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        /// <remarks/>
+        public BudgetLockResponse Result {
+            get {
+                this.RaiseExceptionIfNecessary();
+                return ((BudgetLockResponse)(this.results[0]));
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    public delegate void GetCompanyBudgetConfigCompletedEventHandler(object sender, GetCompanyBudgetConfigCompletedEventArgs e);
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    public class GetCompanyBudgetConfigCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        internal GetCompanyBudgetConfigCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        /// <remarks/>
+        public BudgetLockResponse Result {
+            get {
+                this.RaiseExceptionIfNecessary();
+                return ((BudgetLockResponse)(this.results[0]));
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    public delegate void GetBudgetHeaderCompletedEventHandler(object sender, GetBudgetHeaderCompletedEventArgs e);
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    public class GetBudgetHeaderCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        internal GetBudgetHeaderCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        /// <remarks/>
+        public BudgetHeaderResponse Result {
+            get {
+                this.RaiseExceptionIfNecessary();
+                return ((BudgetHeaderResponse)(this.results[0]));
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    public delegate void GetBudgetBalanceMultipleCompletedEventHandler(object sender, GetBudgetBalanceMultipleCompletedEventArgs e);
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    public class GetBudgetBalanceMultipleCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        internal GetBudgetBalanceMultipleCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        /// <remarks/>
+        public BudgetBalanceResponse Result {
+            get {
+                this.RaiseExceptionIfNecessary();
+                return ((BudgetBalanceResponse)(this.results[0]));
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    public delegate void GetBudgetBalanceSingleCompletedEventHandler(object sender, GetBudgetBalanceSingleCompletedEventArgs e);
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    public class GetBudgetBalanceSingleCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        internal GetBudgetBalanceSingleCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        /// <remarks/>
+        public BalanceBudgetEntity Result {
+            get {
+                this.RaiseExceptionIfNecessary();
+                return ((BalanceBudgetEntity)(this.results[0]));
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    public delegate void ConsumeBudgetSingleCompletedEventHandler(object sender, ConsumeBudgetSingleCompletedEventArgs e);
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    public class ConsumeBudgetSingleCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        internal ConsumeBudgetSingleCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        /// <remarks/>
+        public BaseResponse Result {
+            get {
+                this.RaiseExceptionIfNecessary();
+                return ((BaseResponse)(this.results[0]));
+            }
+        }
+    }
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    public delegate void ConsumeBudgetMultipleCompletedEventHandler(object sender, ConsumeBudgetMultipleCompletedEventArgs e);
+    
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1532.0")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    public class ConsumeBudgetMultipleCompletedEventArgs : System.ComponentModel.AsyncCompletedEventArgs {
+        
+        private object[] results;
+        
+        internal ConsumeBudgetMultipleCompletedEventArgs(object[] results, System.Exception exception, bool cancelled, object userState) : 
+                base(exception, cancelled, userState) {
+            this.results = results;
+        }
+        
+        /// <remarks/>
+        public BaseResponse Result {
+            get {
+                this.RaiseExceptionIfNecessary();
+                return ((BaseResponse)(this.results[0]));
+            }
+        }
+    }
+    
+    /// <remarks/>
+    public enum EBudgetLock {
+        
+        /// <remarks/>
+        WorkOrder = 4,
+    }
+    
+    /// <remarks/>
+    public static class cBudgetLock {
+        
+        /// <remarks/>
+        public const EBudgetLock WorkOrder = EBudgetLock.WorkOrder;
+    }
+    
+    /// <remarks/>
+    public class ProjectBudgetConfig : BudgetLockResponse {
+    }
 }
 
 #pragma warning restore 1591

@@ -65,6 +65,10 @@ Public Class SQLHelper
 
     End Function
 
+    Public Function ExecuteStoredProcedure(ByVal strSPName As String, ByRef params As Dictionary(Of String, Object)) As Integer
+        Return ExecuteStoredProcedure(strSPName, params, Nothing)
+    End Function
+
 
     ''' <summary>
     ''' Runs on the caller's connection and transaction and never opens or closes either, so the
@@ -109,6 +113,10 @@ Public Class SQLHelper
 
         End Try
 
+    End Function
+
+    Public Function ExecuteStoredProcedure(ByRef objConn As SqlConnection, ByRef objTrans As SqlTransaction, ByVal strSPName As String, ByRef params As Dictionary(Of String, Object)) As Integer
+        Return ExecuteStoredProcedure(objConn, objTrans, strSPName, params, Nothing)
     End Function
 
 
@@ -399,6 +407,10 @@ Public Class SQLHelper
 
         End Try
 
+    End Function
+
+    Public Function GetMultipleResultSets(ByVal strSQlSPName As String) As DataSet
+        Return GetMultipleResultSets(strSQlSPName, Nothing)
     End Function
 
     ''' <summary>

@@ -1,0 +1,3 @@
+-- The HighriseContracting database (MariaDB dialect): the tables and procedures that the code reaches, written from its callers.
+CREATE DATABASE IF NOT EXISTS HighriseContracting;
+USE HighriseContracting;

@@ -1,0 +1,3 @@
+-- The HighriseReports database (MariaDB dialect): the tables and procedures that the code reaches, written from its callers.
+CREATE DATABASE IF NOT EXISTS HighriseReports;
+USE HighriseReports;

@@ -1,0 +1,3 @@
+-- The SyroTec database (MariaDB dialect): the tables and procedures that the code reaches, written from its callers.
+CREATE DATABASE IF NOT EXISTS SyroTec;
+USE SyroTec;
