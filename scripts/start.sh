@@ -47,7 +47,7 @@ start_db() {
 }
 
 start_tds() {
-  dotnet "$ROOT/stubs/SqlServer/bin/SqlServer.dll" > "$RUN/tds.log" 2>&1 &
+  dotnet "$ROOT/stubs/SqlServer/bin/SqlServer.dll" $TDS_PORT 127.0.0.1 $DB_PORT > "$RUN/tds.log" 2>&1 &
   echo $! > "$RUN/tds.pid"
   wait_for "bash -c '</dev/tcp/127.0.0.1/$TDS_PORT'" "the SQL Server stand-in" 30
 }

@@ -638,7 +638,7 @@ Public Class EncryptDecryptQueryString
         strValue = strValue.Replace("_ps", "%")
         strValue = strValue.Replace("_pp", "+")
         strValue = strValue.Replace("_ep", "=")
-        Return Decrypt(strValue, "")
+        Return Decrypt(strValue, "XXXXXXXX")
     End Function
 
     Private Function Encrypt(ByVal stringToEncrypt As String, ByVal SEncryptionKey As String) As String

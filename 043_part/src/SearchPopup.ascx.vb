@@ -40,6 +40,43 @@ Public Class UserControls_SearchPopup
     Public Event SupplierSelected()
 
     ''' <summary>
+    ''' Search types as wpcreport sets and compares them: Project 1, Contractor 3 and WorkOrder 27
+    ''' are this control's numbers; the others follow in order.
+    ''' </summary>
+    Public Enum enmSearchType
+        Project = 1
+        Contractor = 3
+        cityDistrict
+        GP
+        Block
+        Street
+        line33KVID
+        Link33KVID
+        Link11KVID
+        feeder11KVID
+        DTR_11KVID
+        PillerID
+        HighMastID
+        PoleID
+        SSID
+        ULBName
+        ULBID
+        Gram_ID
+        Hamlet_ID
+        ProjectCode
+        System_ID
+        Road_ID
+        SubsystemID
+        WorkOrder = 27
+        ComplaintID
+        Job_No
+        Tender_ID
+        ComponentID
+        Site_ID
+        Location
+    End Enum
+
+    ''' <summary>
     ''' Plain field, not ViewState, so it starts empty on every request until a selection sets it
     ''' again. A grid pick stores it as "SearchType|Id|Text", e.g. SearchType 2, id 15, text
     ''' "Cement" gives "2|15|Cement".

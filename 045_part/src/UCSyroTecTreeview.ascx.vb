@@ -23,6 +23,7 @@ Partial Class UCSyroTecTreeview
         TaskLibrary
         ProjectSchedule
         Dependency
+        Tree = Labour 'the labour library tree of LabourControl
     End Enum
 #End Region
 

@@ -810,7 +810,7 @@ Public Class WorkCompletionBrowse
             objOledbdataadapter.Fill(ds)
             For Index = 0 To ds.Tables(0).Rows.Count - 1
                 Dim rows As New List(Of Object)(ds.Tables(0).Rows(Index).ItemArray)
-                For Each str In rows
+                For Each str As Object In rows
                     strCheck = strCheck & str.ToString
                 Next
                 If String.IsNullOrEmpty(strCheck) Then

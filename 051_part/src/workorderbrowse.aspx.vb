@@ -802,7 +802,7 @@ Partial Class WorkOrderBrowse
     Private Sub MaterialDetailsBrowseForWOBrowse(ByVal gvWOMaterialDetails As GridView, ByVal Mat_No As Integer, ByVal intWoDetail_Id As Integer, ByVal supply_Type As Integer, ByVal Rate_Type As Integer, ByVal Debit_Type As Integer, ByVal DebitRate_Type As Integer, ByVal MatBill_From As Integer, ByVal IsMaterialForEntireWO As Integer)
         Try
             Dim objWODL As New DataAccessLayer.WODL
-            Dim dtMaterialDetails As DataTable = objWODL.MaterialDetailsBrowseForWOBrowse(Mat_No, intWoDetail_Id, supply_Type, Rate_Type, Debit_Type, DebitRate_Type, MatBill_From, IsMaterialForEntireWO)
+            Dim dtMaterialDetails As DataTable = objWODL.MaterialDetailsBrowseForWOBrowse(Mat_No, intWoDetail_Id, supply_Type, Rate_Type, Debit_Type, DebitRate_Type, MatBill_From, IsMaterialForEntireWO).Tables(0)
             gvWOMaterialDetails.DataSource = dtMaterialDetails
             gvWOMaterialDetails.DataBind()
         Catch ex As Exception

@@ -1,0 +1,4 @@
+<%@ Control Language="VB" AutoEventWireup="false" CodeBehind="Notify.ascx.vb" Inherits="UserControls_Notify" %>
+<div id="divNotify" class="notify">
+    <ul id="ulNotifyAlerts"></ul>
+</div>
