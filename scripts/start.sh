@@ -53,7 +53,6 @@ start_tds() {
 }
 
 start_site() {
-  rm -rf /tmp/root-temp-aspnet-0 "${TMPDIR:-/tmp}"/*-temp-aspnet-0 2>/dev/null || true
   (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/bin:$PATH" MONO_IOMAP=all fastcgi-mono-server4 \
     --applications=/:"$ROOT/Web" --socket=tcp:127.0.0.1:$FCGI_PORT --loglevels=Standard) > "$RUN/fcgi.log" 2>&1 &
   echo $! > "$RUN/fcgi.pid"

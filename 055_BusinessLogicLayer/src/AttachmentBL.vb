@@ -6,11 +6,11 @@ Public Class AttachmentBL
     Public Class CommonUtility
 
         ''' <summary>
-        ''' Document type of an attachment. LabourRequisition takes a number that the App's
-        ''' DocTypeID list does not use.
+        ''' Document type of an attachment: the labour requisition's documents are the ones that the
+        ''' requisition browse lists (Constants.DocTypeID.LabourRequisitionBrowse = 86).
         ''' </summary>
         Public Enum DocumentTypes
-            LabourRequisition = 46
+            LabourRequisition = 86
         End Enum
 
         ''' <summary>

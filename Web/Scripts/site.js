@@ -1,0 +1,59 @@
+// The client functions the pages' code emits (MsgBox, swal, SetChosen) in their plainest form, the browser details
+// the login page posts (hdAuthKey, hdOS) and the module menu of MainMaster (Default.aspx's LoadModuleWiseMenu).
+
+// MsgBox('error'|'success'|..., text): the message in a plain alert.
+function MsgBox(type, text) {
+    alert(text);
+}
+
+// swal({title, text, type|icon}): the same, with the title.
+function swal(options) {
+    alert((options.title ? options.title + ': ' : '') + options.text);
+}
+
+// SetChosen(): drop-down lists stay the browser's own.
+function SetChosen() {
+}
+
+// A browser fingerprint: a hash of what the browser tells about itself.
+function BrowserFingerPrint() {
+    var text = [navigator.userAgent, navigator.language, screen.width + 'x' + screen.height, new Date().getTimezoneOffset()].join('|');
+    var hash = 0;
+    for (var i = 0; i < text.length; i++) hash = (hash * 31 + text.charCodeAt(i)) | 0;
+    return (hash >>> 0).toString(16);
+}
+
+function SetValue(id, value) {
+    var field = document.querySelector('[id$="' + id + '"]');
+    if (field && !field.value) field.value = value;
+}
+
+// The module's menu entries the user has rights on, as links in the element "menu".
+function LoadMenu() {
+    var menu = document.getElementById('menu');
+    if (!menu) return;
+    var request = new XMLHttpRequest();
+    request.open('POST', '/Default.aspx/LoadModuleWiseMenu');
+    request.setRequestHeader('Content-Type', 'application/json; charset=utf-8');
+    request.onload = function () {
+        if (request.status !== 200) return;
+        var rows = JSON.parse(JSON.parse(request.responseText).d || '[]');
+        for (var i = 0; i < rows.length; i++) {
+            var link = document.createElement('a');
+            link.href = rows[i].Menu_Url || '#';
+            link.textContent = rows[i].Menu_Name;
+            var item = document.createElement('li');
+            item.appendChild(link);
+            menu.appendChild(item);
+        }
+        var count = document.querySelector('[id$="hdfMenuCount"]');
+        if (count) count.value = rows.length;
+    };
+    request.send('{}');
+}
+
+window.addEventListener('load', function () {
+    SetValue('hdAuthKey', BrowserFingerPrint());
+    SetValue('hdOS', navigator.platform);
+    LoadMenu();
+});
