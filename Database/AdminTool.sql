@@ -3,7 +3,8 @@ CREATE DATABASE IF NOT EXISTS AdminTool;
 USE AdminTool;
 
 -- Modules (SP_Web_GetModules, AdminConfigService). Virtual_Directory "." is the site root: this site serves the
--- admin module (101: login, Resources/Scripts) and Contracting (106) from one folder.
+-- admin module's pages it uses (101: Login.aspx, Resources/Scripts) and Contracting (106) from one folder.
+-- Landing pages as Constants names them; the encrypted hand-over follows the "?".
 CREATE TABLE Modules (
   Module_Id INT NOT NULL PRIMARY KEY,
   Module_Name VARCHAR(100) NOT NULL,
@@ -11,8 +12,8 @@ CREATE TABLE Modules (
   Landing_Page VARCHAR(200) NULL
 );
 INSERT INTO Modules (Module_Id, Module_Name, Virtual_Directory, Landing_Page) VALUES
-  (101, 'Admin Tool', '.', 'Login.aspx'),
-  (106, 'Contracting', '.', 'Default.aspx');
+  (101, 'Admin Tool', '.', 'Home.aspx?'),
+  (106, 'Contracting', '.', 'Default.aspx?');
 
 -- Organisations (GUID): Group_Code is the organisation code typed at login.
 CREATE TABLE User_Groups (

@@ -83,7 +83,7 @@ down() {
       rm -f "$RUN/$s.pid"
     fi
   done
-  pkill -f "mono.*fastcgi-mono-server4.*$FCGI_PORT" 2>/dev/null || true
+  pkill -f "fastcgi-mono-server4.exe --applications=/:$ROOT/Web " 2>/dev/null || true
 }
 
 up() {

@@ -57,3 +57,10 @@ window.addEventListener('load', function () {
     SetValue('hdOS', navigator.platform);
     LoadMenu();
 });
+
+// labour_master.aspx: SetMode() after opening or saving a record, SetCancel() after cancelling an edit. The page
+// keeps its mode on the server (which panel is visible), so nothing is left to do in the browser.
+function SetMode() {
+}
+function SetCancel() {
+}

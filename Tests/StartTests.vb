@@ -1,0 +1,183 @@
+Imports System.IO
+Imports Xunit
+
+' The program's start (issue 7): login up to the licence check, the hand-over to Default.aspx, MainMaster, the error
+' pages and the notification service, through the running site.
+Public Class StartTests
+
+    ' Logs in on a fresh login page; returns the page that answers.
+    Private Shared Function LogIn(site As SiteClient, org As String, user As String, password As String) As String
+        Dim page = site.GetPage("Login.aspx")
+        Return site.PostBack("Login.aspx", page, New Dictionary(Of String, String) From {
+            {"txtOrgCode", org}, {"ddlModule", "106"}, {"Login1$UserName", user}, {"Login1$Password", password},
+            {"Login1$LoginButton", "Log in"}, {"hdAuthKey", "fp-login"}})
+    End Function
+
+    <Fact>
+    Public Sub LoginRefusesUnknownUserWrongPasswordLockedOutAndMissingRole()
+        Dim user As New TestUser(), locked As New TestUser(locked:=True), roleless As New TestUser(withRole:=False)
+        Assert.Contains("MsgBox('error', 'Invalid Username Or Password');", LogIn(New SiteClient(), user.OrgCode, "nobody", "x"))
+        Assert.Contains("MsgBox('error', 'Invalid Username Or Password');", LogIn(New SiteClient(), user.OrgCode, user.Name, "wrong"))
+        Assert.Contains("MsgBox('error', 'User is locked out.Please contact Administrator');", LogIn(New SiteClient(), locked.OrgCode, locked.Name, locked.Password))
+        Assert.Contains("MsgBox('error', 'Role not defined for user');", LogIn(New SiteClient(), roleless.OrgCode, roleless.Name, roleless.Password))
+    End Sub
+
+    <Fact>
+    Public Sub LoginShowsTheOrganisationsLoginControlMessage()
+        Dim user As New TestUser()
+        Scalar("INSERT INTO H2kAdmin..Login_Control (GUID, Message) VALUES (@GUID, 'Organisation is blocked')", "@GUID", user.GUID)
+        Assert.Contains("MsgBox('error', 'Organisation is blocked');", LogIn(New SiteClient(), user.OrgCode, user.Name, user.Password))
+    End Sub
+
+    <Fact>
+    Public Sub LoginOfAValidUserStopsAtTheLicenceCheck()
+        Dim user As New TestUser()
+        Dim page = LogIn(New SiteClient(), user.OrgCode, user.Name, user.Password)
+        Assert.Matches("MsgBox\('error', '(License validation failed for the user!|Activation Details not found\. Please Contact Administrator\.)'\);", page)
+        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM AdminTool..User_Logs WHERE UserId = @UserId", "@UserId", user.UserId)))
+    End Sub
+
+    <Fact>
+    Public Sub ResetPasswordSetsTheDefaultPassword()
+        Dim user As New TestUser()
+        Dim site As New SiteClient()
+        Dim page = site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String), "lnkReset")
+        page = site.PostBack("Login.aspx", page, New Dictionary(Of String, String) From {{"txtUserName", user.Name}, {"btnReset", "Reset password"}})
+        Assert.Contains("Your New Password is &#39;Welcome@123&#39;", page.Replace("'", "&#39;"))
+        Assert.Equal("V2VsY29tZUAxMjM=", Scalar("SELECT Password FROM AdminTool..aspnet_Membership WHERE UserId = @UserId", "@UserId", user.UserId))
+    End Sub
+
+    <Fact>
+    Public Sub AgreementWithoutConsentKeepsTheUserOnTheLoginPage()
+        Dim site As New SiteClient()
+        Dim page = site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String), "lnkContinue")
+        Assert.EndsWith("/Login.aspx", site.LastUrl.AbsolutePath)
+        Assert.Contains("Login1$UserName", page)
+    End Sub
+
+    <Fact>
+    Public Sub PasswordExpiryPromptsChangeGoesToTheAdminModule()
+        Dim site As New SiteClient(followRedirects:=False)
+        site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String) From {{"txtOrgCode", "ORG1"}}, "lnkNo")
+        Assert.StartsWith(SiteClient.BaseUrl & "./", site.LastUrl.OriginalString.Replace("/./", "/./"))
+    End Sub
+
+    <Fact>
+    Public Sub HandOverSignsInAndShowsUserAndModules()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Dim page = site.GetPage("Default.aspx")
+        Assert.EndsWith("/Default.aspx", site.LastUrl.AbsolutePath)
+        Assert.Contains(">" & user.Name & "</span>", page)
+        Assert.Contains(">Contracting</a>", page)
+        Assert.Contains("Organisation : " & user.OrgCode, page)
+        Assert.NotNull(site.Cookie(".MONOAUTH"))
+        For Each script In {"Theme.js", "alertnotification.js", "Plugins/scrollbar/jquery.scrollbar.min.js", "moment.js", "moment-with-locales.js", "livestamp.js"}
+            Assert.Contains("/./Resources/Scripts/" & script, page)
+            site.GetPage("Resources/Scripts/" & script)
+            Assert.EndsWith(script, site.LastUrl.AbsolutePath)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub MenuLists_TheMenusTheRoleHasRightsOn()
+        Dim user As New TestUser()
+        Dim menuId = user.GUID
+        Scalar("INSERT INTO AdminTool..Menus (Menu_Id, Module_Id, Parent_Id, Menu_Name, Menu_Url, Menu_Type) VALUES (@Id, 106, 0, @Name, 'Contractor.aspx', 1);" &
+               "INSERT INTO AdminTool..Menus (Menu_Id, Module_Id, Parent_Id, Menu_Name, Menu_Url, Menu_Type) VALUES (@Id + 1, 106, 0, 'No right', 'x.aspx', 1);" &
+               "INSERT INTO AdminTool..User_Rights (RoleId, RightType, RefId, RightId, RightValue) VALUES (@RoleId, 106, 0, @Id, 1)",
+               "@Id", menuId, "@Name", "Menu " & menuId, "@RoleId", user.RoleId)
+        Dim json = user.SignedIn().PostJson("Default.aspx/LoadModuleWiseMenu", "{}")
+        Assert.Contains("Menu " & menuId, json)
+        Assert.DoesNotContain("No right", json)
+    End Sub
+
+    <Fact>
+    Public Sub MasterLogsOutWhenTheLicenceIsInUseElsewhere()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        user.OpenLogin("10.1.2.3")
+        site.GetPage("Default.aspx")
+        Assert.Equal("/SessionTimeout.aspx", site.LastUrl.AbsolutePath)
+        Assert.Equal("?LogKillSession=True", site.LastUrl.Query)
+    End Sub
+
+    <Fact>
+    Public Sub MasterLogsOutWithoutAnOpenLogin()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Scalar("UPDATE AdminTool..User_Logs SET Login_Status = 0 WHERE UserId = @UserId", "@UserId", user.UserId)
+        site.GetPage("Default.aspx")
+        Assert.Equal("/Login.aspx", site.LastUrl.AbsolutePath)
+    End Sub
+
+    <Fact>
+    Public Sub LogoutClosesTheLogin()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Dim page = site.GetPage("Default.aspx")
+        site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "LoginStatus1"))
+        Assert.Equal("/Login.aspx", site.LastUrl.AbsolutePath)
+        Assert.Equal("Manual Logout", Scalar("SELECT Remarks FROM AdminTool..User_Logs WHERE Log_Id = @LogID AND Login_Status = 0", "@LogID", user.LogID))
+    End Sub
+
+    <Fact>
+    Public Sub ChangePasswordGoesToTheAdminModulesLogin()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Dim page = site.GetPage("Default.aspx")
+        site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "lnkChangePwd"))
+        Assert.Equal("/Login.aspx", site.LastUrl.AbsolutePath)
+        Assert.NotEqual("", site.LastUrl.Query.TrimStart("?"c))
+    End Sub
+
+    <Fact>
+    Public Sub ClearCacheReloadsTheMenuAndReturnsToTheReferrer()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Dim page = site.GetPage("Default.aspx")
+        Assert.DoesNotContain("Cached " & user.GUID, site.PostJson("Default.aspx/LoadModuleWiseMenu", "{}"))
+        Scalar("INSERT INTO AdminTool..Menus (Menu_Id, Module_Id, Parent_Id, Menu_Name, Menu_Url, Menu_Type) VALUES (@Id, 106, 0, @Name, 'y.aspx', 1);" &
+               "INSERT INTO AdminTool..User_Rights (RoleId, RightType, RefId, RightId, RightValue) VALUES (@RoleId, 106, 0, @Id, 1)",
+               "@Id", user.GUID, "@Name", "Cached " & user.GUID, "@RoleId", user.RoleId)
+        Assert.DoesNotContain("Cached " & user.GUID, site.PostJson("Default.aspx/LoadModuleWiseMenu", "{}"))
+        site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "lnkClearCache"), SiteClient.BaseUrl & "BusyPage.aspx")
+        Assert.Equal("/BusyPage.aspx", site.LastUrl.AbsolutePath)
+        Assert.Contains("Cached " & user.GUID, site.PostJson("Default.aspx/LoadModuleWiseMenu", "{}"))
+    End Sub
+
+    ' An error in a signed-in session (a hand-over whose LogID is not a number) goes to the support desk.
+    Private Shared Function SessionWithError(user As TestUser) As SiteClient
+        Dim site = user.SignedIn()
+        site.GetPage("Default.aspx?" & TestUser.Encrypt("username=" & user.Name & "&UserId=" & user.UserId & "&LogID=x&GUID=" & user.GUID))
+        Return site
+    End Function
+
+    <Fact>
+    Public Sub SupportDeskShowsTheErrorAndMailsIt()
+        Dim user As New TestUser()
+        Dim mail = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".run", "mail")
+        Dim site = SessionWithError(user)
+        Dim page = site.GetPage("DordezoSupportDesk.aspx")
+        Assert.Contains("[MSG:", page)
+        Assert.Contains(user.OrgCode, String.Join("", Directory.GetFiles(mail).Select(Function(f) File.ReadAllText(f))))
+    End Sub
+
+    <Fact>
+    Public Sub BusyPageShowsTheError()
+        Dim site = SessionWithError(New TestUser())
+        Assert.Contains("[MSG:", site.GetPage("BusyPage.aspx"))
+    End Sub
+
+    <Fact>
+    Public Sub NotificationServiceListsAndMarksAlerts()
+        Dim user As New TestUser()
+        Dim id = CInt(Scalar("INSERT INTO AdminTool..Alert_Log (GUID, User_Name, Alert_Type, Event_Id, Alert_Message, Alert_Date, Is_Read) VALUES (@GUID, @Name, 3, 33, @Text, NOW(), 0);" &
+                             "SELECT MAX(Alert_Log_Id) FROM AdminTool..Alert_Log WHERE GUID = @GUID", "@GUID", user.GUID, "@Name", user.Name, "@Text", "Alert " & user.GUID))
+        Dim site = user.SignedIn()
+        Assert.Contains("Alert " & user.GUID, site.PostJson("Notifcationservice.asmx/GetAlerts", "{""pageIndex"":""1""}"))
+        Assert.Contains("read", site.PostJson("Notifcationservice.asmx/MarkRead_Notification", "{""Alert_Log_Id"":""" & id & """}"))
+        Assert.Equal(1, Convert.ToInt32(Scalar("SELECT Is_Read FROM AdminTool..Alert_Log WHERE Alert_Log_Id = @Id", "@Id", id)))
+    End Sub
+
+End Class
