@@ -53,7 +53,7 @@ start_tds() {
 }
 
 start_site() {
-  (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/bin:$PATH" MONO_IOMAP=all fastcgi-mono-server4 \
+  (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/tools:$PATH" MONO_IOMAP=all fastcgi-mono-server4 \
     --applications=/:"$ROOT/Web" --socket=tcp:127.0.0.1:$FCGI_PORT --loglevels=Standard) > "$RUN/fcgi.log" 2>&1 &
   echo $! > "$RUN/fcgi.pid"
   mkdir -p "$RUN/nginx"

@@ -64,3 +64,32 @@ function SetMode() {
 }
 function SetCancel() {
 }
+
+// popUpdivcss(): EnquiryBrowse's float popup is shown by its ModalPopupExtender; nothing more to style.
+function popUpdivcss() {
+}
+
+// contractormerge.aspx: lists the contractors (Contractor.aspx BindContractor) and merges the chosen pair (MergeContractorDetails).
+function MergeContractor() {
+    var from = document.querySelector('select[id$="ddlContractorTobeMerge"]').value, into = document.querySelector('select[id$="ddlContractorMergeInto"]').value;
+    var request = new XMLHttpRequest();
+    request.open('POST', 'contractormerge.aspx/MergeContractorDetails');
+    request.setRequestHeader('Content-Type', 'application/json; charset=utf-8');
+    request.onload = function () { var r = JSON.parse(JSON.parse(request.responseText).d); swal({ title: '', text: r.Message, icon: r.IsSuccess ? 'success' : 'error' }); };
+    request.send(JSON.stringify({ objectMerge: { intContractorTobeMerge: parseInt(from, 10), intContractorMergeInto: parseInt(into, 10), strHostName: '' } }));
+    return false;
+}
+window.addEventListener('load', function () {
+    var lists = document.querySelectorAll('select[id$="ddlContractorTobeMerge"], select[id$="ddlContractorMergeInto"]');
+    if (lists.length === 0) return;
+    var request = new XMLHttpRequest();
+    request.open('POST', 'Contractor.aspx/BindContractor');
+    request.setRequestHeader('Content-Type', 'application/json; charset=utf-8');
+    request.onload = function () {
+        JSON.parse(request.responseText).d.forEach(function (c) { lists.forEach(function (l) { l.add(new Option(c.Contnm, c.Contno)); }); });
+    };
+    request.send('{}');
+});
+
+// DocumentUpload.ascx: the download link's click goes on to its postback.
+function ReturnDocuments() { return true; }

@@ -1,4 +1,4 @@
 <%@ Control Language="VB" AutoEventWireup="false" Inherits="UCSyroTecTreeview" %>
-<%@ Register TagPrefix="htv" Namespace="HighriseTreeView" Assembly="App" %>
-<htv:HighriseTreeview ID="tvSyroTec" runat="server" />
+<%@ Register TagPrefix="hr" Namespace="HighriseTreeView" Assembly="App" %>
+<hr:HighriseTreeview ID="tvSyroTec" runat="server" PopulateNodesFromClient="false" ShowLines="true" />
 <asp:Label ID="lblTVMessage" runat="server" />
