@@ -19,6 +19,7 @@ Public Class SiteClient
 
     ''' <summary>The address of the last page received, after redirects (the redirect's target when not followed).</summary>
     Public Property LastUrl As Uri
+    Public Property LastStatus As Integer
 
     Public Sub New(Optional followRedirects As Boolean = True)
         Me.followRedirects = followRedirects
@@ -85,6 +86,7 @@ Public Class SiteClient
         End Try
         Using reader As New StreamReader(response.GetResponseStream())
             LastUrl = response.ResponseUri
+            LastStatus = CInt(response.StatusCode)
             If response.Headers("Location") IsNot Nothing Then LastUrl = New Uri(LastUrl, response.Headers("Location"))
             Dim text = reader.ReadToEnd()
             response.Close()

@@ -3,14 +3,11 @@
 <html>
 <head runat="server">
     <title>Login</title>
+    <script src="/Scripts/site.js" type="text/javascript"></script>
 </head>
 <body>
     <form id="form1" runat="server">
-        <asp:ScriptManager ID="ScriptManager1" runat="server">
-            <Scripts>
-                <asp:ScriptReference Path="~/Scripts/site.js" />
-            </Scripts>
-        </asp:ScriptManager>
+        <asp:ScriptManager ID="ScriptManager1" runat="server" />
         <p>Organisation <asp:TextBox ID="txtOrgCode" runat="server" /></p>
         <p>Module <asp:DropDownList ID="ddlModule" runat="server" /></p>
         <asp:Login ID="Login1" runat="server">

@@ -93,3 +93,24 @@ window.addEventListener('load', function () {
 
 // DocumentUpload.ascx: the download link's click goes on to its postback.
 function ReturnDocuments() { return true; }
+
+// BindTaxDetails(): Quotation.aspx's tax drop-downs are bound by the server; nothing more to do in the browser.
+function BindTaxDetails() {
+}
+
+// LabourRateMaster.aspx: a drop-down's choice copied into the hidden field (id ending in idEnd) the page's code reads.
+function CopyTo(idEnd, value) {
+    var field = document.querySelector('[id$="' + idEnd + '"]');
+    if (field) field.value = value;
+}
+
+// PrintReport(url): the report in a new window.
+function PrintReport(url) {
+    window.open(url, '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');
+}
+
+// ExportExcelCodeBehind(response): opens each workbook the export wrote, or shows why there is none.
+function ExportExcelCodeBehind(response) {
+    if (!response.IsSuccess) { swal({ title: 'Excel', text: response.ClientMessage || 'No Record', type: 'error' }); return; }
+    for (var i = 0; i < response.ExportExcelFileList.length; i++) window.open(response.ExportExcelFileList[i].FileNmae);
+}
