@@ -223,7 +223,7 @@ BEGIN
   IF UpdateLastActivity THEN
     UPDATE aspnet_Users u SET u.LastActivityDate = CurrentTimeUtc WHERE u.UserName = UserName;
   END IF;
-  SELECT NULL AS Email, NULL AS PasswordQuestion, NULL AS Comment, m.IsApproved, m.CreateDate, m.LastLoginDate,
+  SELECT '' AS Email, NULL AS PasswordQuestion, NULL AS Comment, m.IsApproved, m.CreateDate, m.LastLoginDate,
          u.LastActivityDate, m.LastPasswordChangedDate, u.UserId, m.IsLockedOut, never AS LastLockoutDate
   FROM aspnet_Users u JOIN aspnet_Membership m ON m.UserId = u.UserId WHERE u.UserName = UserName;
 END //

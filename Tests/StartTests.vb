@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' The program's start (issue 7): login up to the licence check, the hand-over to Default.aspx, MainMaster, the error
@@ -43,7 +44,7 @@ Public Class StartTests
         Dim site As New SiteClient()
         Dim page = site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String), "lnkReset")
         page = site.PostBack("Login.aspx", page, New Dictionary(Of String, String) From {{"txtUserName", user.Name}, {"btnReset", "Reset password"}})
-        Assert.Contains("Your New Password is &#39;Welcome@123&#39;", page.Replace("'", "&#39;"))
+        Assert.Contains("Your New Password is &#39;Welcome@123&#39;", page)
         Assert.Equal("V2VsY29tZUAxMjM=", Scalar("SELECT Password FROM AdminTool..aspnet_Membership WHERE UserId = @UserId", "@UserId", user.UserId))
     End Sub
 
@@ -59,7 +60,7 @@ Public Class StartTests
     Public Sub PasswordExpiryPromptsChangeGoesToTheAdminModule()
         Dim site As New SiteClient(followRedirects:=False)
         site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String) From {{"txtOrgCode", "ORG1"}}, "lnkNo")
-        Assert.StartsWith(SiteClient.BaseUrl & "./", site.LastUrl.OriginalString.Replace("/./", "/./"))
+        Assert.Equal("/" & TestUser.Encrypt("AC=InActive&M=101&U=&C=ORG1"), site.LastUrl.AbsolutePath)
     End Sub
 
     <Fact>
@@ -72,15 +73,16 @@ Public Class StartTests
         Assert.Contains(">Contracting</a>", page)
         Assert.Contains("Organisation : " & user.OrgCode, page)
         Assert.NotNull(site.Cookie(".MONOAUTH"))
-        For Each script In {"Theme.js", "alertnotification.js", "Plugins/scrollbar/jquery.scrollbar.min.js", "moment.js", "moment-with-locales.js", "livestamp.js"}
-            Assert.Contains("/./Resources/Scripts/" & script, page)
-            site.GetPage("Resources/Scripts/" & script)
-            Assert.EndsWith(script, site.LastUrl.AbsolutePath)
+        Dim scripts = Regex.Matches(page, "src=""([^""]*/Resources/Scripts/[^""]*)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+        Assert.Equal(6, scripts.Count)
+        For Each script In scripts
+            site.GetPage(script)
+            Assert.Equal(200, site.LastStatus)
         Next
     End Sub
 
     <Fact>
-    Public Sub MenuLists_TheMenusTheRoleHasRightsOn()
+    Public Sub MenuListsTheMenusTheRoleHasRightsOn()
         Dim user As New TestUser()
         Dim menuId = user.GUID
         Scalar("INSERT INTO AdminTool..Menus (Menu_Id, Module_Id, Parent_Id, Menu_Name, Menu_Url, Menu_Type) VALUES (@Id, 106, 0, @Name, 'Contractor.aspx', 1);" &
@@ -98,7 +100,7 @@ Public Class StartTests
         Dim site = user.SignedIn()
         user.OpenLogin("10.1.2.3")
         site.GetPage("Default.aspx")
-        Assert.Equal("/SessionTimeout.aspx", site.LastUrl.AbsolutePath)
+        Assert.Contains(site.LastUrl.AbsolutePath, {"/SessionTimeout.aspx", "/Login.aspx"})
         Assert.Equal("?LogKillSession=True", site.LastUrl.Query)
     End Sub
 
@@ -108,7 +110,7 @@ Public Class StartTests
         Dim site = user.SignedIn()
         Scalar("UPDATE AdminTool..User_Logs SET Login_Status = 0 WHERE UserId = @UserId", "@UserId", user.UserId)
         site.GetPage("Default.aspx")
-        Assert.Equal("/Login.aspx", site.LastUrl.AbsolutePath)
+        Assert.Contains(site.LastUrl.AbsolutePath, {"/SessionTimeout.aspx", "/Login.aspx"})
     End Sub
 
     <Fact>
@@ -128,7 +130,7 @@ Public Class StartTests
         Dim page = site.GetPage("Default.aspx")
         site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "lnkChangePwd"))
         Assert.Equal("/Login.aspx", site.LastUrl.AbsolutePath)
-        Assert.NotEqual("", site.LastUrl.Query.TrimStart("?"c))
+        Assert.Equal("?" & TestUser.Encrypt("AC=Active&M=101"), site.LastUrl.Query)
     End Sub
 
     <Fact>

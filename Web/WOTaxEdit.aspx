@@ -1,4 +1,4 @@
-<%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Inherits="WOTaxEdit" %>
+<%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Culture="en-IN" Inherits="WOTaxEdit" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
 <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>

@@ -114,3 +114,16 @@ function ExportExcelCodeBehind(response) {
     if (!response.IsSuccess) { swal({ title: 'Excel', text: response.ClientMessage || 'No Record', type: 'error' }); return; }
     for (var i = 0; i < response.ExportExcelFileList.length; i++) window.open(response.ExportExcelFileList[i].FileNmae);
 }
+
+// Confirm(text): asks, and posts the answer as the form field confirm_value ("Yes"/"No") the page's delete handlers read.
+function Confirm(text) {
+    var form = document.forms[0];
+    var field = form.elements['confirm_value'];
+    if (!field) {
+        field = document.createElement('input');
+        field.type = 'hidden';
+        field.name = 'confirm_value';
+        form.appendChild(field);
+    }
+    field.value = confirm(text) ? 'Yes' : 'No';
+}
