@@ -6,6 +6,9 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 Imports System.Xml.Linq
 
+' The site keeps process-wide state (SQLHelper's shared connection string): tests run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The running site (scripts/test.sh starts it) as a browser sees it: one cookie jar per client, GET, postback with
 ''' the page's own hidden fields, JSON POST to a WebMethod.

@@ -52,6 +52,12 @@ start_tds() {
   wait_for "bash -c '</dev/tcp/127.0.0.1/$TDS_PORT'" "the SQL Server stand-in" 30
 }
 
+start_smtp() {
+  python3 "$ROOT/stubs/Smtp/smtp.py" 2525 "$RUN/mail" > "$RUN/smtp.log" 2>&1 &
+  echo $! > "$RUN/smtp.pid"
+  wait_for "bash -c '</dev/tcp/127.0.0.1/2525'" "the SMTP stand-in" 10
+}
+
 start_site() {
   (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/tools:$PATH" MONO_IOMAP=all fastcgi-mono-server4 \
     --applications=/:"$ROOT/Web" --socket=tcp:127.0.0.1:$FCGI_PORT --loglevels=Standard) > "$RUN/fcgi.log" 2>&1 &
@@ -64,6 +70,7 @@ http { access_log off; client_max_body_size 50m; client_body_temp_path $RUN/ngin
   proxy_temp_path $RUN/nginx/p; uwsgi_temp_path $RUN/nginx/u; scgi_temp_path $RUN/nginx/s;
   fastcgi_read_timeout 300s;
   server { listen 127.0.0.1:$SITE_PORT; root $ROOT/Web;
+    location /HighriseContracting/ { rewrite ^/HighriseContracting/(.*)\$ /\$1 last; }
     location / { index Default.aspx; fastcgi_index Default.aspx; fastcgi_pass 127.0.0.1:$FCGI_PORT;
       include /etc/nginx/fastcgi_params;
       fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name; fastcgi_param PATH_INFO ""; } } }
@@ -74,7 +81,7 @@ CONF
 }
 
 down() {
-  for s in nginx fcgi tds db; do
+  for s in nginx fcgi smtp tds db; do
     if [ -f "$RUN/$s.pid" ]; then
       local pid; pid=$(cat "$RUN/$s.pid")
       kill "$pid" 2>/dev/null || true
@@ -88,7 +95,7 @@ down() {
 
 up() {
   down
-  start_db && start_tds && start_site || { down; exit 1; }
+  start_db && start_tds && start_smtp && start_site || { down; exit 1; }
   echo "The site: http://127.0.0.1:$SITE_PORT/Login.aspx"
 }
 

@@ -127,6 +127,8 @@ Partial Class LabourRequisition
                 gvLabourresulthead.Columns(5).Visible = False
                 gvLabourresulthead.Columns(6).Visible = False
             End If
+            ' Mono's GridView fills Rows only after DataBind, so RowDataBound saw no rows: bind the inner grids now.
+            gvLabourresulthead_RowDataBound(gvLabourresulthead, Nothing)
             Dim intRecordCount As Integer = 0
             If (Not dtresult Is Nothing AndAlso dtresult.Rows.Count > 0) Then
                 intRecordCount = dtresult.Rows.Count

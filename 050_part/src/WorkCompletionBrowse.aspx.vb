@@ -1316,7 +1316,7 @@ Public Class WorkCompletionBrowse
                 MeasurementBook.WODetailId = lblWODetail_ID.Text
                 MeasurementBook.IsReferenceRequired = True
                 MeasurementBook.CarrierItemValue = rowId
-                MeasurementBook.WCRowId = rowId
+                MeasurementBook.WCRowId = Val(DirectCast(grow.FindControl("lblWCID"), Label).Text)
                 MeasurementBook.PageType = 1
                 MeasurementBook.InitializeControl()
                 ModalMBPopup.Show()

@@ -127,3 +127,84 @@ function Confirm(text) {
     }
     field.value = confirm(text) ? 'Yes' : 'No';
 }
+
+// WorkCompletionBrowse.aspx: the filter as the page's hidden fields and boxes hold it.
+function WCBrowseValue(idEnd) {
+    var field = document.querySelector('[id$="' + idEnd + '"]');
+    return field ? field.value : '';
+}
+function WCBrowseStatus() {
+    var checked = document.querySelector('[id*="rdbtnStatuslst"]:checked');
+    return checked ? checked.value : '2';
+}
+function WCBrowseIsoDate(text) {
+    var p = text.split('/');
+    return p.length == 3 ? p[2] + '-' + p[1] + '-' + p[0] : text;
+}
+// WCBrowsePrint(): the "WC Browse" report of the filter (printAll gives the report server's address, or 0 for the viewer).
+function WCBrowsePrint() {
+    var query = 'FileName=WC Browse&Projectno=' + WCBrowseValue('hdProjNo') + '&LabourNo=' + WCBrowseValue('hdLabourNo') +
+        '&WONO=' + WCBrowseValue('hdWONo') + '&ExecutedBy=' + WCBrowseValue('hdExeBy') + '&ContractorNo=' + WCBrowseValue('hdContractorId') +
+        '&WORevNo=' + WCBrowseValue('hdWORevision') + '&FromDate=' + WCBrowseIsoDate(WCBrowseValue('txtFromDate')) +
+        '&ToDate=' + WCBrowseIsoDate(WCBrowseValue('txtToDate')) + '&Billed=' + (WCBrowseStatus() == '1') + '&UnBilled=' + (WCBrowseStatus() == '0');
+    PageMethods.printAll(query, function (r) {
+        var res = JSON.parse(r);
+        if (res.Code == '1') PrintReport(res.Data); else PrintReport('viewotherreports.aspx?' + encodeURI(query));
+    });
+    return false;
+}
+// WCBrowseExcel(): the workbook of the filter.
+function WCBrowseExcel() {
+    PageMethods.Excel(WCBrowseValue('hdProjNo'), WCBrowseValue('hdContractorId'), WCBrowseValue('hdLabourNo'), WCBrowseValue('hdWONo'),
+        WCBrowseValue('hdWORevision'), WCBrowseIsoDate(WCBrowseValue('txtFromDate')), WCBrowseIsoDate(WCBrowseValue('txtToDate')), '',
+        WCBrowseValue('hdExeBy'), WCBrowseStatus(), '0', '', function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
+    return false;
+}
+
+// Payment-schedule templates (getTemplateDetails.aspx): the add/edit form with one row per stage, filled from the
+// getTemplateDetails page method and saved stage by stage through SubmitTemplate.
+function PSTemplateCall(method, data, done) {
+    var request = new XMLHttpRequest();
+    request.open('POST', 'getTemplateDetails.aspx/' + method);
+    request.setRequestHeader('Content-Type', 'application/json; charset=utf-8');
+    request.onload = function () {
+        var reply = JSON.parse(JSON.parse(request.responseText).d);
+        if (reply.Result !== 'Success') { MsgBox('error', reply.ErrorDesc); return; }
+        done(reply.Data);
+    };
+    request.send(JSON.stringify(data));
+}
+function PSTemplateField(id) { return document.querySelector('[id$="' + id + '"]'); }
+function PSTemplateAddRow(detId, desc, percent) {
+    var row = document.getElementById('tblTemplateDetail').insertRow(-1);
+    row.setAttribute('data-detid', detId);
+    row.insertCell(0).innerHTML = '<input type="text" />';
+    row.insertCell(1).innerHTML = '<input type="text" />';
+    row.cells[0].firstChild.value = desc;
+    row.cells[1].firstChild.value = percent;
+}
+function PSTemplateEdit(id, name) {
+    PSTemplateField('hdTemplateID').value = id;
+    PSTemplateField('hdMode').value = id ? 'Edit' : 'Add';
+    PSTemplateField('txtTemplatenm').value = name.trim();
+    PSTemplateField('divTemplateAdd').style.display = '';
+    if (!id) { PSTemplateAddRow(0, '', ''); return; }
+    PSTemplateCall('getTemplateDetails', { templateId: id }, function (rows) {
+        for (var i = 0; i < rows.length; i++) PSTemplateAddRow(rows[i].T_DETID, rows[i].PS_Desc, rows[i].PS_Percent);
+    });
+}
+function PSTemplateSave() {
+    var rows = document.getElementById('tblTemplateDetail').rows, i = 1;
+    var next = function () {
+        if (i >= rows.length) { MsgBox('success', 'Record Saved Successfully!!!'); location.reload(); return; }
+        var row = rows[i++];
+        PSTemplateCall('SubmitTemplate', { templateId: PSTemplateField('hdTemplateID').value || 0, TemplateName: PSTemplateField('txtTemplatenm').value,
+            Detid: row.getAttribute('data-detid'), Desription: row.cells[0].firstChild.value, percentage: row.cells[1].firstChild.value || 0 }, function (data) {
+            var ids = data.split('#');
+            PSTemplateField('hdTemplateID').value = ids[0];
+            row.setAttribute('data-detid', ids[1]);
+            next();
+        });
+    };
+    next();
+}

@@ -47,7 +47,7 @@ Namespace AlertService
         End Function
 
         Private Function ReadAlerts(ByVal GUID As String, ByVal UserName As String, ByVal Alert_Type As String, ByVal PageIndex As String, ByVal Filter As String) As Alert_Log()
-            Dim rows = Table("SELECT Alert_Log_Id, Alert_Message, Alert_Date, Is_Read FROM AdminTool..Alert_Log WHERE GUID = @GUID AND User_Name = @User_Name AND Alert_Type = @Alert_Type " &
+            Dim rows As IEnumerable(Of DataRow) = Table("SELECT Alert_Log_Id, Alert_Message, Alert_Date, Is_Read FROM AdminTool..Alert_Log WHERE GUID = @GUID AND User_Name = @User_Name AND Alert_Type = @Alert_Type " &
                              Filter & "ORDER BY Alert_Date DESC, Alert_Log_Id DESC",
                              "@GUID", CInt(Val(GUID)), "@User_Name", UserName, "@Alert_Type", CInt(Val(Alert_Type))).AsEnumerable()
             Dim page As Integer = CInt(Val(PageIndex))

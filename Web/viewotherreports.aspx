@@ -1,0 +1,13 @@
+<%@ Page Language="VB" AutoEventWireup="false" Culture="en-GB" UICulture="en-GB" Inherits="ViewOtherReports" %>
+<!DOCTYPE html>
+<html>
+<head runat="server"><title>Report</title></head>
+<body>
+<form id="form1" runat="server">
+    <input type="hidden" id="hdParentPage" runat="server" />
+    <asp:HyperLink ID="hlinkBack" runat="server" NavigateUrl="javascript:history.back()"><asp:Image ID="imgBack" runat="server" AlternateText="Back" /></asp:HyperLink>
+    <asp:Label ID="lblMessage" runat="server" />
+    <CR:CrystalReportViewer ID="CrystalReportViewer1" runat="server" />
+</form>
+</body>
+</html>
