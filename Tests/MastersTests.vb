@@ -182,3 +182,165 @@ Public Class TaxSchemesTests
     End Sub
 
 End Class
+
+' Masters (issue 9): getTemplateDetails.aspx (payment-schedule templates: browse, page methods, delete), through the running site.
+Public Class PSTemplateTests
+
+    Private Const Page As String = "getTemplateDetails.aspx"
+    Private Const C As String = "ctl00$contentMain$"
+
+    Private Shared Function Submit(site As SiteClient, templateId As Integer, name As String, detId As Integer, desc As String, percent As Double) As String
+        Return site.PostJson(Page & "/SubmitTemplate", "{""templateId"":" & templateId & ",""TemplateName"":""" & name & """,""Detid"":" & detId & ",""Desription"":""" & desc & """,""percentage"":" & percent & "}")
+    End Function
+
+    ''' <summary>The "Data" of a reply {"d":"{\"Result\":\"Success\",\"Data\":\"12#45\"}"}.</summary>
+    Private Shared Function Data(reply As String) As String
+        Assert.Contains("\""Result\"":\""Success\""", reply)
+        Return Regex.Match(reply, "\\""Data\\"":\\""([^\\]*)\\""").Groups(1).Value
+    End Function
+
+    <Fact>
+    Public Sub TemplatesAreSavedStageByStageAndReadBackAndTheStagesMayNotPassAHundredPercent()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Dim ids = Data(Submit(site, 0, "Std " & user.GUID, 0, "Plinth", 40)).Split("#"c)
+        Dim templateId = CInt(ids(0))
+        Dim slab = Data(Submit(site, templateId, "Std " & user.GUID, 0, "Slab", 50)).Split("#"c)
+        Assert.Equal(ids(0), slab(0))
+        Dim over = Submit(site, templateId, "Std " & user.GUID, 0, "Finish", 20)
+        Assert.Contains("\""Result\"":\""Error\""", over)
+        Assert.Contains("Total percentage of the template exceeds 100", over)
+        Data(Submit(site, templateId, "Std " & user.GUID, CInt(slab(1)), "Slab", 60))
+        Dim details = site.PostJson(Page & "/getTemplateDetails", "{""templateId"":" & templateId & "}")
+        Assert.Matches("PS_Desc\\"":\\""Plinth\\"",\\""PS_Percent\\"":40.0.*PS_Desc\\"":\\""Slab\\"",\\""PS_Percent\\"":60.0", details)
+        Assert.DoesNotContain("Finish", details)
+        Assert.True(CInt(Data(site.PostJson(Page & "/GetMaxTemplateID", "{}"))) >= templateId)
+        Dim duplicate = Submit(site, 0, "Std " & user.GUID, 0, "Other", 10)
+        Assert.Contains("Template Name already exists", duplicate)
+    End Sub
+
+    <Fact>
+    Public Sub BrowseListsTheOrganisationsTemplatesAndSearchFiltersThem()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Data(Submit(site, 0, "Alpha " & user.GUID, 0, "Plinth", 40))
+        Data(Submit(site, 0, "Beta " & user.GUID, 0, "Slab", 100))
+        Dim list = site.GetPage(Page)
+        Assert.Contains(">Alpha " & user.GUID & "<", list)
+        Assert.Contains(">Beta " & user.GUID & "<", list)
+        Assert.Contains("of 1 (2 records)", list)
+        Dim found = site.PostBack(Page, list, New Dictionary(Of String, String) From {{C & "txtPS", "beta"}, {C & "imgSearchPS.x", "1"}, {C & "imgSearchPS.y", "1"}})
+        Assert.Contains(">Beta " & user.GUID & "<", found)
+        Assert.DoesNotContain(">Alpha " & user.GUID & "<", found)
+        Dim none = site.PostBack(Page, list, New Dictionary(Of String, String) From {{C & "txtPS", "zzz"}, {C & "imgSearchPS.x", "1"}, {C & "imgSearchPS.y", "1"}})
+        Assert.DoesNotContain(">Alpha " & user.GUID & "<", none)
+    End Sub
+
+    <Fact>
+    Public Sub TemplateIsDeletedWithItsStages()
+        Dim user As New TestUser()
+        Dim site = user.SignedIn()
+        Dim alpha = CInt(Data(Submit(site, 0, "Alpha " & user.GUID, 0, "Plinth", 40)).Split("#"c)(0))
+        Data(Submit(site, 0, "Beta " & user.GUID, 0, "Slab", 100))
+        Dim list = site.GetPage(Page)
+        Dim row = Regex.Match(list, "gvTemplateList_(ctl\d+)_lblTemplateName_\d+"">Alpha").Groups(1).Value
+        Dim deleted = site.PostBack(Page, list, New Dictionary(Of String, String), C & "gvTemplateList$" & row & "$lnkDelete")
+        Assert.Contains("text:'Record Deleted Successfully!!!'", deleted)
+        Assert.DoesNotContain(">Alpha " & user.GUID & "<", deleted)
+        Assert.Contains(">Beta " & user.GUID & "<", deleted)
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..PS_Template_Detail WHERE T_Id = @T", "@T", alpha)))
+    End Sub
+
+End Class
+
+' Contractor reports (issue 9): ContractorListReport.aspx and the report viewer viewContractorReport.aspx, through the running site.
+Public Class ContractorReportTests
+
+    Private Const C As String = "ctl00$contentMain$"
+
+    <Fact>
+    Public Sub ContractorListPrintsTheChosenCategoriesOfALibraryOrAll()
+        Dim user As New TestUser()
+        Dim libNo = CInt(Scalar("INSERT INTO HighrisePurchase..Library (GUID, Lib_Name) VALUES (@G, 'Lib A'); SELECT MAX(Lib_No) FROM HighrisePurchase..Library WHERE GUID = @G", "@G", user.GUID))
+        Scalar("INSERT INTO SyroTec..Labour_Category (Lib_No, Category_name) VALUES (@L, 'Masonry'), (@L, 'Plumbing')", "@L", libNo)
+        Dim site = user.SignedIn()
+        Dim page = site.GetPage("ContractorListReport.aspx")
+        Assert.Contains(">Lib A<", page)
+        Dim categories = site.PostBack("ContractorListReport.aspx", page, New Dictionary(Of String, String) From {{C & "ddlLibrary", CStr(libNo)}}, C & "ddlLibrary")
+        Assert.Contains(">Masonry<", categories)
+        Assert.Contains(">Plumbing<", categories)
+        Dim print = site.PostBack("ContractorListReport.aspx", categories, New Dictionary(Of String, String) From {{C & "ddlLibrary", CStr(libNo)}, {C & "chkContList$1", CStr(Scalar("SELECT MAX(Category_code) FROM SyroTec..Labour_Category WHERE Lib_No = @L", "@L", libNo))}, {C & "btnPrint", "Print"}})
+        Assert.Contains("window.open('ViewContractorReport.aspx?FileName=ContractorList&SelectionFormulas=", print)
+        Dim all = site.PostBack("ContractorListReport.aspx", categories, New Dictionary(Of String, String) From {{C & "btnPrintAll", "Print All"}})
+        Assert.Contains("window.open('ViewContractorReport.aspx?FileName=AllContractorList&SelectionFormulas=", all)
+        Dim reset = site.PostBack("ContractorListReport.aspx", categories, New Dictionary(Of String, String) From {{C & "ddlLibrary", CStr(libNo)}, {C & "btnReset", "Reset"}})
+        Assert.DoesNotContain(">Masonry<", reset)
+    End Sub
+
+    <Fact>
+    Public Sub ViewerShowsEachReportWithTheSelectionAndParametersTheQueryGives()
+        Dim site = New TestUser().SignedIn()
+        Dim list = site.GetPage("viewContractorReport.aspx?FileName=ContractorList&ContractorList=" & Uri.EscapeDataString("7;9"))
+        Assert.Contains("Contractors_List_Category.rpt", list)
+        Assert.Contains("{Contractor_Category.Category_Code} = 7 OR {Contractor_Category.Category_Code} = 9 and {Contractor.GUID} = 0", list)
+        Assert.Contains("contractors_List.rpt", site.GetPage("viewContractorReport.aspx?FileName=AllContractorList"))
+        Dim payment = site.GetPage("viewContractorReport.aspx?FileName=PaymentSummery&FromDate=01/04/2026&ToDate=31/03/2027&sbSelectionFormula_payment=" & Uri.EscapeDataString("{RA_Bills.Proj_no} in [1,2]"))
+        Assert.Contains("Contractors_Payment_Report.rpt", payment)
+        Assert.Contains("{RA_Bills.Proj_no} in [1,2]", WebUtility.HtmlDecode(payment))
+        Dim aging = site.GetPage("viewContractorReport.aspx?FileName=AgingDetails&FromDate=01/04/2026&ToDate=31/03/2027&Contractor=5&ProjList=" & Uri.EscapeDataString("1,2"))
+        Assert.Contains("Contractor_PaymentAgeing.rpt", aging)
+        Assert.Contains("@Contractor = 5", aging)
+        Assert.Contains("@Project = 1,2", aging)
+        Dim lrm = site.GetPage("viewContractorReport.aspx?FileName=LRM&SelectionFormulas=" & Uri.EscapeDataString("{V_LRM.LRM_Id} = 3"))
+        Assert.Contains("{V_LRM.LRM_Id} = 3", WebUtility.HtmlDecode(lrm))
+        site.GetPage("viewContractorReport.aspx?FileName=MPCBill&SelectionFormulas=x")
+        Assert.Contains("DordezoSupportDesk.aspx", site.LastUrl.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub PaymentReportPrintsEachTypeForTheChosenProjectsAndAProjectIsRequired()
+        Dim user As New TestUser()
+        Scalar("INSERT INTO SyroTec..Project (GUID, Projnm) VALUES (@G, 'Tower A'), (@G, 'Tower B')", "@G", user.GUID)
+        Dim projects = {CInt(Scalar("SELECT Projno FROM SyroTec..Project WHERE GUID = @G AND Projnm = 'Tower A'", "@G", user.GUID)),
+                        CInt(Scalar("SELECT Projno FROM SyroTec..Project WHERE GUID = @G AND Projnm = 'Tower B'", "@G", user.GUID))}
+        Dim site = user.SignedIn()
+        Const Page As String = "ContractorPaymentReport.aspx"
+        Dim form = site.GetPage(Page)
+        Assert.Contains(">Tower A<", form)
+        Dim chosen = site.PostBack(Page, form, New Dictionary(Of String, String) From {{C & "chklistProjectList$0", CStr(projects(0))}, {C & "chklistProjectList$1", CStr(projects(1))}}, C & "imgbtnClose")
+        Assert.Contains("2 Selected", chosen)
+        Dim dates As New Dictionary(Of String, String) From {{C & "txtFromDate", "01/04/2026"}, {C & "txtToDate", "31/03/2027"}, {C & "btnPrint", "Print"}}
+        Dim none = site.PostBack(Page, form, New Dictionary(Of String, String)(dates) From {{C & "rbtnReoprtType", "1"}})
+        Assert.Contains(">Select project<", none)
+        For Each type In {"1:PaymentSummery", "2:PaymentDetail", "3:DateTracking"}
+            Dim fields As New Dictionary(Of String, String)(dates) From {{C & "chklistProjectList$0", CStr(projects(0))}, {C & "rbtnReoprtType", type.Split(":"c)(0)}}
+            Assert.Contains("window.open('ViewContractorReport.aspx?FileName=" & type.Split(":"c)(1) & "&FromDate=01%2f04%2f2026&ToDate=31%2f03%2f2027", site.PostBack(Page, form, fields))
+        Next
+        Dim aging = site.PostBack(Page, form, New Dictionary(Of String, String) From {{C & "rbtnReoprtType", "4"}}, C & "rbtnReoprtType$3")
+        Dim summary = site.PostBack(Page, aging, New Dictionary(Of String, String)(dates) From {{C & "chklistProjectList$1", CStr(projects(1))}, {C & "rbtnReoprtType", "4"}, {C & "Aging", "rbtAgingSummery"}})
+        Assert.Contains("FileName=AgingSummery&FromDate=01%2f04%2f2026&ToDate=31%2f03%2f2027&Contractor=0&ProjList=" & projects(1) & "&", summary)
+    End Sub
+
+    <Fact>
+    Public Sub ContractorIsPickedThroughTheSearchPopupAndGoesIntoTheAgingReport()
+        Dim user As New TestUser()
+        Scalar("INSERT INTO SyroTec..Project (GUID, Projnm) VALUES (@G, 'Tower A');" &
+               "INSERT INTO HighriseContracting..Contractor (GUID, contnm, PANNo, Organization_Type_ID, Group_Id) VALUES (@G, 'Alpha Builders', 'P1', 1, 0), (@G, 'Beta Works', 'P2', 1, 0)", "@G", user.GUID)
+        Dim project = CInt(Scalar("SELECT Projno FROM SyroTec..Project WHERE GUID = @G", "@G", user.GUID))
+        Dim alpha = CInt(Scalar("SELECT contno FROM HighriseContracting..Contractor WHERE GUID = @G AND contnm = 'Alpha Builders'", "@G", user.GUID))
+        Dim beta = CInt(Scalar("SELECT contno FROM HighriseContracting..Contractor WHERE GUID = @G AND contnm = 'Beta Works'", "@G", user.GUID))
+        Dim site = user.SignedIn()
+        Const Page As String = "ContractorPaymentReport.aspx"
+        Dim form = site.GetPage(Page)
+        Dim popup = site.PostBack(Page, form, New Dictionary(Of String, String) From {{C & "SearchContractorPopUp$imgSearch.x", "1"}, {C & "SearchContractorPopUp$imgSearch.y", "1"}})
+        Dim row = Regex.Match(WebUtility.HtmlDecode(popup), "__doPostBack\('([^']*btnGridName)'[^>]*>[^<]*Beta Works").Groups(1).Value
+        Dim picked = site.PostBack(Page, popup, New Dictionary(Of String, String), row)
+        Assert.Matches("<option selected=""selected"" value=""" & beta & """>Beta Works</option>", picked)
+        Dim aging = site.PostBack(Page, picked, New Dictionary(Of String, String) From {{C & "txtFromDate", "01/04/2026"}, {C & "txtToDate", "31/03/2027"},
+            {C & "chklistProjectList$0", CStr(project)}, {C & "rbtnReoprtType", "4"}, {C & "Aging", "rbtAgingD"}, {C & "btnPrint", "Print"}})
+        Assert.Contains("FileName=AgingDetails&FromDate=01%2f04%2f2026&ToDate=31%2f03%2f2027&Contractor=" & beta & "&ProjList=" & project & "&", aging)
+        Dim dropDown = site.PostBack(Page, picked, New Dictionary(Of String, String) From {{C & "SearchContractorPopUp$ddlSearchDropDown", CStr(alpha)}}, C & "SearchContractorPopUp$ddlSearchDropDown")
+        Assert.Matches("<option selected=""selected"" value=""" & alpha & """>Alpha Builders</option>", dropDown)
+    End Sub
+
+End Class

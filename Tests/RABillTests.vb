@@ -21,7 +21,7 @@ Public Class RABillTests
             Dim mason = CInt(Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name) VALUES (@L, 'Mason'); SELECT MAX(Labour_No) FROM SyroTec..Labour WHERE Lib_No = @L", "@L", libNo))
             Dim helper = CInt(Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name) VALUES (@L, 'Helper'); SELECT MAX(Labour_No) FROM SyroTec..Labour WHERE Lib_No = @L", "@L", libNo))
             ProjNo = CInt(Scalar("INSERT INTO SyroTec..Project (GUID, Projnm, Lib_No) VALUES (@G, 'Tower', @L); SELECT MAX(Projno) FROM SyroTec..Project WHERE GUID = @G", "@G", g, "@L", libNo))
-            Dim task = CInt(Scalar("INSERT INTO SyroTec..Task (ProjNO, Tree_Id, tasknm) VALUES (@P, '1.1', 'Footings'); SELECT MAX(taskno) FROM SyroTec..Task WHERE ProjNO = @P", "@P", ProjNo))
+            Dim task = CInt(Scalar("INSERT INTO SyroTec..Task (ProjNO, Tree_Id, tasknm, Task_Type, Status, Start_dt) VALUES (@P, '1.', 'Footings', 4, 2, NOW()); SELECT MAX(taskno) FROM SyroTec..Task WHERE ProjNO = @P", "@P", ProjNo))
             ContNo = CInt(Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm) VALUES (@G, 'Alpha Builders'); SELECT MAX(contno) FROM HighriseContracting..Contractor WHERE GUID = @G", "@G", g))
             Wo = CInt(Scalar("INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Contractor_Id, Project_Id, Wo_Date, WOType_Id, WO_Title, Is_Approved, User_Name) VALUES (@S, @C, @P, NOW(), 1, 'Masonry', 1, 'tests');" &
                              "SELECT MAX(WO_No) FROM HighriseContracting..WO_Header WHERE Project_Id = @P", "@S", "WO" & g, "@C", ContNo, "@P", ProjNo))
@@ -82,7 +82,7 @@ Public Class RABillTests
         ''' <summary>The name prefix of the header grid row of bill (rows newest first).</summary>
         Public Shared Function RowOf(list As String, bill As Integer) As String
             Dim rows = Regex.Matches(list, "name=""([^""]*gvRABillHeaderBrowse\$ctl\d+\$)txtDate""").Cast(Of Match)().Select(Function(x) x.Groups(1).Value).ToList()
-            Dim ids = Regex.Matches(list, "lblHRA_BillNo""[^>]*>(\d+)<").Cast(Of Match)().Select(Function(x) CInt(x.Groups(1).Value)).ToList()
+            Dim ids = Regex.Matches(list, "lblHRA_BillNo[^>]*>(\d+)<").Cast(Of Match)().Select(Function(x) CInt(x.Groups(1).Value)).ToList()
             Return rows(ids.IndexOf(bill))
         End Function
     End Class
@@ -220,8 +220,8 @@ Public Class RABillTests
         Dim sheet = o.Post("RABillBrowse.aspx", list, New Dictionary(Of String, String) From {{C & "btnExport", "Export"}})
         Dim lines = sheet.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
         Assert.StartsWith("RA_BillNo" & vbTab & "RABill_SrNo", lines(0))
-        Assert.Equal(3, lines.Length)
-        Assert.Contains(vbTab & "1250" & vbTab, sheet)
+        Assert.Contains(vbTab & "700" & vbTab, lines(1))
+        Assert.Contains(vbTab & "1250" & vbTab, lines(2))
     End Sub
 
     <Fact>
@@ -231,6 +231,182 @@ Public Class RABillTests
         Dim answer = o.Method("RABillBrowse.aspx", "GETRAbillNo", "{""WONO"":" & o.Wo & "}")
         Assert.Contains("""RA_BillNo"":" & o.Bill & ",""RABill_SrNo"":1", answer)
         Assert.Contains("""RA_BillNo"":" & second & ",""RABill_SrNo"":2", answer)
+    End Sub
+
+    ''' <summary>The generation page with the work order's unbilled completions loaded (the pickers' hidden fields set).</summary>
+    Private Shared Function Loaded(o As Org) As String
+        Return o.Post("RABillGeneration.aspx", o.Site.GetPage("RABillGeneration.aspx"), New Dictionary(Of String, String) From {
+                      {C & "hdProjNo", CStr(o.ProjNo)}, {C & "hdWONo", CStr(o.Wo)}, {C & "hdWOtype", "1"}, {C & "imgBtnLoadData", "Load"}})
+    End Function
+
+    <Fact>
+    Public Sub Generation_Load_ShowsTheUnbilledCompletionsWithTheirAmounts()
+        Dim o As New Org()
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim page = Loaded(o)
+        Assert.Contains(">Helper<", page)
+        Assert.DoesNotContain(">Mason<", page)
+        ' 20 x 50 at a 50 % stage
+        Assert.Matches("lblCurrAmt[^>]*>500<", page)
+        Assert.Contains("Gross Amt (Material + Labour)", page)
+    End Sub
+
+    <Fact>
+    Public Sub Generation_Load_WithNothingUnbilled_ShowsNoCompletion()
+        Dim o As New Org()
+        Dim page = Loaded(o)
+        Assert.DoesNotContain(">Helper<", page)
+        Assert.DoesNotContain(">Mason<", page)
+    End Sub
+
+    <Fact>
+    Public Sub Generation_WebMethods_AnswerFromTheWorkOrder()
+        Dim o As New Org()
+        Const P As String = "RABillGeneration.aspx"
+        Scalar("UPDATE HighriseContracting..WO_Header SET State_Id = 27, PF_Empl_Per = 12 WHERE WO_No = @W", "@W", o.Wo)
+        Assert.Contains("""WO_SrNo"":""WO" & o.User.GUID & """", o.Method(P, "GETWONO", "{""ProjNo"":" & o.ProjNo & ",""Cont"":" & o.ContNo & "}"))
+        Assert.Contains("""Name"":""Alpha Builders""", o.Method(P, "GETExecutedBy", "{""WONO"":" & o.Wo & "}"))
+        Assert.Contains("""PF_Empl_Per"":12.0", o.Method(P, "GETWOAcctAmountPer", "{""WONO"":" & o.Wo & "}"))
+        Assert.Contains("""State_Id"":27", o.Method(P, "GetStateIdByWO", "{""hdWONo"":" & o.Wo & "}"))
+        Assert.Contains("Running Bill", o.Method(P, "GetRABillType", "{""cat_id"":0}"))
+        Assert.Contains("""Use_BudgetLock"":0", o.Method(P, "UseBudgetLock", "{""ProjNo"":" & o.ProjNo & "}"))
+        Assert.Contains("""Data"":""False""", o.Method(P, "CheckAdvanceBalance", "{""WONo"":" & o.Wo & ",""TDSAmount"":0}"))
+        Assert.Contains("""Status"":""Unregistered"",""Color"":""R""", o.Method(P, "GetContractorRegStatus", "{""Ref_Id"":" & o.ContNo & ",""State_Id"":27}"))
+        Scalar("INSERT INTO HighrisePurchase..Statewise_RegNos (Ref_Id, Ref_Type, State_Id, Registered, Composit, Reg_No) VALUES (@C, 2, 27, 1, 0, 'GST27')", "@C", o.ContNo)
+        Assert.Contains("""Status"":""Registered - GST27""", o.Method(P, "GetContractorRegStatus", "{""Ref_Id"":" & o.ContNo & ",""State_Id"":27}"))
+        Dim account = CInt(Scalar("INSERT INTO Accounts..Account (Company_No, Account_Name, Tax_Per) VALUES (1, 'TDS 2%', 2); SELECT MAX(Account_NO) FROM Accounts..Account"))
+        Assert.Contains("""TDS_Per"":2.0", o.Method(P, "GetTDSAccountDetails", "{""TDSAC"":" & account & "}"))
+        Assert.Contains("""WCT_Per"":2.0", o.Method(P, "GetWCTPercent", "{""WCTACNO"":" & account & "}"))
+        Assert.Contains("""Result"":""Success""", o.Method(P, "GetLabourdata", "{""hdWONo"":" & o.Wo & "}"))
+    End Sub
+
+    ''' <summary>Save on the loaded page with the work rows ticked and the bill's amounts as the page's script fills them
+    ''' (grdConf row A gross, F retention, P net).</summary>
+    Private Shared Function Save(o As Org, loadedPage As String, contBillNo As String, Optional button As String = "btnSave") As String
+        Dim f As New Dictionary(Of String, String) From {
+            {C & "txtBillDate", "10/12/2026"}, {C & "txtDueDate", "25/12/2026"}, {C & "txtContBillDate", "09/12/2026"},
+            {C & "txtSiteInvertDate", "10/12/2026"}, {C & "txtOfficeInvertDate", "11/12/2026"}, {C & "txtContBillNo", contBillNo},
+            {C & "txtRemarkDone", "second bill"}, {C & button, "Save"}}
+        For Each m As Match In Regex.Matches(loadedPage, "name=""([^""]*gvWorkOrder\$ctl\d+\$chkSelect)""")
+            f(m.Groups(1).Value) = "on"
+        Next
+        Dim amounts = Regex.Matches(loadedPage, "name=""([^""]*grdConf\$ctl\d+\$txtAmount)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+        f(amounts(0)) = "500"
+        f(amounts(5)) = "0"
+        f(amounts(15)) = "500"
+        Return o.Post("RABillGeneration.aspx", loadedPage, f)
+    End Function
+
+    <Fact>
+    Public Sub Generation_Save_WritesTheBillAndPutsTheCompletionOnIt()
+        Dim o As New Org()
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim page = Save(o, Loaded(o), "CB-" & o.User.GUID)
+        Assert.Contains("New RA Bill No is 2", page)
+        Dim bill = CInt(Scalar("SELECT RA_BillNo FROM HighriseContracting..RABills WHERE WO_No = @W AND RABill_SrNo = 2", "@W", o.Wo))
+        Assert.Equal(bill, CInt(Scalar("SELECT RABill_Id FROM HighriseContracting..Work_Completion WHERE WC_Id = @W", "@W", o.Wc2)))
+        Assert.Equal("CB-" & o.User.GUID, CStr(Scalar("SELECT ContBill_No FROM HighriseContracting..RABills WHERE RA_BillNo = @B", "@B", bill)))
+        Assert.Equal(New DateTime(2026, 12, 25), CDate(Scalar("SELECT Due_Date FROM HighriseContracting..RABills WHERE RA_BillNo = @B", "@B", bill)))
+    End Sub
+
+    <Fact>
+    Public Sub Generation_Save_WithAContractorBillNoAlreadyUsed_IsRefused()
+        Dim o As New Org()
+        Scalar("UPDATE HighriseContracting..RABills SET ContBill_No = 'USED' WHERE RA_BillNo = @B", "@B", o.Bill)
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim page = Save(o, Loaded(o), "USED")
+        Assert.Contains("Contractor Bill No already Exist.", page)
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABills WHERE WO_No = @W", "@W", o.Wo)))
+    End Sub
+
+    <Fact>
+    Public Sub Generation_SaveWithAdvanceBalanceAndNoTDS_AsksFirst_YesSaves()
+        Dim o As New Org()
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Scalar("INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, Cont_No, CVoucher_No, Amount, WO_No, Is_Approved, Proj_no) VALUES (3, NOW(), @C, 'ADV1', 300, @W, 1, @P)",
+               "@C", o.ContNo, "@W", o.Wo, "@P", o.ProjNo)
+        Dim asked = Save(o, Loaded(o), "")
+        Assert.Matches("id=""ctl00_contentMain_pnlRABill""(?![^>]*display:\s*none)", asked)
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABills WHERE WO_No = @W", "@W", o.Wo)))
+        Dim page = Save(o, asked, "", "btnYes")
+        Assert.Contains("New RA Bill No is 2", page)
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABills WHERE WO_No = @W", "@W", o.Wo)))
+    End Sub
+
+    Private Shared Function Summary(o As Org, projId As Integer, woNo As Integer) As String
+        Return o.Method("RABillBrowse.aspx", "ExcelSummary", "{""PrintSelectedItemWise"":""1"",""ProjId"":""" & projId & """,""TreeID"":"""",""ContNo"":""0"",""LabourNo"":""0"",""WONo"":""" & woNo &
+                        """,""RevisionID"":""0"",""RaBillsNo"":""0"",""dtFromDate"":""2000-01-01"",""dtToDate"":""2100-01-01"",""Status"":""0""}")
+    End Function
+
+    <Fact>
+    Public Sub Browse_ExcelSummary_WritesTheWorkOrdersBillsWorkbook()
+        Dim o As New Org()
+        o.SecondBill()
+        Dim answer = Summary(o, o.ProjNo, o.Wo)
+        Assert.Contains("""IsSuccess"":true", answer)
+        Dim file = Regex.Match(answer, """FileNmae"":""Temp/([^""]+)""").Groups(1).Value
+        Assert.StartsWith("WORABills", file)
+        Dim path = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Temp", file)
+        Assert.True(IO.File.Exists(path))
+    End Sub
+
+    <Fact>
+    Public Sub Browse_ExcelSummary_OfAProjectWithoutBills_SaysNoRecord()
+        Dim o As New Org()
+        Dim empty = CInt(Scalar("INSERT INTO SyroTec..Project (GUID, Projnm) VALUES (@G, 'Empty'); SELECT MAX(Projno) FROM SyroTec..Project WHERE GUID = @G", "@G", o.User.GUID))
+        Dim answer = Summary(o, empty, 0)
+        Assert.Contains("""IsSuccess"":false", answer)
+        Assert.Contains("""ClientMessage"":""No Record""", answer)
+    End Sub
+
+    <Fact>
+    Public Sub Browse_WBSFilter_ListsOnlyTheBillsWithWorkOnTheChosenTask()
+        Dim o As New Org()
+        o.SecondBill()
+        Dim projField As New Dictionary(Of String, String) From {{C & "hdProjNo", CStr(o.ProjNo)}, {C & "imgbtnWBSFilter.x", "1"}, {C & "imgbtnWBSFilter.y", "1"}}
+        Dim page = o.Post("RABillBrowse.aspx", o.Site.GetPage("RABillBrowse.aspx"), projField)
+        Assert.Contains("Footings", page)
+        ' The tree: All (0), Footings (0_0).
+        page = o.Post("RABillBrowse.aspx", page, New Dictionary(Of String, String) From {{"__EVENTARGUMENT", "sel|0_0"}}, C & "WBSTreePopUp$tvWBS$tvSyroTec")
+        Assert.Matches("lblWBSFilterInfo""[^>]*>Footings", page)
+        page = o.Post("RABillBrowse.aspx", page, New Dictionary(Of String, String) From {{C & "imgbtnRefresh", "Show"}})
+        Assert.Matches("lblRABillSummaryHeading""[^>]*>1<", page)
+        Assert.Matches("lblAmount""[^>]*>1250.00<", page)
+    End Sub
+
+    <Fact>
+    Public Sub Generation_SitePhotos_WithNoUploads_SaysSo()
+        Dim o As New Org()
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim loadedPage = Loaded(o)
+        Dim page = o.Post("RABillGeneration.aspx", loadedPage, New Dictionary(Of String, String), SiteClient.PostBackTarget(loadedPage, "lnkViewAttachments"))
+        Assert.Contains("alert('No uploads found!')", page)
+    End Sub
+
+    <Fact>
+    Public Sub Browse_ExcelSummary_OfOneBill_WritesItsLines()
+        Dim o As New Org()
+        Dim answer = o.Method("RABillBrowse.aspx", "ExcelSummary", "{""PrintSelectedItemWise"":""1"",""ProjId"":""" & o.ProjNo & """,""TreeID"":"""",""ContNo"":""0"",""LabourNo"":""0"",""WONo"":""" & o.Wo &
+                              """,""RevisionID"":""0"",""RaBillsNo"":""" & o.Bill & """,""dtFromDate"":""2000-01-01"",""dtToDate"":""2100-01-01"",""Status"":""0""}")
+        Assert.Contains("""IsSuccess"":true", answer)
+        Assert.Matches("""FileNmae"":""Temp/RABill\d", answer)
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABill_Rpt WHERE GUID = @G AND RABill_Id = @B", "@G", o.User.GUID, "@B", o.Bill)))
+    End Sub
+
+    <Fact>
+    Public Sub Generation_Save_WithTheWorkFlowOn_WritesTheBillsWorkFlowDocument()
+        Dim o As New Org()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "rabdocs" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(dir)
+        Scalar("INSERT INTO TeldarexAdmin..Document_Path (GUID, DocType_Id, DocType_Name, Default_Location) VALUES (@G, 3, 'RA Bill', @D);" &
+               "INSERT INTO HighriseContracting..WorkFlow_Config (GUID, WorkFlow) VALUES (@G, 1)", "@G", o.User.GUID, "@D", dir)
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim page = Save(o, Loaded(o), "WF-" & o.User.GUID)
+        Assert.Contains("New RA Bill No is 2", page)
+        Dim bill = CInt(Scalar("SELECT RA_BillNo FROM HighriseContracting..RABills WHERE WO_No = @W AND RABill_SrNo = 2", "@W", o.Wo))
+        Dim file = dir & "RABILLWorkFlow" & bill & ".pdf"
+        Assert.True(IO.File.Exists(file))
+        Assert.Contains("RABillNew.rpt", IO.File.ReadAllText(file))
     End Sub
 
 End Class

@@ -1,4 +1,5 @@
 <%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Inherits="LabourRequisition" Culture="en-GB" UICulture="en-GB" %>
+<%@ Register Src="~/UserControls/SearchModalPopup.ascx" TagName="SearchModalPopup" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/WBSTreePopup.ascx" TagName="WBSTreePopup" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
@@ -16,6 +17,7 @@
                     WBS <asp:Label ID="lblWBSFilterInfo" runat="server" />
                     <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS filter" CausesValidation="false" />
                 </div>
+                <uc:SearchModalPopup ID="SearchModalPop1" runat="server" />
                 <uc:WBSTreePopup ID="WBSTreePopUp" runat="server" />
                 From <asp:TextBox ID="txtFromDate" runat="server" />
                 <asp:RegularExpressionValidator ID="RegularExpressionValidator1" runat="server" ControlToValidate="txtFromDate" ValidationExpression="\d{2}/\d{2}/\d{4}" ErrorMessage="dd/MM/yyyy" Display="Dynamic" />

@@ -8,7 +8,7 @@
                 <asp:TextBox ID="txtPS" runat="server" />
                 <asp:ImageButton ID="imgSearchPS" runat="server" AlternateText="Search" ImageUrl="~/Images/search.png" />
                 <input type="button" value="New" onclick="PSTemplateEdit(0, '');" />
-                <asp:GridView ID="gvTemplateList" runat="server" AutoGenerateColumns="false" OnRowEditing="gvTemplateList_RowEditing" OnRowDeleting="gvTemplateList_RowDeleting">
+                <asp:GridView ID="gvTemplateList" runat="server" AutoGenerateColumns="false" ShowHeaderWhenEmpty="true" OnRowEditing="gvTemplateList_RowEditing" OnRowDeleting="gvTemplateList_RowDeleting">
                     <Columns>
                         <asp:TemplateField HeaderText="Template">
                             <ItemTemplate>
@@ -21,7 +21,7 @@
                         <asp:TemplateField>
                             <ItemTemplate>
                                 <asp:LinkButton ID="lnkEdit" runat="server" CommandName="Edit" Text="Edit" OnClientClick='<%# "PSTemplateEdit(" & Eval("T_Id") & ", this.parentNode.parentNode.cells[0].innerText); return false;" %>' />
-                                <asp:LinkButton ID="lnkDelete" runat="server" CommandName="Delete" Text="Delete" OnClientClick="return confirm('Delete this template?');" />
+                                <asp:LinkButton ID="lnkDelete" runat="server" CommandName="Delete" CommandArgument="0" Text="Delete" OnClientClick="return confirm('Delete this template?');" />
                             </ItemTemplate>
                         </asp:TemplateField>
                     </Columns>

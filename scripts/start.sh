@@ -59,7 +59,15 @@ start_smtp() {
 }
 
 start_site() {
-  (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/tools:$PATH" MONO_IOMAP=all fastcgi-mono-server4 \
+  # The server runs from a copy whose config keeps it alive when a finalizer throws (Mono's OleDbConnection,
+  # which the Excel import creates, throws NotImplementedException even from its finalizer).
+  mkdir -p "$RUN/fastcgi"
+  cp /usr/lib/mono/4.5/fastcgi-mono-server4.exe "$RUN/fastcgi/"
+  cat > "$RUN/fastcgi/fastcgi-mono-server4.exe.config" <<CONF
+<configuration><dllmap dll="fpm_helper" target="libfpm_helper.so"/>
+<runtime><legacyUnhandledExceptionPolicy enabled="1"/></runtime></configuration>
+CONF
+  (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/tools:$PATH" MONO_IOMAP=all mono "$RUN/fastcgi/fastcgi-mono-server4.exe" \
     --applications=/:"$ROOT/Web" --socket=tcp:127.0.0.1:$FCGI_PORT --loglevels=Standard) > "$RUN/fcgi.log" 2>&1 &
   echo $! > "$RUN/fcgi.pid"
   mkdir -p "$RUN/nginx"

@@ -220,7 +220,7 @@ Partial Class LabourRequisition
                     Dim lblLabourNo = DirectCast(gvr.FindControl("hdlabourno"), HiddenField)
                     Dim gvRequisitionDetails As GridView = DirectCast(gvr.FindControl("gvLabourresultdetail"), GridView)
                     dtrequisitionDetail = rqd.GetRequisitionAllDetails(Val(hdProjNo.Value), Convert.ToDateTime(txtFromDate.Text), Convert.ToDateTime(txtToDate.Text),
-                                                        Val(hdLabourList.Value), lblLabourNo.Value, strAccTaskNo, rbGroupby.SelectedValue, 1, 0, PagerCurrentPage, GridViewPager.PagerDataContainerSize)
+                                                        Labourcat, lblLabourNo.Value, strAccTaskNo, rbGroupby.SelectedValue, 1, 0, PagerCurrentPage, GridViewPager.PagerDataContainerSize)
                     gvRequisitionDetails.Columns(2).Visible = False
                     gvRequisitionDetails.Columns(3).Visible = True
                     gvRequisitionDetails.Columns(4).Visible = True

@@ -900,7 +900,7 @@ Partial Class RABillGeneration
                         End If
                     End If
 
-                    grdConf.DataSource = Nothing
+                    grdConf.DataSource = New List(Of String)
                     grdConf.DataBind()
                     grdConf.HeaderRow.TableSection = TableRowSection.TableHeader
                     gvWorkOrder.DataSource = Nothing

@@ -208,3 +208,92 @@ function PSTemplateSave() {
     };
     next();
 }
+
+// PrintAll(url): the report viewer (LabourRequisition, labourrequisitionbrowse) in a new window.
+function PrintAll(url) {
+    window.open(url, '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');
+}
+
+// AdvanceAndDebit.aspx: the debit/credit kinds of the chosen voucher type, and the workbook of the filter.
+function AdvanceAndDebitDrCr(optionId) {
+    var list = document.querySelector('[id$="ddlDebitCreditType"]');
+    document.querySelector('[id$="hdCriteria"]').value = optionId;
+    PageMethods.GETDRCR(optionId, function (r) {
+        var res = JSON.parse(r);
+        list.options.length = 0;
+        list.options.add(new Option('--Select--', '0'));
+        if (res.Result == 'Success') for (var i = 0; i < res.Data.length; i++) list.options.add(new Option(res.Data[i].DrCr_Type, res.Data[i].DrCrType_Id));
+    });
+}
+function AdvanceAndDebitExcel() {
+    PageMethods.Excel(WCBrowseValue('hdProjNo'), WCBrowseValue('hdContractor'), WCBrowseValue('hdWONo'), WCBrowseIsoDate(WCBrowseValue('txtFromDate')),
+        WCBrowseIsoDate(WCBrowseValue('txtToDate')), document.querySelector('[id$="chkUnbilledOnly"]').checked ? '1' : '0',
+        document.querySelector('[id$="chkNormalOnly"]').checked ? '1' : '0', WCBrowseValue('hdStatus'), WCBrowseValue('hdCriteria'),
+        function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
+    return false;
+}
+
+// advanceanddebitentry.aspx: shows the executing contractor the page holds in hdExecby in the executed-by list.
+function setExecBy() {
+    var list = document.querySelector('[id$="ddlExecutedBy"]'), field = document.querySelector('[id$="hdExecby"]');
+    if (list && field) list.value = field.value;
+}
+
+// CheckAllContList(box): ContractorListReport's "Select All" ticks or clears every category.
+function CheckAllContList(box) {
+    var items = document.querySelectorAll('[id*="chkContList"] input[type=checkbox]');
+    for (var i = 0; i < items.length; i++) items[i].checked = box.checked;
+}
+
+// resetAll(): RABillGeneration.aspx after a bill is saved; the form's entries go back to their defaults.
+function resetAll() { if (document.forms[0]) document.forms[0].reset(); }
+
+// CheckAllProjects(box): ContractorPaymentReport's "Select All" ticks or clears every project.
+function CheckAllProjects(box) {
+    var items = document.querySelectorAll('[id*="chklistProjectList"] input[type=checkbox]');
+    for (var i = 0; i < items.length; i++) items[i].checked = box.checked;
+}
+
+// accountslinkages.aspx: projects and contractors listed on load; a project lists its company's accounts; a contractor
+// shows the accounts linked to it on the project; Save sends the four accounts (GetSubmitionAccountDetails).
+function AccLinkList(idEnd) { return document.querySelector('select[id$="' + idEnd + '"]'); }
+function AccLinkFill(list, rows, text, value) {
+    list.options.length = 0;
+    list.options.add(new Option('--Select--', '0'));
+    for (var i = 0; i < rows.length; i++) list.options.add(new Option(rows[i][text], rows[i][value]));
+}
+function AccLinkCall(method, data, done) {
+    var request = new XMLHttpRequest();
+    request.open('POST', 'accountslinkages.aspx/' + method);
+    request.setRequestHeader('Content-Type', 'application/json; charset=utf-8');
+    request.onload = function () { done(JSON.parse(JSON.parse(request.responseText).d)); };
+    request.send(JSON.stringify(data));
+}
+var AccLinkAccounts = { DDLDebitAcc: 'Db_Account_No', DDLCreditAcc: 'Cr_Account_No', DDLRetention: 'Retention', DDLVATWCTAcc: 'WCT_Account_No' };
+function AccLinkProject() {
+    AccLinkCall('GetAccountNames', { ProjNo: parseInt(AccLinkList('ddlProject').value, 10) }, function (r) {
+        for (var id in AccLinkAccounts) AccLinkFill(AccLinkList(id), r.Data || [], 'Account_Name', 'Account_No');
+        AccLinkContractor();
+    });
+}
+function AccLinkContractor() {
+    Object.keys(AccLinkAccounts).forEach(function (id) {
+        AccLinkCall('SelectDropDownOnCont', { Action: AccLinkAccounts[id], ProjNo: parseInt(AccLinkList('ddlProject').value, 10), Cont: parseInt(AccLinkList('ddlContract').value, 10) }, function (r) {
+            AccLinkList(id).value = r.Data && r.Data.length > 0 ? String(r.Data[0].Account_No) : '0';
+        });
+    });
+}
+function AccLinkSave() {
+    var proj = parseInt(AccLinkList('ddlProject').value, 10), cont = parseInt(AccLinkList('ddlContract').value, 10);
+    AccLinkCall('GetSubmitionAccountDetails', { objectAcc: { Ref: cont, Contno: cont, Proj: proj, Project_Id: proj,
+        Acnt_no: parseInt(AccLinkList('DDLDebitAcc').value, 10), CrAcnt_no: parseInt(AccLinkList('DDLCreditAcc').value, 10),
+        Retaintion_Acnt: parseInt(AccLinkList('DDLRetention').value, 10), WCT_Account_No: parseInt(AccLinkList('DDLVATWCTAcc').value, 10) } }, function (r) {
+        swal({ title: '', text: r.Result == 'Success' ? 'Record Saved Successfully' : r.ErrorDesc, type: r.Result == 'Success' ? 'success' : 'error' });
+    });
+    return false;
+}
+window.addEventListener('load', function () {
+    if (!AccLinkList('DDLVATWCTAcc')) return;
+    AccLinkCall('GetProjectList', {}, function (r) { AccLinkFill(AccLinkList('ddlProject'), r.Data || [], 'Name', 'Id'); });
+    AccLinkCall('GetContractorListGUIDWISE', {}, function (r) { AccLinkFill(AccLinkList('ddlContract'), r.Data || [], 'Name', 'Id'); });
+});
