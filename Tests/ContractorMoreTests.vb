@@ -133,4 +133,136 @@ Public Class ContractorMoreTests
         Assert.Contains("""ClientMessage"":""No Record""", none)
     End Sub
 
+    ' ---------- accountslinkages.aspx ----------
+
+    Private Const Links As String = "accountslinkages.aspx"
+
+    Private Shared Function Method(o As Org, name As String, json As String) As String
+        Return o.Site.PostJson(Links & "/" & name, json).Replace("\""", """")
+    End Function
+
+    <Fact>
+    Public Sub AccountLinkagesAreSavedAndShownForTheContractorOnTheProject()
+        Dim o As New Org()
+        Dim company = CInt(Scalar("INSERT INTO Accounts..Company (GUID, Name) VALUES (@G, 'Builders'); SELECT MAX(Company_No) FROM Accounts..Company WHERE GUID = @G", "@G", o.User.GUID))
+        Scalar("UPDATE SyroTec..Project SET Company_No = @Co WHERE Projno = @P", "@Co", company, "@P", o.Proj1)
+        Dim acc = Function(name As String) CInt(Scalar("INSERT INTO Accounts..Account (Company_No, Account_Name) VALUES (@Co, @N); SELECT MAX(Account_NO) FROM Accounts..Account WHERE Company_No = @Co", "@Co", company, "@N", name))
+        Dim debit = acc("Labour Charges"), credit = acc("Alpha Payable"), retention = acc("Retention Held"), wct = acc("WCT Payable")
+        Assert.Contains("id=""ctl00_contentMain_DDLVATWCTAcc""", o.Site.GetPage(Links))
+        Assert.Contains("""Name"":""Tower A""", Method(o, "GetProjectList", "{}"))
+        Assert.Contains("""Name"":""Beta Works""", Method(o, "GetContractorListGUIDWISE", "{}"))
+        Dim accounts = Method(o, "GetAccountNames", "{""ProjNo"":" & o.Proj1 & "}")
+        Assert.Contains("""Account_Name"":""Alpha Payable""", accounts)
+        Assert.Contains("""Account_Name"":""WCT Payable""", accounts)
+
+        Dim save = "{""objectAcc"":{""Ref"":" & o.Cont1 & ",""Contno"":" & o.Cont1 & ",""Proj"":" & o.Proj1 & ",""Project_Id"":" & o.Proj1 &
+                   ",""Acnt_no"":" & debit & ",""CrAcnt_no"":" & credit & ",""Retaintion_Acnt"":" & retention & ",""WCT_Account_No"":" & wct & "}}"
+        Assert.Contains("""Result"":""Success""", Method(o, "GetSubmitionAccountDetails", save))
+        Dim linked = Function(action As String) Method(o, "SelectDropDownOnCont", "{""Action"":""" & action & """,""ProjNo"":" & o.Proj1 & ",""Cont"":" & o.Cont1 & "}")
+        Assert.Contains("""Account_No"":" & credit & "}", linked("Cr_Account_No"))
+        Assert.Contains("""Account_No"":" & retention & "}", linked("Retention"))
+        Assert.Contains("""Account_No"":" & wct & "}", linked("WCT_Account_No"))
+        Assert.Contains("""Data"":[]", Method(o, "SelectDropDownOnCont", "{""Action"":""Db_Account_No"",""ProjNo"":" & o.Proj1 & ",""Cont"":" & o.Cont2 & "}"))
+        ' A second save changes the links in place.
+        Assert.Contains("""Result"":""Success""", Method(o, "GetSubmitionAccountDetails", save.Replace("""CrAcnt_no"":" & credit, """CrAcnt_no"":" & debit)))
+        Assert.Contains("""Account_No"":" & debit & "}", linked("Cr_Account_No"))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..AcntLink WHERE Ref = @C", "@C", o.Cont1)))
+    End Sub
+
+    <Fact>
+    Public Sub AccountLinkageWithAnUnreadableAccountIsRefused()
+        Dim o As New Org()
+        Dim answer = Method(o, "GetSubmitionAccountDetails", "{""objectAcc"":{""Ref"":" & o.Cont1 & ",""Proj"":" & o.Proj1 & ",""Acnt_no"":""abc""}}")
+        Assert.Contains("""Result"":""Error""", answer)
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..AcntLink WHERE Ref = @C", "@C", o.Cont1)))
+    End Sub
+
+    <Fact>
+    Public Sub AccountLinkageLookupsListTheOrganisationsItemsAndFollowNewOnes()
+        Dim o As New Org()
+        Dim cat = CInt(Scalar("INSERT INTO SyroTec..Labour_Category (Lib_No, Category_name) VALUES (@L, 'Masonry'); SELECT MAX(Category_code) FROM SyroTec..Labour_Category WHERE Lib_No = @L", "@L", o.LibNo))
+        Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name, Cat1) VALUES (@L, 'Mason', @C), (@L, 'Helper', @C), (@L, 'Plumber', 0)", "@L", o.LibNo, "@C", cat)
+        Scalar("INSERT INTO HighrisePurchase..Tax_Scheme (GUID, Tax_Scheme_Name) VALUES (@G, 'GST 18')", "@G", o.User.GUID)
+        Assert.Contains("""Lib_Name"":""Lib""", Method(o, "GetLibraryListGUIDWise", "{}"))
+        Assert.Contains("""ProjNM"":""Tower B""", Method(o, "GetProjectListLIbraryWise", "{""Libid"":" & o.LibNo & "}"))
+        Assert.Contains("""Category_Name"":""Masonry""", Method(o, "GetLabourCategoryListFromLib", "{""Libid"":" & o.LibNo & "}"))
+        Dim labour = Method(o, "GetLabourListFromLibCat", "{""Libid"":" & o.LibNo & ",""catID"":" & cat & ",""LabourName"":""""}")
+        Assert.Contains("""Name"":""Mason""", labour)
+        Assert.DoesNotContain("Plumber", labour)
+        Assert.Contains("""Tax_Scheme_Name"":""GST 18""", Method(o, "GetTaxGUIDWISE", "{}"))
+        ' Cached lists are compared with the database's count and read again when it has changed.
+        Scalar("INSERT INTO SyroTec..Project (GUID, Projnm, Lib_No) VALUES (@G, 'Tower C', @L)", "@G", o.User.GUID, "@L", o.LibNo)
+        Scalar("INSERT INTO HighrisePurchase..Tax_Scheme (GUID, Tax_Scheme_Name) VALUES (@G, 'GST 12')", "@G", o.User.GUID)
+        Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name, Cat1) VALUES (@L, 'Carpenter', @C)", "@L", o.LibNo, "@C", cat)
+        Assert.Contains("""ProjNM"":""Tower C""", Method(o, "GetProjectListLIbraryWise", "{""Libid"":" & o.LibNo & "}"))
+        Assert.Contains("""Tax_Scheme_Name"":""GST 12""", Method(o, "GetTaxGUIDWISE", "{}"))
+        Assert.Contains("""Name"":""Carpenter""", Method(o, "GetLabourListFromLibCat", "{""Libid"":" & o.LibNo & ",""catID"":" & cat & ",""LabourName"":""""}"))
+        Assert.Contains("""Name"":""Tower C""", Method(o, "GetProjectList", "{}"))
+    End Sub
+
+    ' ---------- SearchModalPopup.ascx ----------
+
+    <Fact>
+    Public Sub SearchPopupFindsAndPicksAContractor()
+        Dim o As New Org()
+        Const Report As String = "ContractorPaymentReport.aspx"
+        Dim page = o.Site.GetPage(Report)
+        page = o.Site.PostBack(Report, page, New Dictionary(Of String, String) From {{C & "SearchContractorPopUp$imgSearch.x", "1"}, {C & "SearchContractorPopUp$imgSearch.y", "1"}})
+        Assert.Contains("Contractor List", page)
+        Assert.Contains(">Alpha Builders</a>", page)
+        Assert.Contains(">Beta Works</a>", page)
+        page = o.Site.PostBack(Report, page, New Dictionary(Of String, String) From {{C & "SearchModalPop1$txtSearch", "beta"}, {C & "SearchModalPop1$imgSearch.x", "1"}, {C & "SearchModalPop1$imgSearch.y", "1"}})
+        Assert.Contains(">Beta Works</a>", page)
+        Assert.DoesNotContain(">Alpha Builders</a>", page)
+        page = o.Site.PostBack(Report, page, New Dictionary(Of String, String) From {{C & "SearchModalPop1$txtSearch", "beta"}}, SiteClient.PostBackTarget(page, "SearchModalPop1$DataListSearch$ctl00$btnGridName"))
+        Assert.Contains("value=""Beta Works""", page)
+        Assert.Contains("title=""3|" & o.Cont2 & "|Beta Works""", page)
+        Dim none = o.Site.PostBack(Report, page, New Dictionary(Of String, String) From {{C & "SearchModalPop1$txtSearch", "zzz"}, {C & "SearchModalPop1$imgSearch.x", "1"}, {C & "SearchModalPop1$imgSearch.y", "1"}})
+        Assert.Contains("Data not available", none)
+    End Sub
+
+    ''' <summary>The modal's search opened from one of the page's search controls, then the row named text picked.</summary>
+    Private Shared Function Pick(o As Org, report As String, page As String, control As String, text As String) As String
+        page = o.Site.PostBack(report, page, New Dictionary(Of String, String) From {{C & control & "$imgSearch.x", "1"}, {C & control & "$imgSearch.y", "1"}})
+        Dim row = Regex.Match(page, "SearchModalPop1_DataListSearch_(ctl\d+)_btnGridName(_\d+)?""[^>]*>" & text & "<").Groups(1).Value
+        Assert.NotEqual("", row)
+        Return o.Site.PostBack(report, page, New Dictionary(Of String, String), C & "SearchModalPop1$DataListSearch$" & row & "$btnGridName")
+    End Function
+
+    <Fact>
+    Public Sub SearchPopupPicksProjectContractorAndTheirWorkOrder()
+        Dim o As New Org()
+        Const Report As String = "RABillReport.aspx"
+        Dim wo = CInt(Scalar("INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Project_Id, Contractor_Id) VALUES ('WO/B/1', @P, @C); SELECT MAX(WO_No) FROM HighriseContracting..WO_Header WHERE Project_Id = @P", "@P", o.Proj2, "@C", o.Cont1))
+        Scalar("INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Project_Id, Contractor_Id) VALUES ('WO/A/1', @P, @C)", "@P", o.Proj1, "@C", o.Cont1)
+        Scalar("INSERT INTO HighriseContracting..WO_Detail (WO_No) SELECT WO_No FROM HighriseContracting..WO_Header WHERE Project_Id IN (@P1, @P2)", "@P1", o.Proj1, "@P2", o.Proj2)
+        Dim page = Pick(o, Report, o.Site.GetPage(Report), "SearchPopupProject", "Tower B")
+        Assert.Contains("title=""1|" & o.Proj2 & "|Tower B""", page)
+        page = Pick(o, Report, page, "SearchPopContractor", "Alpha Builders")
+        Assert.Contains("title=""3|" & o.Cont1 & "|Alpha Builders""", page)
+        page = o.Site.PostBack(Report, page, New Dictionary(Of String, String) From {{C & "SearchPopWorkOrder$imgSearch.x", "1"}, {C & "SearchPopWorkOrder$imgSearch.y", "1"}})
+        Assert.Contains("Work Order List", page)
+        Assert.Contains(">WO/B/1</a>", page)
+        Assert.DoesNotContain("WO/A/1", page)
+        page = Pick(o, Report, page, "SearchPopWorkOrder", "WO/B/1")
+        Assert.Contains("title=""27|" & wo & "|WO/B/1""", page)
+    End Sub
+
+    <Fact>
+    Public Sub SearchPopupPagesALongList()
+        Dim o As New Org()
+        Const Report As String = "ContractorPaymentReport.aspx"
+        For i = 1 To 11
+            Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm) VALUES (@G, @N)", "@G", o.User.GUID, "@N", "Gamma " & i.ToString("00"))
+        Next
+        Dim page = o.Site.GetPage(Report)
+        page = o.Site.PostBack(Report, page, New Dictionary(Of String, String) From {{C & "SearchContractorPopUp$imgSearch.x", "1"}, {C & "SearchContractorPopUp$imgSearch.y", "1"}})
+        Assert.Contains(">Gamma 08</a>", page)
+        Assert.DoesNotContain(">Gamma 09</a>", page)
+        page = o.Site.PostBack(Report, page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "SearchModalPop1$GridViewPager$lnkNext"))
+        Assert.Contains(">Gamma 09</a>", page)
+        Assert.Contains(">Gamma 11</a>", page)
+        Assert.DoesNotContain(">Alpha Builders</a>", page)
+    End Sub
+
 End Class

@@ -15,7 +15,7 @@ Public Class RABillTests
         Public ReadOnly Site As SiteClient
         Public ReadOnly ProjNo, ContNo, Wo, Bill, Wc1, Wc2 As Integer
 
-        Public Sub New(Optional rights As Integer() = Nothing)
+        Public Sub New(Optional rights As Integer() = Nothing, Optional alertOnBill As Boolean = False)
             Dim g = User.GUID
             Dim libNo = CInt(Scalar("INSERT INTO HighrisePurchase..Library (GUID, Lib_Name) VALUES (@G, 'Lib'); SELECT MAX(Lib_No) FROM HighrisePurchase..Library WHERE GUID = @G", "@G", g))
             Dim mason = CInt(Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name) VALUES (@L, 'Mason'); SELECT MAX(Labour_No) FROM SyroTec..Labour WHERE Lib_No = @L", "@L", libNo))
@@ -32,6 +32,9 @@ Public Class RABillTests
             For Each r In If(rights, {38})
                 Scalar("INSERT INTO AdminTool..User_Rights (RoleId, RightType, RefId, RightId, RightValue) VALUES (@R, 14, @P, @Id, 1)", "@R", User.RoleId, "@P", ProjNo, "@Id", r)
             Next
+            If alertOnBill Then
+                Scalar("INSERT INTO AdminTool..Alert_Event (GUID, Event_Id, Event_Name, User_Name, Alert_Type) VALUES (@G, 81, 'RA Bill generated', @U, 1)", "@G", g, "@U", User.Name)
+            End If
             Site = User.SignedIn()
         End Sub
 
@@ -282,7 +285,7 @@ Public Class RABillTests
 
     ''' <summary>Save on the loaded page with the work rows ticked and the bill's amounts as the page's script fills them
     ''' (grdConf row A gross, F retention, P net).</summary>
-    Private Shared Function Save(o As Org, loadedPage As String, contBillNo As String, Optional button As String = "btnSave") As String
+    Private Shared Function Save(o As Org, loadedPage As String, contBillNo As String, Optional button As String = "btnSave", Optional other As String = "0") As String
         Dim f As New Dictionary(Of String, String) From {
             {C & "txtBillDate", "10/12/2026"}, {C & "txtDueDate", "25/12/2026"}, {C & "txtContBillDate", "09/12/2026"},
             {C & "txtSiteInvertDate", "10/12/2026"}, {C & "txtOfficeInvertDate", "11/12/2026"}, {C & "txtContBillNo", contBillNo},
@@ -292,6 +295,7 @@ Public Class RABillTests
         Next
         Dim amounts = Regex.Matches(loadedPage, "name=""([^""]*grdConf\$ctl\d+\$txtAmount)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
         f(amounts(0)) = "500"
+        f(amounts(4)) = other
         f(amounts(5)) = "0"
         f(amounts(15)) = "500"
         Return o.Post("RABillGeneration.aspx", loadedPage, f)
@@ -394,8 +398,8 @@ Public Class RABillTests
     End Sub
 
     <Fact>
-    Public Sub Generation_Save_WithTheWorkFlowOn_WritesTheBillsWorkFlowDocument()
-        Dim o As New Org()
+    Public Sub Generation_Save_WithTheWorkFlowOn_WritesTheBillsWorkFlowDocumentAndAlerts()
+        Dim o As New Org(alertOnBill:=True)
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "rabdocs" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
         Scalar("INSERT INTO TeldarexAdmin..Document_Path (GUID, DocType_Id, DocType_Name, Default_Location) VALUES (@G, 3, 'RA Bill', @D);" &
@@ -407,6 +411,59 @@ Public Class RABillTests
         Dim file = dir & "RABILLWorkFlow" & bill & ".pdf"
         Assert.True(IO.File.Exists(file))
         Assert.Contains("RABillNew.rpt", IO.File.ReadAllText(file))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM AdminTool..Alert_Log WHERE GUID = @G AND Event_Id = 81 AND Ref_Id = @B", "@G", o.User.GUID, "@B", CStr(bill))))
+    End Sub
+
+    <Fact>
+    Public Sub Browse_DeleteUnderBudgetLock_BooksTheBillsNotesAndOtherAmountToTheBudget()
+        Dim o As New Org()
+        Dim task = CInt(Scalar("SELECT d.Task_No FROM HighriseContracting..WO_Detail d JOIN HighriseContracting..Work_Completion w ON w.WODetail_Id = d.WODetail_Id WHERE w.WC_Id = @W", "@W", o.Wc1))
+        Dim head = CInt(Scalar("INSERT INTO SyroTec..Budget_Config (ProjNo, Use_BudgetLock) VALUES (@P, 4);" &
+                               "INSERT INTO SyroTec..Budget_Header (ProjNo, TaskNo, Released_Budget, ValidTill_Date) VALUES (@P, @T, 5000, CURDATE() + INTERVAL 30 DAY);" &
+                               "SELECT MAX(WB_Id) FROM SyroTec..Budget_Header WHERE ProjNo = @P", "@P", o.ProjNo, "@T", task))
+        Scalar("UPDATE HighriseContracting..RABills SET Others = 100 WHERE RA_BillNo = @B", "@B", o.Bill)
+        Dim note = CInt(Scalar("INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, Cont_No, CVoucher_No, Amount, WO_No, Is_Approved, RABill_Id, Proj_no) VALUES (1, NOW(), @C, 'DN1', 200, @W, 1, @B, @P);" &
+                               "SELECT MAX(CVoucher_Id) FROM HighriseContracting..Cont_Voucher WHERE WO_No = @W", "@C", o.ContNo, "@W", o.Wo, "@B", o.Bill, "@P", o.ProjNo))
+        Scalar("INSERT INTO HighriseContracting..CV_Detail (CV_Id, WODetail_Id, Amount, WC_Id) SELECT @N, w.WODetail_Id, 200, w.WC_Id FROM HighriseContracting..Work_Completion w WHERE w.WC_Id = @W", "@N", note, "@W", o.Wc1)
+        Dim list = o.Browse()
+        Dim page = o.Post("RABillBrowse.aspx", list, New Dictionary(Of String, String) From {{o.RowOf(list, o.Bill) & "btnRemove", "Delete"}})
+        Assert.Contains("RA bill deleted successfully!", page)
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABills WHERE RA_BillNo = @B", "@B", o.Bill)))
+        ' the debit note's amount and the bill's other amount, each against the task's budget head
+        Assert.Equal(-200D, CDec(Scalar("SELECT Amount FROM SyroTec..Budget_Consume WHERE WB_Id = @H AND Ref_Id = @N", "@H", head, "@N", note)))
+        Assert.Equal(-100D, CDec(Scalar("SELECT Amount FROM SyroTec..Budget_Consume WHERE WB_Id = @H AND Ref_Id = @B", "@H", head, "@B", o.Bill)))
+        Assert.Equal(0, CInt(Scalar("SELECT RABill_Id FROM HighriseContracting..Cont_Voucher WHERE CVoucher_Id = @N", "@N", note)))
+    End Sub
+
+    ''' <summary>Budget lock on for the project and a budget head of released for the task of the work completions.</summary>
+    Private Shared Function BudgetHead(o As Org, released As Integer) As Integer
+        Dim task = CInt(Scalar("SELECT d.Task_No FROM HighriseContracting..WO_Detail d JOIN HighriseContracting..Work_Completion w ON w.WODetail_Id = d.WODetail_Id WHERE w.WC_Id = @W", "@W", o.Wc2))
+        Return CInt(Scalar("INSERT INTO SyroTec..Budget_Config (ProjNo, Use_BudgetLock) VALUES (@P, 4);" &
+                           "INSERT INTO SyroTec..Budget_Header (ProjNo, TaskNo, Released_Budget, ValidTill_Date) VALUES (@P, @T, @R, CURDATE() + INTERVAL 30 DAY);" &
+                           "SELECT MAX(WB_Id) FROM SyroTec..Budget_Header WHERE ProjNo = @P", "@P", o.ProjNo, "@T", task, "@R", released))
+    End Function
+
+    <Fact>
+    Public Sub Generation_SaveUnderBudgetLock_ConsumesTheOtherAmountFromTheTasksBudget()
+        Dim o As New Org()
+        Dim head = BudgetHead(o, 5000)
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim page = Save(o, Loaded(o), "BL-" & o.User.GUID, other:="50")
+        Assert.Contains("New RA Bill No is 2", page)
+        Dim bill = CInt(Scalar("SELECT RA_BillNo FROM HighriseContracting..RABills WHERE WO_No = @W AND RABill_SrNo = 2", "@W", o.Wo))
+        Assert.Equal(-50D, CDec(Scalar("SELECT Amount FROM SyroTec..Budget_Consume WHERE WB_Id = @H AND Ref_Id = @B", "@H", head, "@B", bill)))
+    End Sub
+
+    <Fact>
+    Public Sub Generation_SaveUnderBudgetLock_BeyondTheReleasedBudget_IsRefused()
+        Dim o As New Org()
+        Dim head = BudgetHead(o, 20)
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim page = Save(o, Loaded(o), "BX-" & o.User.GUID, other:="50")
+        Assert.Contains("Insuficient Released Budget", page)
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABills WHERE WO_No = @W", "@W", o.Wo)))
+        Assert.Equal(0, CInt(Scalar("SELECT RABill_Id FROM HighriseContracting..Work_Completion WHERE WC_Id = @W", "@W", o.Wc2)))
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM SyroTec..Budget_Consume WHERE WB_Id = @H", "@H", head)))
     End Sub
 
 End Class
