@@ -19,7 +19,7 @@ Public Class AdvanceTests
             Dim g = User.GUID
             ProjNo = CInt(Scalar("INSERT INTO SyroTec..Project (GUID, Projnm) VALUES (@G, 'Tower'); SELECT MAX(Projno) FROM SyroTec..Project WHERE GUID = @G", "@G", g))
             ContNo = CInt(Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm) VALUES (@G, 'Alpha Builders'); SELECT MAX(contno) FROM HighriseContracting..Contractor WHERE GUID = @G", "@G", g))
-            Wo = CInt(Scalar("INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Contractor_Id, Project_Id, Wo_Date, WOType_Id, Max_Advance_Per, Is_Approved) VALUES (@S, @C, @P, NOW(), 1, 10, 1);" &
+            Wo = CInt(Scalar("INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Contractor_Id, Project_Id, Wo_Date, WOType_Id, Max_Advance_Per, Is_Approved) VALUES (@S, @C, @P, NOW(), 1, 90, 1);" &
                              "SELECT MAX(WO_No) FROM HighriseContracting..WO_Header WHERE Project_Id = @P", "@S", "WO" & g, "@C", ContNo, "@P", ProjNo))
             Scalar("INSERT INTO HighriseContracting..WO_Detail (WO_No, Qty, Original_Qty, Rate, WODetail_Status) VALUES (@W, 10, 10, 100, 2)", "@W", Wo)
             For Each r In If(rights, {281, 282, 214})

@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' RA-bill reports, reports by category and the browse-report viewer (issue 17), through the running site.
@@ -62,6 +63,174 @@ Public Class ReportTests
         Assert.DoesNotContain("window.open", text)
     End Sub
 
+    ''' <summary>wpcreport.aspx with the project picked and the work order picked through the search popup.</summary>
+    Private Shared Function WpcPicked(o As Org, ByRef picks As Dictionary(Of String, String)) As String
+        Const Page As String = "wpcreport.aspx"
+        picks = New Dictionary(Of String, String) From {{C & "SearchPopupProject$ddlSearchDropDown", CStr(o.ProjNo)}}
+        Dim text = o.Site.PostBack(Page, o.Site.GetPage(Page), picks, C & "SearchPopupProject$ddlSearchDropDown")
+        Dim search As New Dictionary(Of String, String)(picks) From {{C & "SearchPopWorkOrder$imgSearch.x", "1"}, {C & "SearchPopWorkOrder$imgSearch.y", "1"}}
+        text = o.Site.PostBack(Page, text, search)
+        Return o.Site.PostBack(Page, text, picks, SiteClient.PostBackTarget(text, "DataListSearch$ctl00$btnGridName"))
+    End Function
+
+    <Fact>
+    Public Sub WpcReportStagesTheCertificateOfTheBillAndOpensIt()
+        Dim o As New Org()
+        Dim picks As Dictionary(Of String, String) = Nothing
+        Dim text = WpcPicked(o, picks)
+        Assert.Contains("<option value=""" & o.Bill1 & """>1</option>", text)
+        Dim print As New Dictionary(Of String, String)(picks) From {{C & "ddlRABillNo", CStr(o.Bill2)}, {C & "btnPrint", "Print"}}
+        text = o.Site.PostBack("wpcreport.aspx", text, print)
+        Assert.Contains("window.open('ViewContractorReport.aspx?FileName=WPCRpt&SelectionFormulas=+%7bWPC_Report.user_Name%7d+%3d+%27" & o.User.Name & "%27", text)
+        Assert.Contains("%7bWPC_Report.RaBill_Id%7d+%3d+" & o.Bill2 & "'", text)
+        Assert.Equal(2, CInt(Scalar("SELECT RABill_SrNo FROM HighriseContracting..WPC_Report WHERE User_Name = @U AND RaBill_Id = @B AND WO_No = @W", "@U", o.User.Name, "@B", o.Bill2, "@W", o.WoNo)))
+    End Sub
+
+    <Fact>
+    Public Sub WpcReportWantsABill()
+        Dim o As New Org()
+        Dim picks As Dictionary(Of String, String) = Nothing
+        Dim text = WpcPicked(o, picks)
+        text = o.Site.PostBack("wpcreport.aspx", text, New Dictionary(Of String, String)(picks) From {{C & "btnPrint", "Print"}})
+        Assert.Contains(">Select RA Bill<", text)
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..WPC_Report WHERE User_Name = @U", "@U", o.User.Name)))
+    End Sub
+
+    ''' <summary>RABillSummeryReport.aspx with the org's project picked (the bills are dated three days back).</summary>
+    Private Shared Function SummaryPicked(o As Org, ByRef picks As Dictionary(Of String, String)) As String
+        Const Page As String = "RABillSummeryReport.aspx"
+        Scalar("UPDATE HighriseContracting..RABills SET `Date` = CURDATE() - INTERVAL 3 DAY WHERE WO_No = @W", "@W", o.WoNo)
+        picks = New Dictionary(Of String, String) From {{C & "SearchPopupProject$ddlSearchDropDown", CStr(o.ProjNo)}}
+        Return o.Site.PostBack(Page, o.Site.GetPage(Page), picks, C & "SearchPopupProject$ddlSearchDropDown")
+    End Function
+
+    <Fact>
+    Public Sub RABillSummaryBrowsesTheProjectsBillsAndPrintsTheSummary()
+        Dim o As New Org()
+        Dim picks As Dictionary(Of String, String) = Nothing
+        Dim text = SummaryPicked(o, picks)
+        text = o.Site.PostBack("RABillSummeryReport.aspx", text, New Dictionary(Of String, String)(picks) From {{C & "btnRefresh", "Refresh"}})
+        Assert.Contains(">" & o.Bill1 & "</a>", text)
+        Assert.Contains(">" & o.Bill2 & "</a>", text)
+        text = o.Site.PostBack("RABillSummeryReport.aspx", text, New Dictionary(Of String, String)(picks) From {{C & "btnPrint", "Print"}})
+        Assert.Contains("window.open('ViewContractorReport.aspx?FileName=RABillSummery&", text)
+        Assert.Contains("%7bProject.ProjNo%7d+%3d" & o.ProjNo & "+'", text)
+    End Sub
+
+    <Fact>
+    Public Sub RABillSummarySavesTheCheckedBillsUnderANewSummaryAndPrintsItsSheet()
+        Dim o As New Org()
+        Dim picks As Dictionary(Of String, String) = Nothing
+        Dim text = SummaryPicked(o, picks)
+        picks(C & "rdlst") = "1"
+        text = o.Site.PostBack("RABillSummeryReport.aspx", text, picks, C & "rdlst$1")
+        text = o.Site.PostBack("RABillSummeryReport.aspx", text, New Dictionary(Of String, String)(picks) From {{C & "btnRefresh", "Refresh"}})
+        text = o.Site.PostBack("RABillSummeryReport.aspx", text, New Dictionary(Of String, String)(picks) From {
+            {C & "gvRABillSummeryBrowse$ctl03$chkselect", "on"}, {C & "txtRemarks", "November"}, {C & "btnSave", "Save Summary"}})
+        Assert.Contains(">Record Saved Successfully!<", text)
+        Dim summ = CInt(Scalar("SELECT Summ_Id FROM HighriseContracting..ra_Bill_Summary WHERE Bill_id = @B AND Remark = 'November'", "@B", o.Bill2))
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..ra_Bill_Summary WHERE Bill_id = @B", "@B", o.Bill1)))
+        Assert.Contains("<option value=""" & summ & """>" & summ & "</option>", text)
+        picks(C & "ddlSummaryId") = CStr(summ)
+        text = o.Site.PostBack("RABillSummeryReport.aspx", text, New Dictionary(Of String, String)(picks) From {{C & "btnRefresh", "Refresh"}})
+        Assert.Contains(">" & o.Bill2 & "</a>", text)
+        Assert.DoesNotContain(">" & o.Bill1 & "</a>", text)
+        text = o.Site.PostBack("RABillSummeryReport.aspx", text, New Dictionary(Of String, String)(picks) From {{C & "btnPrint", "Print"}})
+        Assert.Contains("window.open('ViewContractorReport.aspx?FileName=RABillSummerySheet&", text)
+        Assert.Contains("%7bra_Bill_Summary.Summ_id%7d+%3d+" & summ & "+", text)
+    End Sub
+
+    <Fact>
+    Public Sub RABillSummaryWantsAProjectBeforePrinting()
+        Dim o As New Org()
+        Const Page As String = "RABillSummeryReport.aspx"
+        Dim text = o.Site.PostBack(Page, o.Site.GetPage(Page), New Dictionary(Of String, String) From {{C & "btnPrint", "Print"}})
+        Assert.Contains(">Select Project<", text)
+        Assert.DoesNotContain("window.open", text)
+    End Sub
+
+    <Fact>
+    Public Sub ReportsByCategoryListsTheGroupsAndThePickedGroupsReports()
+        Dim o As New Org()
+        Const Page As String = "ReportsbyCategory.aspx"
+        Dim text = o.Site.GetPage(Page)
+        Assert.Contains(">Contractor Reports<", text)
+        Assert.Contains(">RA Bill Reports<", text)
+        text = o.Site.PostBack(Page, text, New Dictionary(Of String, String), SiteClient.PostBackTarget(text, "dtlistGrp$ctl03$lnkGroup"))
+        Assert.Contains("data-report='MPCBill'", text)
+        Assert.Contains("data-report='WPCRpt'", text)
+        Assert.DoesNotContain("data-report='PaymentSummery'", text)
+        Assert.Matches("lblgrp_3"" style=""font-weight:bold"">RA Bill Reports<", text)
+    End Sub
+
+    <Fact>
+    Public Sub ReportsByCategoryWebMethodsStageTheCertificateAndListTheApprovedBills()
+        Dim o As New Org()
+        Const Page As String = "ReportsbyCategory.aspx/"
+        Scalar("UPDATE HighriseContracting..RABills SET Is_Approved = 1 WHERE RA_BillNo = @B", "@B", o.Bill2)
+        Dim bills = o.Site.PostJson(Page & "GETApprovedRAbillNo", "{""ProjNo"":" & o.ProjNo & ",""WONO"":" & o.WoNo & ",""ExecuteBy"":0}")
+        Assert.Contains("\""ra_Billno\"":" & o.Bill2 & ",\""raBill_Srno\"":2", bills)
+        Assert.DoesNotContain("\""ra_Billno\"":" & o.Bill1 & ",", bills)
+        Dim staged = o.Site.PostJson(Page & "InsertWPCReport", "{""ProjNo"":" & o.ProjNo & ",""WONO"":" & o.WoNo & ",""RabillNo"":" & o.Bill2 & "}")
+        Assert.Contains("\""Result\"":\""Success\"",\""Uname\"":\""" & o.User.Name & "\""", staged)
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..WPC_Report WHERE User_Name = @U AND RaBill_Id = @B", "@U", o.User.Name, "@B", o.Bill2)))
+        Dim print = o.Site.PostJson(Page & "printAll", "{""URLstring"":""FileName=WPCRpt""}")
+        Assert.Contains("\""Code\"":\""0\""", print)
+    End Sub
+
+    <Fact>
+    Public Sub ReportsByCategoryExportsTheContractorsAndThoseOfACategory_OrSaysNoRecord()
+        Dim o As New Org()
+        Const Page As String = "ReportsbyCategory.aspx/"
+        Scalar("INSERT INTO HighriseContracting..Contractor_Category (contno, Category_Code, GUID) SELECT contno, 7, GUID FROM HighriseContracting..Contractor WHERE GUID = @G AND contnm = 'Beta Works'", "@G", o.User.GUID)
+        Dim all = o.Site.PostJson(Page & "excelAll", "{}")
+        Assert.Contains("\""IsSuccess\"":true", all)
+        o.Site.GetPage(Regex.Match(all, "(Temp/ContractorsList[0-9_]+\.xlsx)").Groups(1).Value)
+        Assert.Equal(200, o.Site.LastStatus)
+        Dim args = Function(cat As String) "{""ReportName"":""Contractors_List_Category"",""Category_Code"":""" & cat & """,""ProjectName"":"""",""WO_No"":"""",""ProjNo"":"""",""Revision"":"""",""RA_billNo"":"""",""FromDate"":"""",""ToDate"":"""",""contno"":""""}"
+        Dim byCategory = o.Site.PostJson(Page & "excel", args("7"))
+        Assert.Contains("\""IsSuccess\"":true", byCategory)
+        o.Site.GetPage(Regex.Match(byCategory, "(Temp/ContractorsListCategory[0-9_]+\.xlsx)").Groups(1).Value)
+        Assert.Equal(200, o.Site.LastStatus)
+        Assert.Contains("\""ClientMessage\"":\""No Record\""", o.Site.PostJson(Page & "excel", args("8")))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsByCategoryExportsTheLabourSummaries_OrSaysNoRecord()
+        Dim o As New Org()
+        Const Page As String = "ReportsbyCategory.aspx/"
+        For Each item In {"Mason", "Helper"}
+            Dim labour = CInt(Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name) VALUES (1, @N); SELECT MAX(Labour_No) FROM SyroTec..Labour WHERE Labour_Name = @N", "@N", item))
+            Dim line = CInt(Scalar("INSERT INTO HighriseContracting..WO_Detail (WO_No, Labour_No, Qty, Rate) VALUES (@W, @L, 10, 100); SELECT MAX(WODetail_Id) FROM HighriseContracting..WO_Detail WHERE WO_No = @W", "@W", o.WoNo, "@L", labour))
+            Scalar("INSERT INTO HighriseContracting..Work_Completion (WODetail_Id, Qty_Completed, RABill_Id) VALUES (@D, 4, @B)", "@D", line, "@B", o.Bill1)
+        Next
+        Dim args = Function(name As String, wo As String, bill As String) "{""ReportName"":""" & name & """,""Category_Code"":"""",""ProjectName"":""Tower A"",""WO_No"":""" & wo & """,""ProjNo"":""" & o.ProjNo & """,""Revision"":"""",""RA_billNo"":""" & bill & """,""FromDate"":"""",""ToDate"":"""",""contno"":""""}"
+        For Each report In {args("Labour_Summary", "", ""), args("Labour_Summary_WOwise", CStr(o.WoNo), ""), args("Labour_Summary_RABillwise", CStr(o.WoNo), CStr(o.Bill1))}
+            Dim answer = o.Site.PostJson(Page & "excel", report)
+            Assert.Contains("\""IsSuccess\"":true", answer)
+            o.Site.GetPage(Regex.Match(answer, "(Temp/LabourSummary[A-Za-z]*[0-9_]+\.xlsx)").Groups(1).Value)
+            Assert.Equal(200, o.Site.LastStatus)
+        Next
+        Assert.Contains("\""ClientMessage\"":\""No Record\""", o.Site.PostJson(Page & "excel", args("Labour_Summary_RABillwise", CStr(o.WoNo), CStr(o.Bill2))))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsByCategoryExportsThePaymentReports_OrSaysNoRecord()
+        Dim o As New Org()
+        Const Page As String = "ReportsbyCategory.aspx/"
+        Scalar("UPDATE HighriseContracting..RABills SET `Date` = '2026-11-20', Tot_Amt = 1000 WHERE WO_No = @W;" &
+               "INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, Cont_No, Amount, Is_Approved, RABill_Id, Proj_no, WO_No) VALUES (7, '2026-11-25', @C, 400, 1, @B, @P, @W)",
+               "@W", o.WoNo, "@C", o.ContNo, "@B", o.Bill1, "@P", o.ProjNo)
+        Dim args = Function(name As String, proj As Integer) "{""ReportName"":""" & name & """,""Category_Code"":"""",""ProjectName"":""Tower A"",""WO_No"":""" & o.WoNo & """,""ProjNo"":""" & proj & """,""Revision"":"""",""RA_billNo"":"""",""FromDate"":""01/11/2026"",""ToDate"":""31/12/2026"",""contno"":""0""}"
+        For Each report In {"PaymentSummery", "PaymentDetail", "DateTracking", "AgingDetails", "AgingSummery"}
+            Dim answer = o.Site.PostJson(Page & "excel", args(report, o.ProjNo))
+            Assert.Contains("\""IsSuccess\"":true", answer)
+            o.Site.GetPage(Regex.Match(answer, "(Temp/[A-Za-z]+[0-9_]+\.xlsx)").Groups(1).Value)
+            Assert.Equal(200, o.Site.LastStatus)
+            Assert.Contains("\""ClientMessage\"":\""No Record\""", o.Site.PostJson(Page & "excel", args(report, -1)))
+        Next
+    End Sub
+
     <Fact>
     Public Sub BrowseReportViewerShowsTheRABillPrint()
         Dim o As New Org()
@@ -69,6 +238,52 @@ Public Class ReportTests
         Assert.Contains("Report: rptRABill.rpt", text)
         Assert.Contains("RABillNo = " & o.Bill1, text)
         Assert.Contains("{RA_bills.RA_BillNo} = " & o.Bill1, text)
+    End Sub
+
+    <Fact>
+    Public Sub BrowseReportViewerStagesTheRABillAndShowsItsTotals()
+        Dim o As New Org()
+        Scalar("UPDATE HighriseContracting..RABills SET Tot_Amt = 1500 WHERE RA_BillNo = @B", "@B", o.Bill2)
+        Dim text = o.Viewer("FileName=RABill&RaBillsNo=" & o.Bill2 & "&WONo=" & o.WoNo)
+        Assert.Contains("Report: RABillNew.rpt", text)
+        Assert.Contains("TotWORAbillAmt = ", text)
+        Assert.Contains("Selection: {WO_Header.WO_No}=" & o.WoNo & " and {RA_bills.RA_BillNo}=" & o.Bill2, text)
+        Assert.DoesNotContain("Error in RA Bill", text)
+    End Sub
+
+    <Fact>
+    Public Sub BrowseReportViewerRefusesAnUnknownRABill()
+        Dim o As New Org()
+        Dim text = o.Viewer("FileName=RABill&RaBillsNo=" & (o.Bill2 + 100000000) & "&WONo=" & o.WoNo)
+        Assert.Contains(">Error in RA Bill<", text)
+        Assert.DoesNotContain("Report: RABillNew.rpt", text)
+    End Sub
+
+    <Fact>
+    Public Sub BrowseReportViewerShowsTheWpcCertificateWithItsSelection()
+        Dim o As New Org()
+        Dim text = o.Viewer("FileName=WPCRpt&SelectionFormulas={WPC_Report.RaBill_Id} EQ " & o.Bill1)
+        Assert.Contains("Report: Rpt_WPCertificate.rpt", text)
+        Assert.Contains("Selection: {WPC_Report.RaBill_Id} = " & o.Bill1, text)
+    End Sub
+
+    <Fact>
+    Public Sub BrowseReportViewerShowsEachFileNamesReportWithItsParameters()
+        Dim o As New Org()
+        Dim reports As New Dictionary(Of String, String) From {
+            {"FileName=WOWise&SelectionFormulas={WO_Header.WO_No} EQ " & o.WoNo, "Report: WOLabour_TaskLib.rpt</p><p>Selection: {WO_Header.WO_No} = " & o.WoNo},
+            {"FileName=LabourSummery&SelectionFormulas=&ProjName=Tower A", "Report: Labour_Summary.rpt</p><p>Proj_Nm = &#39;Tower A&#39;"},
+            {"FileName=RABillWise&WOoriginalvalue=100&WO_RevisionValue=20&SelectionFormulas=", "Report: RabillsLabour_TaskLib.rpt</p><p>WOoriginalvalue = 100</p><p>WOrevisionvalue = 20</p><p>WOtotalvalue = 120"},
+            {"FileName=MPCBill&SelectionFormulas=&ADVANCE=10", "Report: Rpt_MPCertificate_Summary.rpt</p><p>ADVANCE = 10"},
+            {"FileName=AllContractorList&SelectionFormulas=", "Report: contractors_List.rpt"},
+            {"FileName=LabourRate&SelectionFormulas=", "Report: LRM.rpt"},
+            {"FileName=DateTracking&FromDate=01/11/2026&txtToDate=30/11/2026&sbSelectionFormula_payment=", "Report: Cont_DateTracking_Report.rpt"},
+            {"FileName=RABill&WONo=" & o.WoNo & "&dtFromDate=01/11/2026&dtToDate=30/12/2026", "Report: WO_Rabills.rpt</p><p>Selection: {WO_Header.WO_no}=" & o.WoNo},
+            {"FileName=Advance&cvoucher_Id=1&CVoucher_Type=1", "Report: Debit Note.rpt"},
+            {"FileName=QuotationComparison&QuotationCompareId=1", "Report: QuotationComparision.rpt"}}
+        For Each r In reports
+            Assert.Contains(r.Value, o.Viewer(r.Key))
+        Next
     End Sub
 
 End Class

@@ -111,6 +111,25 @@ Public Class WorkOrderBrowseTests
     End Sub
 
     <Fact>
+    Public Sub Summary_ShowsTheBillsAndApprovedVouchersOfTheWorkOrder()
+        Dim o As New Org()
+        Scalar("INSERT INTO HighriseContracting..RABills (RABill_SrNo, WO_No, Proj_No, Cont_No, Tot_Amt, Mat_Amt) VALUES (1, @W, @P, @C, 600, 50), (2, @W, @P, @C, 400, 0);" &
+               "INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, WO_No, Proj_no, Cont_No, Amount, Is_Approved) VALUES (1, @W, @P, @C, 70, 1), (2, @W, @P, @C, 30, 1), (3, @W, @P, @C, 500, 1), (4, @W, @P, @C, -200, 1), (3, @W, @P, @C, 999, 0)",
+               "@W", o.WoA, "@P", o.ProjNo, "@C", o.ContNo)
+        Dim page = o.Browse()
+        Assert.Contains(">1050<", page)
+        Dim staged = Function(column As String) CDbl(Scalar("SELECT " & column & " FROM HighriseContracting..Rpt_WOSummary WHERE WO_NO = @W AND GUID = @G", "@W", o.WoA, "@G", o.User.GUID))
+        Assert.Equal(1000.0, staged("Labour_Bill"))
+        Assert.Equal(50.0, staged("Material_Bill"))
+        Assert.Equal(70.0, staged("Total_DN"))
+        Assert.Equal(30.0, staged("Total_CN"))
+        Assert.Equal(500.0, staged("Total_Advance"))
+        Assert.Equal(200.0, staged("Total_Advance_Rec"))
+        Assert.Equal(70.0, staged("Advance_Balance"))
+        Assert.Equal(0.0, CDbl(Scalar("SELECT Total_Advance FROM HighriseContracting..Rpt_WOSummary WHERE WO_NO = @W AND GUID = @G", "@W", o.WoB, "@G", o.User.GUID)))
+    End Sub
+
+    <Fact>
     Public Sub Details_ShowTheLinesOfTheClickedWorkOrder()
         Dim o As New Org()
         Dim page = o.Details(o.WoA)
@@ -205,6 +224,17 @@ Public Class WorkOrderBrowseTests
     End Sub
 
     <Fact>
+    Public Sub AddRemark_StoresItUnderTheWorkOrderWithTodaysDate()
+        Dim o As New Org()
+        Dim line = CInt(Scalar("INSERT INTO HighriseContracting..Remark_Master (GUID, Type, Parent_Id, Header_Name) VALUES (@G, 4, 0, 'Safety'); SELECT MAX(Header_ID) FROM HighriseContracting..Remark_Master WHERE GUID = @G", "@G", o.User.GUID))
+        Dim answer = o.Method("RemarkDetail_InsertUpdate", "{""objRemDet"":{""Header_ID"":" & line & ",""Detail_ID"":0,""Description"":""Helmets on site"",""Ref_ID"":" & o.WoA & "}}")
+        Assert.Equal("{""Result"":""Success"",""Ref_ID"":""" & o.WoA & """}", answer)
+        Assert.Contains("""Description"":""Helmets on site""", o.Method("GetRemarkdetails", "{""WO_No"":" & o.WoA & "}"))
+        Assert.Equal(Date.Today, CDate(Scalar("SELECT Remark_Date FROM HighriseContracting..Remark_Detail WHERE Ref_ID = @W AND Type = 4 AND Header_ID = @H", "@W", o.WoA, "@H", line)))
+        Assert.DoesNotContain("Helmets on site", o.Method("GetRemarkdetails", "{""WO_No"":" & o.WoB & "}"))
+    End Sub
+
+    <Fact>
     Public Sub Attachments_AreListedDownloadedAndDeleted()
         Dim o As New Org()
         Dim name = "spec" & o.User.GUID & ".txt"
@@ -292,6 +322,137 @@ Public Class WorkOrderBrowseTests
         Dim page = o.Site.GetPage("ViewWOBudgetReport.aspx?FileName=EnquiryFloat&EnquiryId=5&ContractorIds=" & o.ContNo)
         Assert.Contains("Report: Enquiry.rpt", page)
         Assert.Contains("Selection: {Enquiry_Detail_Web.Enquiry_Id}=5 and {Enquiry_Float_Web.Contractor_Id} in[" & o.ContNo & "]", page)
+    End Sub
+
+    <Fact>
+    Public Sub MaterialDetails_ListTheMaterialsOfTheOrderOrLine_AndTheirTermsByFilter()
+        Dim o As New Org()
+        Dim libNo = CInt(Scalar("SELECT Lib_No FROM SyroTec..Project WHERE Projno = @P", "@P", o.ProjNo))
+        Dim material = Function(name As String, line As Integer, supply As Integer) Scalar("INSERT INTO SyroTec..Material (Lib_No, Material_Name) VALUES (@L, @N);" &
+            "INSERT INTO HighriseContracting..WO_Material (WO_No, WODetail_Id, Mat_No, Supply_Type, Qty, Rate) VALUES (@W, @D, LAST_INSERT_ID(), @S, 5, 300)", "@L", libNo, "@N", name, "@W", o.WoA, "@D", line, "@S", supply)
+        material("Cement", 0, 1)
+        material("Steel", 0, 2)
+        material("Sand", o.LineA1, 1)
+        Dim details = o.Details(o.WoA)
+        Dim row = CheckBoxOf(details, o.LineA1).Replace("cbSelect", "")
+
+        Dim listed = o.Post(details, New Dictionary(Of String, String) From {{row & "cbMatForWO", "on"}}, row & "cbMatForWO")
+        Dim options = Regex.Match(listed, "name=""" & Regex.Escape(row) & "ddlMaterial""[\s\S]*?</select>").Value
+        Assert.Contains(">Cement<", options)
+        Assert.Contains(">Steel<", options)
+        Assert.DoesNotContain(">Sand<", options)
+
+        Dim terms = o.Post(listed, New Dictionary(Of String, String) From {{row & "cbMatForWO", "on"}, {row & "ddlSupplyType", "2"}}, row & "imgbtnGetMaterialDetails")
+        Assert.Contains("<td>Steel</td>", terms)
+        Assert.DoesNotContain("<td>Cement</td>", terms)
+        ' the box not ticked: the line's own materials
+        Dim ofLine = o.Post(details, New Dictionary(Of String, String), row & "imgbtnGetMaterialDetails")
+        Assert.Contains("<td>Sand</td>", ofLine)
+        Assert.DoesNotContain("<td>Steel</td>", ofLine)
+    End Sub
+
+    Private Const Viewer As String = "ViewWOBudgetReport.aspx?FileName="
+
+    <Fact>
+    Public Sub Viewer_RABill_ShowsTheBillWithTheWorkOrdersTotalsToDate_OrSaysItIsUnknown()
+        Dim o As New Org()
+        Dim bill = Function(srNo As Integer, day As String, amount As Integer, ret As Integer) CInt(Scalar("INSERT INTO HighriseContracting..RABills (RABill_SrNo, `Date`, WO_No, Proj_No, Cont_No, Tot_Amt, Ret_Amt) VALUES (@S, @D, @W, @P, @C, @A, @R); SELECT MAX(RA_BillNo) FROM HighriseContracting..RABills WHERE WO_No = @W",
+                                                 "@S", srNo, "@D", day, "@W", o.WoA, "@P", o.ProjNo, "@C", o.ContNo, "@A", amount, "@R", ret))
+        bill(1, "2026-01-10", 600, 60)
+        Dim second = bill(2, "2026-02-10", 400, 40)
+        Scalar("INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, WO_No, Proj_no, Cont_No, Amount, Is_Approved) VALUES (5, '2026-01-20', @W, @P, @C, 30, 1);" &
+               "INSERT INTO HighriseContracting..Work_Completion (WODetail_Id, Qty_Completed, RABill_Id, Status) VALUES (@D, 4, @B, 1)", "@W", o.WoA, "@P", o.ProjNo, "@C", o.ContNo, "@D", o.LineA1, "@B", second)
+
+        Dim page = o.Site.GetPage(Viewer & "RABill&RaBillsNo=" & second & "&WONo=" & o.WoA)
+        Assert.Contains("Report: RABillNew.rpt", page)
+        Assert.Contains("WorkOrderAmount = 2000", page)
+        Assert.Contains("TotWORAbillret = 70", page)
+        Assert.Contains("TotWORAbillAmt = 1000", page)
+        Assert.Contains("Selection: {WO_Header.WO_No}=" & o.WoA & " and {RA_bills.RA_BillNo}=" & second, page)
+        Assert.Equal("Mason", CStr(Scalar("SELECT Labour_Name FROM HighriseContracting..RABill_Rpt WHERE RABill_Id = @B", "@B", second)))
+
+        Dim list = o.Site.GetPage(Viewer & "RABill&WONo=" & o.WoA & "&Status=1&dtFromDate=01/01/2026&dtToDate=31/12/2026")
+        Assert.Contains("Report: WO_Rabills.rpt", list)
+        Assert.Contains("{WO_Header.WO_no}=" & o.WoA & " and {RA_bills.Is_Approved}=1 and {RA_bills.Status}=0 and {RA_bills.Date} in date(2026,1,1) to date(2026,12,31)", list)
+
+        Assert.Contains("Error in RA Bill", o.Site.GetPage(Viewer & "RABill&RaBillsNo=" & (second + 100000) & "&WONo=" & o.WoA))
+    End Sub
+
+    <Fact>
+    Public Sub Viewer_RABillMaterial_ShowsTheBillsOrTheWorkOrdersMaterial()
+        Dim o As New Org()
+        Dim page = o.Site.GetPage(Viewer & "RABillMaterial&RaBillsNo=7")
+        Assert.Contains("Report: RABillMat_Detail.rpt", page)
+        Assert.Contains("Selection: {RA_bills.RA_BillNo} =7 and {RA_bills.Status} &lt;&gt; 1", page)
+        page = o.Site.GetPage(Viewer & "RABillMaterial&WONo=" & o.WoA)
+        Assert.Contains("Report: RABillMat_summary.rpt", page)
+        Assert.Contains("Selection: {WO_Header.WO_No} = " & o.WoA & " and {RA_bills.Status} &lt;&gt; 1", page)
+    End Sub
+
+    <Fact>
+    Public Sub Viewer_Advance_ShowsTheAdvanceWithTheOrdersAndProjectsBalances_AndANote()
+        Dim o As New Org()
+        Dim voucher = Function(type As Integer, wo As Integer, amount As Integer) CInt(Scalar("INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, WO_No, Proj_no, Cont_No, Amount, Is_Approved) VALUES (@T, NOW(), @W, @P, @C, @A, 1); SELECT MAX(CVoucher_Id) FROM HighriseContracting..Cont_Voucher WHERE Proj_no = @P",
+                                                       "@T", type, "@W", wo, "@P", o.ProjNo, "@C", o.ContNo, "@A", amount))
+        Dim advance = voucher(3, o.WoA, 500)
+        voucher(4, o.WoA, -200)
+        Scalar("INSERT INTO HighriseContracting..RABills (RABill_SrNo, WO_No, Proj_No, Cont_No, Tot_Amt, Mat_Amt) VALUES (1, @W, @P, @C, 600, 50)", "@W", o.WoA, "@P", o.ProjNo, "@C", o.ContNo)
+
+        Dim page = o.Site.GetPage(Viewer & "Advance&cvoucher_Id=" & advance & "&CVoucher_Type=3")
+        Assert.Contains("Report: Advance.rpt", page)
+        For Each f In {"wotot = 2000", "ptot = 2500", "wobal = 1350", "pbal = 1850", "wototadv = 500", "ptotadv = 500", "wobaladv = 300", "pbaladv = 300"}
+            Assert.Contains(f, page)
+        Next
+        Assert.Contains("Selection: {Cont_Voucher.CVoucher_Type}=3 and {Cont_Voucher.CVoucher_Id}=" & advance, page)
+
+        Dim note = voucher(1, o.WoA, 70)
+        page = o.Site.GetPage(Viewer & "Advance&cvoucher_Id=" & note & "&CVoucher_Type=1")
+        Assert.Contains("Report: Debit Note.rpt", page)
+        Assert.Contains("Selection: {Cont_Voucher.CVoucher_Type}=1 and {Cont_Voucher.CVoucher_Id}=" & note, page)
+
+        ' an advance on no work order shows no report
+        Assert.DoesNotContain("Report:", o.Site.GetPage(Viewer & "Advance&cvoucher_Id=" & voucher(3, 0, 10) & "&CVoucher_Type=3"))
+    End Sub
+
+    <Fact>
+    Public Sub Viewer_AdvanceDebit_ShowsTheVouchersOfTheBrowseFilter()
+        Dim o As New Org()
+        Dim page = o.Site.GetPage(Viewer & "AdvanceDebit&ContractorID=" & o.ContNo & "&ProjId=" & o.ProjNo & "&WONo=" & o.WoA & "&Pending=True&Approve=True&Status=2&dtFromDate=01/02/2026&dtToDate=28/02/2026")
+        Assert.Contains("Report: Advance Browse.rpt", page)
+        Assert.Contains("Selection: {Cont_Voucher.CVoucher_Date} in Date (2026,2,1) to date(2026,2,28) AND {Cont_Voucher.Cont_No}=" & o.ContNo & " AND {Cont_Voucher.Proj_No}=" & o.ProjNo &
+                        " AND {Cont_Voucher.wo_No}=" & o.WoA & " AND {Cont_Voucher.RAbill_id}=0 AND {Cont_Voucher.is_Approved} = 1  AND {Cont_Voucher.Status}=0", page)
+        Assert.Contains("From = &#39;01/02/2026&#39;", page)
+    End Sub
+
+    <Fact>
+    Public Sub Viewer_LabourControlReport_StagesTheProjectsLabourLeadTimes()
+        Dim o As New Org()
+        Dim mason = CInt(Scalar("SELECT Labour_No FROM HighriseContracting..WO_Detail WHERE WODetail_Id = @D", "@D", o.LineA1))
+        Scalar("INSERT INTO HighriseContracting..Labour_Control (Labour_No, Proj_No, Lead_Time, WO_LeadTime) VALUES (@L, @P, 7, 3)", "@L", mason, "@P", o.ProjNo)
+        Dim page = o.Site.GetPage(Viewer & "LabourControlReport&materialNo=" & mason & "&ProjectList=" & o.ProjNo)
+        Assert.Contains("Report: Labour_Control.rpt", page)
+        Assert.Contains("Selection: {Rpt_LabourControl.User_Name}=", page)
+        Assert.Equal("Tower/Mason/3/7", CStr(Scalar("SELECT CONCAT(ProjNm, '/', Labour_Name, '/', LeadTime, '/', POLeadTime) FROM HighriseContracting..Rpt_LabourControl WHERE GUID = @G", "@G", o.User.GUID)))
+        ' shown again: the user's earlier rows are replaced
+        o.Site.GetPage(Viewer & "LabourControlReport&materialNo=" & mason & "&ProjectList=" & o.ProjNo)
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..Rpt_LabourControl WHERE GUID = @G", "@G", o.User.GUID)))
+    End Sub
+
+    <Fact>
+    Public Sub Viewer_QuotationComparison_StagesTheComparedQuotations()
+        Dim o As New Org()
+        Dim mason = CInt(Scalar("SELECT Labour_No FROM HighriseContracting..WO_Detail WHERE WODetail_Id = @D", "@D", o.LineA1))
+        Dim other = CInt(Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm) VALUES (@G, 'Beta Works'); SELECT MAX(contno) FROM HighriseContracting..Contractor WHERE GUID = @G", "@G", o.User.GUID))
+        Dim comp = CInt(Scalar("INSERT INTO HighriseContracting..QuotComp_Header (Proj_Id, Compare_date) VALUES (@P, NOW()); SELECT MAX(QuotComp_Id) FROM HighriseContracting..QuotComp_Header WHERE Proj_Id = @P", "@P", o.ProjNo))
+        For Each q In {Tuple.Create(o.ContNo, 120), Tuple.Create(other, 110)}
+            Scalar("INSERT INTO HighriseContracting..Cont_Quotation_Detail (Quote_Id, Labour_Id, Qty, Rate) VALUES (0, @L, 10, @R);" &
+                   "INSERT INTO HighriseContracting..QuotComp_Detail (QuotComp_Id, Contractor_Id, Labour_Id, Comparison_Qty, QuotDetail_Id) VALUES (@Q, @C, @L, 10, LAST_INSERT_ID())",
+                   "@L", mason, "@R", q.Item2, "@Q", comp, "@C", q.Item1)
+        Next
+        Dim page = o.Site.GetPage(Viewer & "QuotationComparison&QuotationCompareId=" & comp)
+        Assert.Contains("Report: QuotationComparision.rpt", page)
+        Assert.Contains("Selection: {TempQotationComparison.QuotComp_Id}=" & comp, page)
+        Assert.Equal("Alpha Builders:1200.000,Beta Works:1100.000", CStr(Scalar("SELECT GROUP_CONCAT(CONCAT(Contractor_Name, ':', Amount) ORDER BY Row_Id) FROM HighriseContracting..TempQotationComparison WHERE QuotComp_Id = @Q AND Labour_Name = 'Mason'", "@Q", comp)))
     End Sub
 
 End Class

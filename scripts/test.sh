@@ -8,7 +8,7 @@ bash scripts/start.sh up || exit 1
 trap 'bash scripts/start.sh down' EXIT
 RUNNER=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48*/xunit.console.exe | head -1)
 mkdir -p Tests/results
-mono "$RUNNER" Tests/bin/Tests.dll -xml Tests/results/results.xml -noshadow "$@"
+timeout 2400 mono "$RUNNER" Tests/bin/Tests.dll -xml Tests/results/results.xml -noshadow -appdomains denied "$@"
 rc=$?
 python3 - Tests/results/results.xml <<'PY'
 import sys, xml.etree.ElementTree as E

@@ -506,7 +506,7 @@ Public Class AdvanceAndDebitDL
         Dim lobjParam As New Dictionary(Of String, Object)
         Dim intResult As DataTable = New DataTable
         lobjParam.Add("@CVoucher_Id", cvoucherId)
-        intResult = pobjSQLHelper.GetSingleResult("SP_Web_Get_DataContVoucher", lobjParam, Nothing)
+        intResult = pobjSQLHelper.GetSingleTableResultSet("SP_Web_Get_DataContVoucher", lobjParam, Nothing)
         Return intResult
     End Function
     ''' <summary>

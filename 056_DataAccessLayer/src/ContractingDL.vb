@@ -635,7 +635,7 @@ Public Class ContractingDL
         Dim prams As New Dictionary(Of String, Object)
         Dim objDataTable As New DataTable
         prams.Add("@CVoucher_Id", cvoucherId)
-        objDataTable = CType(objSqlHelp.GetSingleResult("SP_Web_Get_DataContVoucher", prams, Nothing), DataTable)
+        objDataTable = objSqlHelp.GetSingleTableResultSet("SP_Web_Get_DataContVoucher", prams, Nothing)
         Return objDataTable
     End Function
 
