@@ -144,7 +144,7 @@ Public Class AdvanceTests
         Dim result = o.Site.PostJson(Page & "/Excel", body).Replace("\""", """")
         Dim file = Regex.Match(result, """FileNmae"":""Temp/([^""]+)""").Groups(1).Value
         Assert.NotEqual("", file)
-        Assert.True(IO.File.Exists(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Temp", file)), result)
+        Assert.True(IO.File.Exists(IO.Path.Combine(TestBin, "..", "..", "Web", "Temp", file)), result)
         Dim none = o.Site.PostJson(Page & "/Excel", body.Replace("""Filter"":""0""", """Filter"":""7""")).Replace("\""", """")
         Assert.Contains("No Record", none)
     End Sub

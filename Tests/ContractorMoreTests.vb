@@ -125,7 +125,7 @@ Public Class ContractorMoreTests
         page = o.Site.PostBack(Insurance, page, New Dictionary(Of String, String)(InsuranceForm(o)) From {{C & "btnExcel", "Excel"}})
         Dim file = Regex.Match(page, """FileNmae"":""Temp/([^""]+)""").Groups(1).Value
         Assert.NotEqual("", file)
-        Assert.True(IO.File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Temp", file)), page)
+        Assert.True(IO.File.Exists(Path.Combine(TestBin, "..", "..", "Web", "Temp", file)), page)
         Dim form = InsuranceForm(o)
         form(C & "ddlPringPolicystatus") = "2"
         form(C & "btnExcel") = "Excel"

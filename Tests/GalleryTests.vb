@@ -44,7 +44,7 @@ Public Class GalleryTests
         Dim site As SiteClient = Nothing, wc1, wc2 As Integer
         Dim page = Loaded(user, site, wc1, wc2)
         Dim folder = "Temp/photos" & user.GUID & "/"
-        Dim disk = IO.Directory.CreateDirectory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", folder)).FullName
+        Dim disk = IO.Directory.CreateDirectory(IO.Path.Combine(TestBin, "..", "..", "Web", folder)).FullName
         IO.File.WriteAllText(IO.Path.Combine(disk, "wall.jpg"), "wall image")
         IO.File.WriteAllText(IO.Path.Combine(disk, "walk.mp4"), "walk video")
         Scalar("INSERT INTO TeldarexAdmin..Document_Path (GUID, DocType_Id, DocType_Name, Default_Location) VALUES (@G, 41, 'Site photos', @F);" &

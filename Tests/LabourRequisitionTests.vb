@@ -47,7 +47,7 @@ Public Class LabourRequisitionTests
 
     Private Shared Function ExcelFile(page As String) As String
         Dim file = Regex.Match(page, "ExportExcelCodeBehind\(\{""IsSuccess"":true,[^\]]*""FileNmae"":""Temp/([^""]+)""").Groups(1).Value
-        Return IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Temp", file)
+        Return IO.Path.Combine(TestBin, "..", "..", "Web", "Temp", file)
     End Function
 
     <Fact>

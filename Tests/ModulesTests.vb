@@ -7,7 +7,7 @@ Imports Xunit
 Public Class ModulesTests
 
     Private Shared Function ConnectionString(name As String) As String
-        Dim config = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Web.config"))
+        Dim config = XDocument.Load(Path.Combine(TestBin, "..", "..", "Web", "Web.config"))
         Return config.Descendants("add").First(Function(e) CStr(e.Attribute("name")) = name).Attribute("connectionString").Value
     End Function
 

@@ -350,7 +350,7 @@ Public Class RABillTests
         Assert.Contains("""IsSuccess"":true", answer)
         Dim file = Regex.Match(answer, """FileNmae"":""Temp/([^""]+)""").Groups(1).Value
         Assert.StartsWith("WORABills", file)
-        Dim path = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Temp", file)
+        Dim path = IO.Path.Combine(TestBin, "..", "..", "Web", "Temp", file)
         Assert.True(IO.File.Exists(path))
     End Sub
 

@@ -102,7 +102,7 @@ End Class
 ''' <summary>The databases, through the SQL Server stand-in with the site's own ApplicationServices connection.</summary>
 Public Module Db
 
-    Private ReadOnly connectionString As String = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Web.config")) _
+    Private ReadOnly connectionString As String = XDocument.Load(Path.Combine(TestBin, "..", "..", "Web", "Web.config")) _
         .Descendants("add").First(Function(e) CStr(e.Attribute("name")) = "ApplicationServices").Attribute("connectionString").Value
 
     ''' <summary>args are name/value pairs: "@Name", value, ...</summary>
@@ -171,7 +171,7 @@ Public Class TestUser
     End Function
 
     Public Shared Function Encrypt(query As String) As String
-        Dim app = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "bin", "App.dll"))
+        Dim app = Assembly.LoadFrom(Path.Combine(TestBin, "..", "..", "Web", "bin", "App.dll"))
         Dim message = Activator.CreateInstance(app.GetType("URLMessage"), "")
         Return CStr(message.GetType().GetMethod("Encrypt").Invoke(message, {query}))
     End Function
@@ -185,3 +185,8 @@ Public Class TestUser
     End Function
 
 End Class
+
+''' <summary>The folder of the test assembly (Tests/bin), whatever app domain the runner uses.</summary>
+Public Module TestPaths
+    Public ReadOnly TestBin As String = Path.GetDirectoryName(GetType(SiteClient).Assembly.Location)
+End Module

@@ -158,7 +158,7 @@ Public Class StartTests
     <Fact>
     Public Sub SupportDeskShowsTheErrorAndMailsIt()
         Dim user As New TestUser()
-        Dim mail = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".run", "mail")
+        Dim mail = Path.Combine(TestBin, "..", "..", ".run", "mail")
         Dim site = SessionWithError(user)
         Dim page = site.GetPage("DordezoSupportDesk.aspx")
         Assert.Contains("[MSG:", page)

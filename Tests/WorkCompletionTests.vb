@@ -228,7 +228,7 @@ Public Class WorkCompletionTests
                                        """,""UnBilled"":"""",""ExecutedBy"":""0"",""Billed"":""2"",""Approved"":""0"",""UnApproved"":""""}").Replace("\""", """")
         Dim file = Regex.Match(result, """FileNmae"":""Temp/([^""]+)""").Groups(1).Value
         Assert.NotEqual("", file)
-        Assert.True(IO.File.Exists(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Web", "Temp", file)), result)
+        Assert.True(IO.File.Exists(IO.Path.Combine(TestBin, "..", "..", "Web", "Temp", file)), result)
     End Sub
 
     <Fact>
