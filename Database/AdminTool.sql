@@ -261,3 +261,58 @@ BEGIN
   END IF;
 END //
 DELIMITER ;
+
+-- ---- The module pages' tables and procedures ----
+USE AdminTool;
+
+-- Per organisation (GUID): whether a page control must be filled.
+CREATE DATABASE IF NOT EXISTS AdminTool;
+CREATE TABLE IF NOT EXISTS AdminTool.Page_Control_Mandatory (
+  GUID INT NOT NULL,
+  CId INT NOT NULL,
+  IsMandatory TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (GUID, CId)
+);
+
+-- Controls of a page (Page_Id = AdminTool.Menus.Menu_Id) whose entry an organisation may make mandatory.
+CREATE DATABASE IF NOT EXISTS AdminTool;
+CREATE TABLE IF NOT EXISTS AdminTool.Page_Controls (
+  CId INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  Page_Id INT NOT NULL,
+  Control_Name VARCHAR(100) NOT NULL,
+  Control_Label VARCHAR(200) NULL
+);
+
+-- Contractors
+USE AdminTool;
+-- Issue 8 (Contractors): AdminTool procedures of the mandatory-field settings on Contractor.aspx.
+CREATE DATABASE IF NOT EXISTS AdminTool;
+USE AdminTool;
+DELIMITER //
+
+-- Pages of a module (menu entries with a page).
+DROP PROCEDURE IF EXISTS SP_Web_GetPageList //
+CREATE PROCEDURE SP_Web_GetPageList(IN ModuleId INT)
+BEGIN
+  SELECT m.Menu_Id AS Page_Id, m.Menu_Name AS Page_Name, m.Menu_Url FROM Menus m
+  WHERE m.Module_Id = ModuleId AND IFNULL(m.Menu_Url, '') <> '' ORDER BY m.Menu_Name;
+END //
+
+-- Controls of a page with the organisation's mandatory flag.
+DROP PROCEDURE IF EXISTS SP_Web_GetControlsList //
+CREATE PROCEDURE SP_Web_GetControlsList(IN PageId INT, IN GUID INT)
+BEGIN
+  SELECT p.CId, p.Control_Name, p.Control_Label, IFNULL(m.IsMandatory, 0) AS IsMandatory FROM Page_Controls p
+  LEFT JOIN Page_Control_Mandatory m ON m.CId = p.CId AND m.GUID = GUID
+  WHERE p.Page_Id = PageId ORDER BY p.CId;
+END //
+
+-- dt: the table-valued parameter (columns c1 = CId, c2 = IsMandatory, as the stand-in names them).
+DROP PROCEDURE IF EXISTS SP_Web_SaveControls //
+CREATE PROCEDURE SP_Web_SaveControls(IN GUID INT)
+BEGIN
+  INSERT INTO Page_Control_Mandatory (GUID, CId, IsMandatory) SELECT GUID, d.c1, d.c2 FROM dt d
+  ON DUPLICATE KEY UPDATE IsMandatory = VALUES(IsMandatory);
+END //
+
+DELIMITER ;

@@ -40,3 +40,24 @@ BEGIN
   SELECT a.Activation_Details FROM License_Activation a WHERE a.License_Key = License_Key;
 END //
 DELIMITER ;
+
+-- ---- The module pages' tables and procedures ----
+USE TELDAREXAdmin;
+
+-- Work completion
+USE TELDAREXAdmin;
+-- Issue 15: documents shown by appimagegallery.ascx.
+DELIMITER //
+
+-- WorkCompletionDL.GetAppDocuments: the files kept for a record (Ref_ID) of a document type, with the type's folder.
+DROP PROCEDURE IF EXISTS TeldarexAdmin.Sp_web_GetAppDocuments //
+CREATE PROCEDURE TeldarexAdmin.Sp_web_GetAppDocuments(IN Ref_ID INT, IN Doc_typeID INT, IN GUID INT)
+BEGIN
+  SELECT d.Doc_Id, d.Location, IFNULL(p.Default_Location, '') AS TypeLocation, d.Remark
+  FROM TeldarexAdmin.Documents d
+  LEFT JOIN TeldarexAdmin.Document_Path p ON p.GUID = d.GUID AND p.DocType_Id = d.DocType_Id
+  WHERE d.Ref_Id = Ref_ID AND d.DocType_Id = Doc_typeID AND d.GUID = GUID
+  ORDER BY d.Doc_Id;
+END //
+
+DELIMITER ;

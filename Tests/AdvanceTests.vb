@@ -19,7 +19,7 @@ Public Class AdvanceTests
             Dim g = User.GUID
             ProjNo = CInt(Scalar("INSERT INTO SyroTec..Project (GUID, Projnm) VALUES (@G, 'Tower'); SELECT MAX(Projno) FROM SyroTec..Project WHERE GUID = @G", "@G", g))
             ContNo = CInt(Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm) VALUES (@G, 'Alpha Builders'); SELECT MAX(contno) FROM HighriseContracting..Contractor WHERE GUID = @G", "@G", g))
-            Wo = CInt(Scalar("INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Contractor_Id, Project_Id, Wo_Date, WOType_Id, Max_Advance_Per, Is_Approved) VALUES (@S, @C, @P, NOW(), 1, 90, 1);" &
+            Wo = CInt(Scalar("INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Contractor_Id, Project_Id, Wo_Date, WOType_Id, Max_Advance_Per, Is_Approved) VALUES (@S, @C, @P, NOW(), 1, 10, 1);" &
                              "SELECT MAX(WO_No) FROM HighriseContracting..WO_Header WHERE Project_Id = @P", "@S", "WO" & g, "@C", ContNo, "@P", ProjNo))
             Scalar("INSERT INTO HighriseContracting..WO_Detail (WO_No, Qty, Original_Qty, Rate, WODetail_Status) VALUES (@W, 10, 10, 100, 2)", "@W", Wo)
             For Each r In If(rights, {281, 282, 214})
@@ -154,11 +154,12 @@ Public Class AdvanceTests
     Private Const Entry As String = "advanceanddebitentry.aspx"
 
     ''' <summary>The work order's position loaded (the pickers' hidden fields set, Show pressed), with the project's
-    ''' company holding the account Bank and an approved RA bill of 800 on the order.</summary>
+    ''' company holding the account Bank and an approved RA bill of 800 on the order, whose advance limit is 90%.</summary>
     Private Shared Function Loaded(o As Org, ByRef bank As Integer, ByRef bill As Integer) As String
         Dim company = o.User.GUID
         Scalar("UPDATE SyroTec..Project SET Company_No = @C WHERE Projno = @P", "@C", company, "@P", o.ProjNo)
         bank = CInt(Scalar("INSERT INTO Accounts..Account (Company_No, Account_Name) VALUES (@C, 'Bank'); SELECT MAX(Account_NO) FROM Accounts..Account WHERE Company_No = @C", "@C", company))
+        Scalar("UPDATE HighriseContracting..WO_Header SET Max_Advance_Per = 90 WHERE WO_No = @W", "@W", o.Wo)
         bill = CInt(Scalar("INSERT INTO HighriseContracting..RABills (RABill_SrNo, Proj_No, Cont_No, WO_No, Tot_Amt, Is_Approved) VALUES (1, @P, @C, @W, 800, 1);" &
                            "SELECT MAX(RA_BillNo) FROM HighriseContracting..RABills WHERE WO_No = @W", "@P", o.ProjNo, "@C", o.ContNo, "@W", o.Wo))
         Return o.Site.PostBack(Entry, o.Site.GetPage(Entry), EntryFields(o, New Dictionary(Of String, String) From {{C & "imgbtnRefresh", "Show"}}))

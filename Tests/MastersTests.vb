@@ -253,7 +253,7 @@ Public Class PSTemplateTests
 
 End Class
 
-' Contractor reports (issue 9): ContractorListReport.aspx and the report viewer viewContractorReport.aspx, through the running site.
+' Contractor reports (issue 9): ContractorListReport.aspx and the report viewer ViewContractorReport.aspx, through the running site.
 Public Class ContractorReportTests
 
     Private Const C As String = "ctl00$contentMain$"
@@ -280,20 +280,20 @@ Public Class ContractorReportTests
     <Fact>
     Public Sub ViewerShowsEachReportWithTheSelectionAndParametersTheQueryGives()
         Dim site = New TestUser().SignedIn()
-        Dim list = site.GetPage("viewContractorReport.aspx?FileName=ContractorList&ContractorList=" & Uri.EscapeDataString("7;9"))
+        Dim list = site.GetPage("ViewContractorReport.aspx?FileName=ContractorList&ContractorList=" & Uri.EscapeDataString("7;9"))
         Assert.Contains("Contractors_List_Category.rpt", list)
         Assert.Contains("{Contractor_Category.Category_Code} = 7 OR {Contractor_Category.Category_Code} = 9 and {Contractor.GUID} = 0", list)
-        Assert.Contains("contractors_List.rpt", site.GetPage("viewContractorReport.aspx?FileName=AllContractorList"))
-        Dim payment = site.GetPage("viewContractorReport.aspx?FileName=PaymentSummery&FromDate=01/04/2026&ToDate=31/03/2027&sbSelectionFormula_payment=" & Uri.EscapeDataString("{RA_Bills.Proj_no} in [1,2]"))
+        Assert.Contains("contractors_List.rpt", site.GetPage("ViewContractorReport.aspx?FileName=AllContractorList"))
+        Dim payment = site.GetPage("ViewContractorReport.aspx?FileName=PaymentSummery&FromDate=01/04/2026&ToDate=31/03/2027&sbSelectionFormula_payment=" & Uri.EscapeDataString("{RA_Bills.Proj_no} in [1,2]"))
         Assert.Contains("Contractors_Payment_Report.rpt", payment)
         Assert.Contains("{RA_Bills.Proj_no} in [1,2]", WebUtility.HtmlDecode(payment))
-        Dim aging = site.GetPage("viewContractorReport.aspx?FileName=AgingDetails&FromDate=01/04/2026&ToDate=31/03/2027&Contractor=5&ProjList=" & Uri.EscapeDataString("1,2"))
+        Dim aging = site.GetPage("ViewContractorReport.aspx?FileName=AgingDetails&FromDate=01/04/2026&ToDate=31/03/2027&Contractor=5&ProjList=" & Uri.EscapeDataString("1,2"))
         Assert.Contains("Contractor_PaymentAgeing.rpt", aging)
         Assert.Contains("@Contractor = 5", aging)
         Assert.Contains("@Project = 1,2", aging)
-        Dim lrm = site.GetPage("viewContractorReport.aspx?FileName=LRM&SelectionFormulas=" & Uri.EscapeDataString("{V_LRM.LRM_Id} = 3"))
+        Dim lrm = site.GetPage("ViewContractorReport.aspx?FileName=LRM&SelectionFormulas=" & Uri.EscapeDataString("{V_LRM.LRM_Id} = 3"))
         Assert.Contains("{V_LRM.LRM_Id} = 3", WebUtility.HtmlDecode(lrm))
-        site.GetPage("viewContractorReport.aspx?FileName=MPCBill&SelectionFormulas=x")
+        site.GetPage("ViewContractorReport.aspx?FileName=MPCBill&SelectionFormulas=x")
         Assert.Contains("DordezoSupportDesk.aspx", site.LastUrl.ToString())
     End Sub
 
