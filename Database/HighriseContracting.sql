@@ -4345,3 +4345,39 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Work order browse: the retention-release voucher report
+DELIMITER //
+
+-- ViewWOBudgetReport.aspx / ViewBrowseReport.aspx (Retention Release voucher, type 5): the voucher's work order.
+DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_Get_DataContVoucher //
+CREATE PROCEDURE HighriseContracting.SP_Web_Get_DataContVoucher(IN CVoucher_Id INT)
+BEGIN
+  SELECT v.WO_No FROM HighriseContracting.Cont_Voucher v WHERE v.CVoucher_Id = CVoucher_Id;
+END //
+
+-- The work order's ordered value (lines not cancelled plus material), whole units.
+DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_Get_Sum_DetailHeader //
+CREATE PROCEDURE HighriseContracting.SP_Web_Get_Sum_DetailHeader(IN WO_No INT)
+BEGIN
+  SELECT IFNULL(ROUND(h.Material_Amount + IFNULL((SELECT SUM(d.Qty * d.Rate) FROM HighriseContracting.WO_Detail d
+                WHERE d.WO_No = h.WO_No AND d.WODetail_Status <> 1), 0)), 0)
+    FROM HighriseContracting.WO_Header h WHERE h.WO_No = WO_No;
+END //
+
+-- The work order's RA bills (labour plus material), whole units.
+DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_Get_Sum_RABill //
+CREATE PROCEDURE HighriseContracting.SP_Web_Get_Sum_RABill(IN WO_No INT)
+BEGIN
+  SELECT IFNULL(ROUND(SUM(b.Tot_Amt + b.Mat_Amt)), 0) FROM HighriseContracting.RABills b WHERE b.WO_No = WO_No;
+END //
+
+-- The amounts of the work order's vouchers of one type, not deleted, whole units.
+DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_Get_Sum_ContVoucher //
+CREATE PROCEDURE HighriseContracting.SP_Web_Get_Sum_ContVoucher(IN WO_No INT, IN CVoucher_Type INT)
+BEGIN
+  SELECT IFNULL(ROUND(SUM(v.Amount)), 0) FROM HighriseContracting.Cont_Voucher v
+   WHERE v.WO_No = WO_No AND v.CVoucher_Type = CVoucher_Type AND v.Status = 0;
+END //
+
+DELIMITER ;

@@ -415,6 +415,24 @@ Public Class WorkOrderBrowseTests
     End Sub
 
     <Fact>
+    Public Sub Viewer_Advance_ShowsARetentionReleaseWithTheOrdersBillsAdvancesAndNetRetention()
+        Dim o As New Org()
+        Dim voucher = Function(type As Integer, amount As Integer) CInt(Scalar("INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, WO_No, Proj_no, Cont_No, Amount, Is_Approved) VALUES (@T, NOW(), @W, @P, @C, @A, 1); SELECT MAX(CVoucher_Id) FROM HighriseContracting..Cont_Voucher WHERE Proj_no = @P",
+                                                       "@T", type, "@W", o.WoA, "@P", o.ProjNo, "@C", o.ContNo, "@A", amount))
+        voucher(3, 500)
+        voucher(4, -200)
+        Scalar("INSERT INTO HighriseContracting..RABills (RABill_SrNo, WO_No, Proj_No, Cont_No, Tot_Amt, Mat_Amt, Ret_Amt) VALUES (1, @W, @P, @C, 600, 50, 120)", "@W", o.WoA, "@P", o.ProjNo, "@C", o.ContNo)
+        Dim release = voucher(5, 80)
+
+        Dim page = o.Site.GetPage(Viewer & "Advance&cvoucher_Id=" & release & "&CVoucher_Type=5")
+        Assert.Contains("Report: Retention Release.rpt", page)
+        For Each f In {"wotot = 2000", "WORABILLS = 650", "WOBALRET = 40", "pbal = 300", "wobaladv = 500"}
+            Assert.Contains(f, page)
+        Next
+        Assert.Contains("Selection: {Cont_Voucher.CVoucher_Type}=5 and {Cont_Voucher.CVoucher_Id}=" & release, page)
+    End Sub
+
+    <Fact>
     Public Sub Viewer_AdvanceDebit_ShowsTheVouchersOfTheBrowseFilter()
         Dim o As New Org()
         Dim page = o.Site.GetPage(Viewer & "AdvanceDebit&ContractorID=" & o.ContNo & "&ProjId=" & o.ProjNo & "&WONo=" & o.WoA & "&Pending=True&Approve=True&Status=2&dtFromDate=01/02/2026&dtToDate=28/02/2026")
