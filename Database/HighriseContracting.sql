@@ -4381,3 +4381,27 @@ BEGIN
 END //
 
 DELIMITER ;
+
+-- Reports by category: MWC bills and the approved advance amount
+-- Issue 17 remainder: ReportsbyCategory.aspx WebMethods GetMWCBillNo and GetVoucherAmt (ReportsDL.GetMWCBills, GetVoucherAmount).
+DELIMITER //
+
+-- The MWC bills of a work order for the MWC bill list: no MWC bill table exists, so the RA bills of the work order that take
+-- work completion entries (Work_Completion.RABill_Id), in the shape of the approved RA bill list.
+DROP PROCEDURE IF EXISTS HighriseContracting.SP_web_GetMWCBills //
+CREATE PROCEDURE HighriseContracting.SP_web_GetMWCBills(IN WONO INT)
+BEGIN
+  SELECT r.RA_BillNo AS ra_Billno, r.RABill_SrNo AS raBill_Srno FROM HighriseContracting.RABills r
+   WHERE r.WO_No = WONO AND EXISTS (SELECT 1 FROM HighriseContracting.Work_Completion c WHERE c.RABill_Id = r.RA_BillNo)
+   ORDER BY r.RA_BillNo;
+END //
+
+-- Approved advance (sanction, type 3) voucher amount of party SuppId (Cont_No; 0: every party); NULL when none.
+DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_GetVoucherAmount //
+CREATE PROCEDURE HighriseContracting.SP_Web_GetVoucherAmount(IN SuppId INT)
+BEGIN
+  SELECT SUM(v.Amount) AS amount FROM HighriseContracting.Cont_Voucher v
+   WHERE v.CVoucher_Type = 3 AND v.Is_Approved = 1 AND v.Status = 0 AND (IFNULL(SuppId, 0) = 0 OR v.Cont_No = SuppId);
+END //
+
+DELIMITER ;

@@ -179,6 +179,31 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub ReportsByCategoryListsTheMWCBillsOfTheWorkOrder_OnlyThoseWithWorkCompletion()
+        Dim o As New Org()
+        Scalar("INSERT INTO HighriseContracting..Work_Completion (WODetail_Id, Qty_Completed, RABill_Id) VALUES (0, 3, @B)", "@B", o.Bill2)
+        Dim bills = o.Site.PostJson("ReportsbyCategory.aspx/GetMWCBillNo", "{""WONO"":" & o.WoNo & "}")
+        Assert.Contains("\""Result\"":\""Success\""", bills)
+        Assert.Contains("\""ra_Billno\"":" & o.Bill2 & ",\""raBill_Srno\"":2", bills)
+        Assert.DoesNotContain("\""ra_Billno\"":" & o.Bill1 & ",", bills)
+    End Sub
+
+    <Fact>
+    Public Sub ReportsByCategoryGivesTheApprovedAdvanceAmount_NotTheUnapproved()
+        Dim o As New Org()
+        Const Sum As String = "SELECT IFNULL(SUM(Amount), 0) FROM HighriseContracting..Cont_Voucher WHERE CVoucher_Type = 3 AND Is_Approved = 1 AND Status = 0"
+        Scalar("INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, Cont_No, Amount, Is_Approved, Proj_no, WO_No) VALUES (3, @C, 250.5, 1, @P, @W), (3, @C, 90000000, 0, @P, @W)",
+               "@C", o.ContNo, "@P", o.ProjNo, "@W", o.WoNo)
+        Dim before = CDbl(Scalar(Sum))
+        Dim answer = o.Site.PostJson("ReportsbyCategory.aspx/GetVoucherAmt", "{}")
+        Dim after = CDbl(Scalar(Sum))
+        Assert.Contains("\""Result\"":\""Success\""", answer)
+        Dim advance = Double.Parse(Regex.Match(answer, "\\""Advance\\"":([-0-9.E+]+)").Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
+        Assert.True(before >= 250.5)
+        Assert.InRange(advance, Math.Min(before, after), Math.Max(before, after))
+    End Sub
+
+    <Fact>
     Public Sub ReportsByCategoryExportsTheContractorsAndThoseOfACategory_OrSaysNoRecord()
         Dim o As New Org()
         Const Page As String = "ReportsbyCategory.aspx/"
