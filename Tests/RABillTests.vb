@@ -429,9 +429,9 @@ Public Class RABillTests
         Dim page = o.Post("RABillBrowse.aspx", list, New Dictionary(Of String, String) From {{o.RowOf(list, o.Bill) & "btnRemove", "Delete"}})
         Assert.Contains("RA bill deleted successfully!", page)
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABills WHERE RA_BillNo = @B", "@B", o.Bill)))
-        ' the debit note's amount and the bill's other amount, each against the task's budget head
-        Assert.Equal(-200D, CDec(Scalar("SELECT Amount FROM SyroTec..Budget_Consume WHERE WB_Id = @H AND Ref_Id = @N", "@H", head, "@N", note)))
-        Assert.Equal(-100D, CDec(Scalar("SELECT Amount FROM SyroTec..Budget_Consume WHERE WB_Id = @H AND Ref_Id = @B", "@H", head, "@B", o.Bill)))
+        ' the debit note's amount and the bill's other amount, each against the task's budget head (notes as Contractor 15, the bill as RABill 16: their ids may be equal)
+        Assert.Equal(-200D, CDec(Scalar("SELECT Amount FROM SyroTec..Budget_Consume WHERE WB_Id = @H AND Ref_Id = @N AND Ref_Type = 15", "@H", head, "@N", note)))
+        Assert.Equal(-100D, CDec(Scalar("SELECT Amount FROM SyroTec..Budget_Consume WHERE WB_Id = @H AND Ref_Id = @B AND Ref_Type = 16", "@H", head, "@B", o.Bill)))
         Assert.Equal(0, CInt(Scalar("SELECT RABill_Id FROM HighriseContracting..Cont_Voucher WHERE CVoucher_Id = @N", "@N", note)))
     End Sub
 

@@ -295,6 +295,8 @@ Public Class ReportTests
     <Fact>
     Public Sub BrowseReportViewerShowsEachFileNamesReportWithItsParameters()
         Dim o As New Org()
+        Dim note = CInt(Scalar("INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, Cont_No, CVoucher_No, Amount, WO_No, Is_Approved, Proj_no) VALUES (1, NOW(), @C, 'DN1', 50, @W, 1, @P);" &
+                               "SELECT MAX(CVoucher_Id) FROM HighriseContracting..Cont_Voucher WHERE WO_No = @W", "@C", o.ContNo, "@W", o.WoNo, "@P", o.ProjNo))
         Dim reports As New Dictionary(Of String, String) From {
             {"FileName=WOWise&SelectionFormulas={WO_Header.WO_No} EQ " & o.WoNo, "Report: WOLabour_TaskLib.rpt</p><p>Selection: {WO_Header.WO_No} = " & o.WoNo},
             {"FileName=LabourSummery&SelectionFormulas=&ProjName=Tower A", "Report: Labour_Summary.rpt</p><p>Proj_Nm = &#39;Tower A&#39;"},
@@ -304,7 +306,7 @@ Public Class ReportTests
             {"FileName=LabourRate&SelectionFormulas=", "Report: LRM.rpt"},
             {"FileName=DateTracking&FromDate=01/11/2026&txtToDate=30/11/2026&sbSelectionFormula_payment=", "Report: Cont_DateTracking_Report.rpt"},
             {"FileName=RABill&WONo=" & o.WoNo & "&dtFromDate=01/11/2026&dtToDate=30/12/2026", "Report: WO_Rabills.rpt</p><p>Selection: {WO_Header.WO_no}=" & o.WoNo},
-            {"FileName=Advance&cvoucher_Id=1&CVoucher_Type=1", "Report: Debit Note.rpt"},
+            {"FileName=Advance&cvoucher_Id=" & note & "&CVoucher_Type=1", "Report: Debit Note.rpt"},
             {"FileName=QuotationComparison&QuotationCompareId=1", "Report: QuotationComparision.rpt"}}
         For Each r In reports
             Assert.Contains(r.Value, o.Viewer(r.Key))

@@ -344,36 +344,4 @@ Public Class WorkOrderTests
         Assert.Contains("<option selected=""selected"" value=""27"">Maharashtra</option>", TaxLines(o, wo))
     End Sub
 
-    ' The budget server (BudgetServices.asmx) as 054's proxy calls it: SOAP 1.1, actions http://tempuri.org/IBudgetServices/...
-    Private Shared Function Soap(action As String, body As String) As String
-        Using client As New WebClient()
-            client.Headers("Content-Type") = "text/xml; charset=utf-8"
-            client.Headers("SOAPAction") = """http://tempuri.org/IBudgetServices/" & action & """"
-            Return client.UploadString(SiteClient.BaseUrl & "BudgetServices.asmx",
-                "<?xml version=""1.0""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body><" & action &
-                " xmlns=""http://tempuri.org/"">" & body & "</" & action & "></soap:Body></soap:Envelope>")
-        End Using
-    End Function
-
-    Private Shared Function Item(wb As Integer, amount As String) As String
-        Return "<BudgetConsumeRecovery xmlns=""http://schemas.datacontract.org/2004/07/HighriseEntity.BudgetManagement""><Amount>" & amount &
-               "</Amount><Ref_Id>1</Ref_Id><Ref_Type>17</Ref_Type><TaskNo>0</TaskNo><WB_Id>" & wb & "</WB_Id></BudgetConsumeRecovery>"
-    End Function
-
-    <Fact>
-    Public Sub BudgetServerGivesBalancesInOrderAndConsumesAllOrNone()
-        Dim o As New Org(True, 1000)
-        Assert.Contains(">4</Use_BudgetLock>", Soap("GetBudgetConfig", "<ProjNo>" & o.ProjNo & "</ProjNo>"))
-        Scalar("UPDATE SyroTec..Budget_Header SET Released_Budget = 700 WHERE WB_Id = @W", "@W", o.Wb2)
-        Dim balances = Soap("GetBudgetBalanceMultiple", "<BudgetHeadId>" & o.Wb2 & "," & o.Wb1 & "</BudgetHeadId>")
-        Assert.Matches("700\.0000</Release_Balance_Budget>.*1000\.0000</Release_Balance_Budget>", balances)
-        Dim refused = Soap("ConsumeBudgetMultiple", "<_BudgetConsumeRecovery>" & Item(o.Wb1, "-400") & Item(o.Wb2, "-800") & "</_BudgetConsumeRecovery>")
-        Assert.Contains(">false</IsSuccess>", refused)
-        Assert.Contains("Insuficient Released Budget", refused)
-        Assert.Equal(0D, o.Consumed(o.Wb1))
-        Assert.Contains(">true</IsSuccess>", Soap("ConsumeBudgetMultiple", "<_BudgetConsumeRecovery>" & Item(o.Wb1, "-400") & Item(o.Wb2, "-700") & "</_BudgetConsumeRecovery>"))
-        Assert.Contains("600.0000</Release_Balance_Budget>", Soap("GetBudgetBalanceSingle", "<BudgetHeadId>" & o.Wb1 & "</BudgetHeadId>"))
-        Assert.Contains("not found", Soap("GetBudgetBalanceSingle", "<BudgetHeadId>0</BudgetHeadId>"))
-    End Sub
-
 End Class

@@ -7,7 +7,6 @@ Public Class CalendarExtender
     Public Property PopupButtonID As String
     Public Property PopupPosition As CalendarPosition
     Public Property CssClass As String
-    Public Property TodaysDateFormat As String
 End Class
 
 Public Enum CalendarPosition

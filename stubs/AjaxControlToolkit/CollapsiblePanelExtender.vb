@@ -1,7 +1,6 @@
 ' Stands in for AjaxControlToolkit.CollapsiblePanelExtender. The TargetControlID panel is rendered hidden
 ' (display:none) while collapsed; ClientState ("true"/"false"), when set, wins over Collapsed as the toolkit's
-' client state does. TextLabelID and ImageControlID get the text and image of the state. In the browser a click on
-' CollapseControlID/ExpandControlID toggles the panel.
+' client state does. In the browser a click on CollapseControlID/ExpandControlID toggles the panel.
 Public Class CollapsiblePanelExtender
     Inherits ExtenderControlBase
 
@@ -25,19 +24,8 @@ Public Class CollapsiblePanelExtender
 
     Public Property CollapseControlID As String
     Public Property ExpandControlID As String
-    Public Property TextLabelID As String
-    Public Property CollapsedText As String
-    Public Property ExpandedText As String
     Public Property ImageControlID As String
-    Public Property CollapsedImage As String
-    Public Property ExpandedImage As String
-    Public Property CollapsedSize As Integer = -1
-    Public Property ExpandedSize As Integer = -1
-    Public Property ExpandDirection As String
-    Public Property AutoCollapse As Boolean
     Public Property AutoExpand As Boolean
-    Public Property ScrollContents As Boolean
-    Public Property SuppressPostBack As Boolean
 
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)
@@ -48,11 +36,7 @@ Public Class CollapsiblePanelExtender
         If style IsNot Nothing Then
             If isCollapsed Then style("display") = "none" Else style.Remove("display")
         End If
-        Dim label As ITextControl = TryCast(FindControlByID(TextLabelID), ITextControl)
-        If label IsNot Nothing Then label.Text = If(isCollapsed, CollapsedText, ExpandedText)
-        Dim img As Image = TryCast(FindControlByID(ImageControlID), Image)
-        If img IsNot Nothing AndAlso Not String.IsNullOrEmpty(If(isCollapsed, CollapsedImage, ExpandedImage)) Then img.ImageUrl = If(isCollapsed, CollapsedImage, ExpandedImage)
-        Dim toggle As String = "var p=document.getElementById('" & target.ClientID & "');p.style.display=p.style.display=='none'?'':'none';" & If(SuppressPostBack, "return false;", "")
+        Dim toggle As String = "var p=document.getElementById('" & target.ClientID & "');p.style.display=p.style.display=='none'?'':'none';"
         SetAttribute(FindControlByID(CollapseControlID), "onclick", toggle)
         If ExpandControlID <> CollapseControlID Then SetAttribute(FindControlByID(ExpandControlID), "onclick", toggle)
     End Sub

@@ -6,7 +6,6 @@ Public MustInherit Class ExtenderControlBase
     Inherits Control
 
     Public Property TargetControlID As String
-    Public Property BehaviorID As String
     Public Property Enabled As Boolean = True
 
     ' Looks for the control in this extender's naming container and in each one above it, as the toolkit does.

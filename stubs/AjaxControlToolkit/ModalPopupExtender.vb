@@ -1,21 +1,14 @@
 ' Stands in for AjaxControlToolkit.ModalPopupExtender. The control named by PopupControlID is shown (display:block,
 ' in the page's flow, no background layer) in the response in which Show() was called, and rendered hidden
 ' (display:none) otherwise. In the browser a click on the TargetControlID control shows it and a click on the
-' OkControlID or CancelControlID control hides it without a postback.
+' CancelControlID control hides it without a postback.
 Public Class ModalPopupExtender
     Inherits ExtenderControlBase
 
     Private _shown As Boolean
 
     Public Property PopupControlID As String
-    Public Property BackgroundCssClass As String
-    Public Property OkControlID As String
     Public Property CancelControlID As String
-    Public Property OnOkScript As String
-    Public Property OnCancelScript As String
-    Public Property PopupDragHandleControlID As String
-    Public Property DropShadow As Boolean
-    Public Property Drag As Boolean
     Public Property X As Integer = -1
     Public Property Y As Integer = -1
 
@@ -35,7 +28,6 @@ Public Class ModalPopupExtender
         If style IsNot Nothing Then style("display") = If(_shown, "block", "none")
         Dim element As String = "document.getElementById('" & popup.ClientID & "').style.display="
         SetAttribute(FindControlByID(TargetControlID), "onclick", element & "'block';return false;")
-        SetAttribute(FindControlByID(OkControlID), "onclick", element & "'none';" & OnOkScript & ";return false;")
-        SetAttribute(FindControlByID(CancelControlID), "onclick", element & "'none';" & OnCancelScript & ";return false;")
+        SetAttribute(FindControlByID(CancelControlID), "onclick", element & "'none';return false;")
     End Sub
 End Class

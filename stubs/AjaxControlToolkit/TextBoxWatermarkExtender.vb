@@ -4,7 +4,6 @@ Public Class TextBoxWatermarkExtender
     Inherits ExtenderControlBase
 
     Public Property WatermarkText As String
-    Public Property WatermarkCssClass As String
 
     Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
         MyBase.OnPreRender(e)

@@ -15,11 +15,6 @@ Namespace CrystalDecisions.Web
         Public Property ParameterFieldInfo As ParameterFields
         Public Property HasCrystalLogo As Boolean = True
         Public Property HasToggleGroupTreeButton As Boolean = True
-        Public Property DisplayToolbar As Boolean = True
-        Public Property DisplayGroupTree As Boolean = True
-        Public Property AutoDataBind As Boolean
-        Public Property EnableDatabaseLogonPrompt As Boolean = True
-        Public Property EnableParameterPrompt As Boolean = True
 
         ' Nothing is cached, so there is nothing to refresh.
         Public Sub RefreshReport()
