@@ -58,6 +58,38 @@ window.addEventListener('load', function () {
     LoadMenu();
 });
 
+// PageCall(url, data, done): POSTs data as JSON to a WebMethod ('Page.aspx/Name') and hands done the answer's "d",
+// itself parsed when the method answers JSON text.
+function PageCall(url, data, done) {
+    var request = new XMLHttpRequest();
+    request.open('POST', url);
+    request.setRequestHeader('Content-Type', 'application/json; charset=utf-8');
+    request.onload = function () {
+        if (request.status !== 200) { MsgBox('error', url + ': ' + request.status); return; }
+        var d = JSON.parse(request.responseText).d;
+        if (typeof d === 'string') { try { d = JSON.parse(d); } catch (e) { } }
+        done(d);
+    };
+    request.send(JSON.stringify(data || {}));
+}
+
+// FillList(idEnd, rows, text, value, hiddenIdEnd): the drop-down whose id ends in idEnd gets "--Select--" and one option a
+// row; with hiddenIdEnd, the hidden field the page's code reads takes each choice, and the value it already holds (after
+// a postback) is chosen again.
+function FillList(idEnd, rows, text, value, hiddenIdEnd) {
+    var list = document.querySelector('select[id$="' + idEnd + '"]');
+    if (!list) return null;
+    var hidden = hiddenIdEnd ? document.querySelector('[id$="' + hiddenIdEnd + '"]') : null;
+    list.options.length = 0;
+    list.options.add(new Option('--Select--', '0'));
+    for (var i = 0; i < (rows || []).length; i++) list.options.add(new Option(rows[i][text], rows[i][value]));
+    if (hidden) {
+        if (hidden.value) list.value = hidden.value;
+        if (!list.onchangeCopies) { list.addEventListener('change', function () { hidden.value = list.value; }); list.onchangeCopies = true; }
+    }
+    return list;
+}
+
 // labour_master.aspx: SetMode() after opening or saving a record, SetCancel() after cancelling an edit. The page
 // keeps its mode on the server (which panel is visible), so nothing is left to do in the browser.
 function SetMode() {
