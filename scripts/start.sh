@@ -30,7 +30,8 @@ start_db() {
     mariadb-install-db --user=root --datadir="$DB/data" --auth-root-authentication-method=normal \
       --skip-test-db --lower-case-table-names=1 > "$RUN/db-install.log" 2>&1
   fi
-  mariadbd --no-defaults --user=root --datadir="$DB/data" --socket="$RUN/mysqld.sock" --port=$DB_PORT \
+  mkdir -p "$RUN/tmp"
+  mariadbd --no-defaults --user=root --datadir="$DB/data" --tmpdir="$RUN/tmp" --socket="$RUN/mysqld.sock" --port=$DB_PORT \
     --bind-address=127.0.0.1 --pid-file="$RUN/mysqld.pid" --skip-log-bin --lower-case-table-names=1 \
     --log-bin-trust-function-creators=1 > "$RUN/db.log" 2>&1 &
   echo $! > "$RUN/db.pid"
