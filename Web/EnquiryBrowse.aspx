@@ -2,6 +2,7 @@
 <%@ Register Src="~/UserControls/WBSTreePopup.ascx" TagName="WBSTreePopup" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/enquiry.js" type="text/javascript"></script>
     <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>
     <asp:UpdatePanel ID="UpdatePanel2" runat="server">
         <ContentTemplate>
@@ -82,18 +83,18 @@
             <asp:HyperLink ID="HiddenModalSearchPopupLink11" runat="server" NavigateUrl="#" />
             <ajaxToolkit:ModalPopupExtender ID="modelPopWorkOrderList" runat="server" TargetControlID="HiddenModalSearchPopupLink11" PopupControlID="pnlFloatTo" CancelControlID="LinkButton1" />
             <asp:Panel ID="pnlFloatTo" runat="server">
-                Float enquiry <asp:Label ID="hdfilterEnquiryNo" runat="server" /> <asp:Label ID="hdfilterEnquiryId" runat="server" Visible="false" />
+                Float enquiry <asp:Label ID="hdfilterEnquiryNo" runat="server" /> <asp:Label ID="hdfilterEnquiryId" runat="server" Style="display:none" />
                 <asp:LinkButton ID="LinkButton1" runat="server" Text="Close" CausesValidation="false" />
                 Labour category <asp:DropDownList ID="ddlLabourCat" runat="server" />
                 Contractor <asp:DropDownList ID="ddlContractorname" runat="server" />
                 <asp:Button ID="floatbtnserach" runat="server" Text="Search" CausesValidation="false" />
-                <asp:Button ID="imagebuttonPrint" runat="server" Text="Print" CausesValidation="false" OnClientClick="return false;" />
+                <asp:Button ID="imagebuttonPrint" runat="server" Text="Print" CausesValidation="false" OnClientClick="return EnquiryFloatPrint();" />
                 <asp:GridView ID="gvfloat" runat="server" AutoGenerateColumns="false" ShowHeaderWhenEmpty="true">
                     <Columns>
                         <asp:TemplateField><ItemTemplate><asp:CheckBox ID="chkListContractor" runat="server" /></ItemTemplate></asp:TemplateField>
                         <asp:TemplateField HeaderText="Contractor">
                             <ItemTemplate>
-                                <asp:Label ID="lblContractorNo" runat="server" Text='<%# Eval("Contractor_Id") %>' Visible="false" />
+                                <asp:Label ID="lblContractorNo" runat="server" Text='<%# Eval("Contractor_Id") %>' Style="display:none" />
                                 <%# Eval("Contractor_Name") %>
                             </ItemTemplate>
                         </asp:TemplateField>

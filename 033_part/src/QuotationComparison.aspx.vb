@@ -306,6 +306,7 @@ Partial Public Class QuotationComparison
             ' from it during binding.
             gvcompheader = datasetobj.Tables(1)
             gvComparison.DataBind()
+            gvComparison_RowDataBound(gvComparison, New GridViewRowEventArgs(gvComparison.FooterRow))
             btnSave.Enabled = True
             ScriptManager.RegisterStartupScript(Me, Me.GetType, "text", "BindTaxDetails()", True)
         Catch ex As Exception
@@ -344,6 +345,7 @@ Partial Public Class QuotationComparison
                 gvComparison.DataSource = datasetobj.Tables(0)
                 gvcompheader = datasetobj.Tables(1)
                 gvComparison.DataBind()
+                gvComparison_RowDataBound(gvComparison, New GridViewRowEventArgs(gvComparison.FooterRow))
 
             End If
         Catch ex As Exception
@@ -461,6 +463,7 @@ Partial Public Class QuotationComparison
                 gvComparison.DataSource = ds.Tables(0)
                 gvcompheader = ds.Tables(1)
                 gvComparison.DataBind()
+                gvComparison_RowDataBound(gvComparison, New GridViewRowEventArgs(gvComparison.FooterRow))
                 btnSave.Enabled = False
 
             Else
@@ -507,7 +510,8 @@ Partial Public Class QuotationComparison
             Dim amount6 As Decimal = New Decimal()
 
             ' Totals are recomputed from every bound row on each row event, but only the footer
-            ' uses them. The footer is bound last, so all data rows exist by then.
+            ' uses them. Mono's GridView fills Rows only after DataBind, so the footer is totalled
+            ' again by one call after each binding.
             For Each grow As GridViewRow In gvComparison.Rows
 
                 'Slab 1

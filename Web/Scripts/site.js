@@ -126,10 +126,6 @@ window.addEventListener('load', function () {
 // DocumentUpload.ascx: the download link's click goes on to its postback.
 function ReturnDocuments() { return true; }
 
-// BindTaxDetails(): Quotation.aspx's tax drop-downs are bound by the server; nothing more to do in the browser.
-function BindTaxDetails() {
-}
-
 // LabourRateMaster.aspx: a drop-down's choice copied into the hidden field (id ending in idEnd) the page's code reads.
 function CopyTo(idEnd, value) {
     var field = document.querySelector('[id$="' + idEnd + '"]');
