@@ -1,4 +1,4 @@
-// Enquiries and quotations (EnquiryGeneration, EnquiryBrowse, Quotation, QuotationComparison, QuotationComparisonBrowse):
+// Enquiries and quotations (EnquiryGeneration, EnquiryBrowse, Quotation, QuotationBrowse, QuotationComparison, QuotationComparisonBrowse):
 // the pickers filled from the WebMethods that answer their lists, each choice copied into the hidden field the page's
 // code reads; Quotation's line tax (BindTaxDetails); the float and comparison prints.
 
@@ -30,6 +30,8 @@ var EnqPages = {
     // Quotation: the contractors are those the chosen enquiry was floated to.
     'quotation.aspx': { ddlFilterLibNo: EnqWith(EnqLibrary, { then: ['ddlEnquiryNo'] }), ddlEnquiryNo: EnqWith(EnqEnquiry, { then: ['ddlFilterContractor'] }),
         ddlFilterContractor: EnqWith(EnqContractor, { url: '/Quotation.aspx/GetContractorListEnqWISE', args: function () { return { EnquiryId: EnqInt('hdEnquiryNo') }; } }) },
+    'quotationbrowse.aspx': { ddlFilterLibNo: EnqWith(EnqLibrary, { then: ['ddlEnquiryNo', 'ddlLabourCat', 'ddlLabour'] }), ddlEnquiryNo: EnqEnquiry, ddlFilterContractor: EnqContractor,
+        ddlLabourCat: EnqWith(EnqCategory, { then: ['ddlLabour'] }), ddlLabour: EnqLabour },
     'quotationcomparison.aspx': { ddlFilterLibNo: EnqWith(EnqLibrary, { then: ['ddlEnquiryNo', 'ddlLabourCategory'] }), ddlProject: EnqWith(EnqProject, { then: ['ddlQuotNo'] }),
         ddlEnquiryNo: EnqEnquiry, ddlLabourCategory: EnqCategory, ddlQuotNo: EnqComparison('hdQuotNo') },
     'quotationcomparisonbrowse.aspx': { ddlFilterLibNo: EnqWith(EnqLibrary, { then: ['ddlLabourCategory', 'ddlLabour'] }), ddlProject: EnqWith(EnqProject, { then: ['ddlCompareId'] }),
