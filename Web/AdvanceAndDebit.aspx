@@ -2,6 +2,7 @@
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/SearchModalPopup.ascx" TagName="SearchModalPopup" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+<script src="/Scripts/wc.js" type="text/javascript"></script>
 <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>
 <asp:UpdatePanel ID="UpPaymentSchedule" runat="server">
 <ContentTemplate>
@@ -49,7 +50,7 @@
         <asp:CheckBox ID="chkUnbilledOnly" runat="server" Text="Unbilled only" />
         <asp:CheckBox ID="chkNormalOnly" runat="server" Text="Not deleted only" />
         <asp:Button ID="imgbtnRefresh" runat="server" Text="Show" />
-        <asp:Button ID="imgbtnReset" runat="server" Text="Reset" />
+        <asp:Button ID="imgbtnReset" runat="server" Text="Reset" OnClientClick="return WCReset();" />
     </asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtenderFilter" runat="server" TargetControlID="pnlAdd" ExpandControlID="pnlAddHead" CollapseControlID="pnlAddHead" />
 
@@ -58,7 +59,7 @@
         <asp:Button ID="btnUpdateStatus" runat="server" Text="Approve" />
         <asp:Button ID="btnDelete" runat="server" Text="Delete" />
         <span id="iBtnPrint" runat="server"></span>
-        <asp:Button ID="btnPrint" runat="server" Text="Print" OnClientClick="return false;" />
+        <asp:Button ID="btnPrint" runat="server" Text="Print" OnClientClick="return AdvanceAndDebitPrint();" />
         <span id="iBtnExcel" runat="server"></span>
         <asp:Button ID="btnExcel" runat="server" Text="Excel" OnClientClick="AdvanceAndDebitExcel(); return false;" />
         <uc:Pager ID="GridViewPager" runat="server" />

@@ -2,6 +2,7 @@
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/measurementbook.ascx" TagName="MeasurementBook" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/wc.js" type="text/javascript"></script>
     <asp:HiddenField ID="hdProjectSearchType" runat="server" />
     <asp:HiddenField ID="hdContractorSearchType" runat="server" />
     <asp:HiddenField ID="hdWOSearchType" runat="server" />
@@ -47,7 +48,7 @@
             <asp:ListItem Value="2">Unapproved</asp:ListItem>
         </asp:RadioButtonList>
         <asp:Button ID="imgbtnRefresh" runat="server" Text="Refresh" />
-        <asp:Button ID="imgbtnReset" runat="server" Text="Reset" />
+        <asp:Button ID="imgbtnReset" runat="server" Text="Reset" OnClientClick="return WCReset();" />
     </asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtenderFilter" runat="server" TargetControlID="pnlAdd" />
 

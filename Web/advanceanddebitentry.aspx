@@ -1,6 +1,7 @@
 <%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Culture="en-GB" Inherits="AdvanceandDebitEntry" %>
 <%@ Register Src="~/UserControls/SearchModalPopup.ascx" TagName="SearchModalPopup" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+<script src="/Scripts/wc.js" type="text/javascript"></script>
 <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>
 <asp:UpdatePanel ID="UpPaymentSchedule" runat="server">
 <ContentTemplate>
@@ -19,7 +20,7 @@
         <span id="liExecutedby" runat="server" visible="false"><asp:Label ID="Lbl_ExecBy" runat="server" />
             <asp:DropDownList ID="ddlExecutedBy" runat="server" onchange="document.querySelector('[id$=hdExecby]').value = this.value" /></span>
         <asp:Button ID="imgbtnRefresh" runat="server" Text="Show" />
-        <asp:Button ID="ImgbtnReset" runat="server" Text="Reset" />
+        <asp:Button ID="ImgbtnReset" runat="server" Text="Reset" OnClientClick="return WCReset();" />
     </asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtenderFilter" runat="server" TargetControlID="pnlAdd" ExpandControlID="pnlAddHead" CollapseControlID="pnlAddHead" />
 

@@ -141,7 +141,7 @@ Public Class WorkCompletionBrowse
             ElseIf dtProcessList.Rows(0)("right") = 0 Then
                 imgbtnApprove.Enabled = False
             Else
-                imgbtnApprove.Enabled = False
+                imgbtnApprove.Enabled = True
             End If
 
             If hdnSearchList.Value <> "-1" Then
@@ -268,7 +268,7 @@ Public Class WorkCompletionBrowse
                 json = "{""Result"":""Success"",""Code"":""1"",""Data"":" + JsonConvert.SerializeObject(fullURL) + "}"
 
             Else
-                json = "{""Result"":""Success"",""Code"":""0"",""Data"":""}"
+                json = "{""Result"":""Success"",""Code"":""0"",""Data"":""""}"
             End If
         Catch ex As Exception
             json = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
@@ -422,7 +422,7 @@ Public Class WorkCompletionBrowse
 
                     End If
                     GridViewPager.PagerRecordCount = total_rows
-                    imgbtnApprove.Visible = False
+                    imgbtnApprove.Visible = True
                     gvWCBrowse.DataSource = objds.Tables(0)
                     gvWCBrowse.DataBind()
                     gvWCBrowse.HeaderRow.TableSection = TableRowSection.TableHeader
