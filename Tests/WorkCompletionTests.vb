@@ -19,11 +19,11 @@ Public Class WorkCompletionTests
 
         Public Sub New(Optional approveRight As Boolean = True)
             Dim g = User.GUID
-            If approveRight Then Scalar("INSERT INTO AdminTool..User_Rights (RoleId, RightType, RefId, RightId, RightValue) VALUES (@R, 14, 0, 126, 1)", "@R", User.RoleId)
             LibNo = CInt(Scalar("INSERT INTO HighrisePurchase..Library (GUID, Lib_Name) VALUES (@G, 'Lib'); SELECT MAX(Lib_No) FROM HighrisePurchase..Library WHERE GUID = @G", "@G", g))
             Mason = CInt(Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name) VALUES (@L, 'Mason'); SELECT MAX(Labour_No) FROM SyroTec..Labour WHERE Lib_No = @L", "@L", LibNo))
             Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name) VALUES (@L, 'Helper')", "@L", LibNo)
             ProjNo = CInt(Scalar("INSERT INTO SyroTec..Project (GUID, Projnm, Lib_No) VALUES (@G, 'Tower', @L); SELECT MAX(Projno) FROM SyroTec..Project WHERE GUID = @G", "@G", g, "@L", LibNo))
+            If approveRight Then Scalar("INSERT INTO AdminTool..User_Rights (RoleId, RightType, RefId, RightId, RightValue) VALUES (@R, 14, @P, 126, 1)", "@R", User.RoleId, "@P", ProjNo)
             Dim task = CInt(Scalar("INSERT INTO SyroTec..Task (ProjNO, Tree_Id, tasknm) VALUES (@P, '1.1', 'Footings'); SELECT MAX(taskno) FROM SyroTec..Task WHERE ProjNO = @P", "@P", ProjNo))
             ContNo = CInt(Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm) VALUES (@G, 'Alpha Builders'); SELECT MAX(contno) FROM HighriseContracting..Contractor WHERE GUID = @G", "@G", g))
             WoSrNo = "WO-" & g
@@ -42,10 +42,11 @@ Public Class WorkCompletionTests
                                "@D", WoDetail, "@P", Ps1, "@Q", qty, "@C", ContNo))
         End Function
 
-        ''' <summary>The project's completions of the last days (Refresh with the filter's hidden fields as the pickers set them).</summary>
-        Public Function Browse() As String
+        ''' <summary>The project's completions of the last days (Refresh with the filter's hidden fields as the pickers set them),
+        ''' of the work order when one is picked.</summary>
+        Public Function Browse(Optional wo As Integer = 0) As String
             Return Site.PostBack(Page, Site.GetPage(Page), New Dictionary(Of String, String) From {
-                {C & "hdProjNo", CStr(ProjNo)}, {C & "txtFromDate", Day(-2)}, {C & "txtToDate", Day(1)},
+                {C & "hdProjNo", CStr(ProjNo)}, {C & "hdWONo", CStr(wo)}, {C & "hdnSearchList", "27|" & wo}, {C & "txtFromDate", Day(-2)}, {C & "txtToDate", Day(1)},
                 {C & "rdbtnStatuslst", "2"}, {C & "imgbtnRefresh", "Refresh"}})
         End Function
 
@@ -102,10 +103,14 @@ Public Class WorkCompletionTests
         Assert.NotEqual("", RowOf(grid, org.Wc2))
     End Sub
 
+    ''' <summary>The enabled Approve link of the result (a holder of right 126 on the project).</summary>
+    Private Const ApproveLink As String = "imgbtnApprove"" href=""javascript:__doPostBack"
+
     <Fact>
     Public Sub Approve_ApprovesTheSelectedCompletions()
         Dim org As New Org()
         Dim page = org.Browse()
+        Assert.Contains(ApproveLink, page)
         org.Post(page, New Dictionary(Of String, String) From {{C & "gvWCBrowse$" & RowOf(page, org.Wc1) & "$cbSelect", "on"}}, C & "imgbtnApprove")
         Assert.Equal(1, org.Status(org.Wc1))
         Assert.Equal(0, org.Status(org.Wc2))
@@ -126,6 +131,7 @@ Public Class WorkCompletionTests
     Public Sub Approve_NeedsTheApproveRight()
         Dim org As New Org(approveRight:=False)
         Dim page = org.Browse()
+        Assert.DoesNotContain(ApproveLink, page)
         org.Post(page, New Dictionary(Of String, String) From {{C & "gvWCBrowse$" & RowOf(page, org.Wc1) & "$cbSelect", "on"}}, C & "imgbtnApprove")
         Assert.Equal(0, org.Status(org.Wc1))
     End Sub
@@ -196,7 +202,8 @@ Public Class WorkCompletionTests
     <Fact>
     Public Sub UpdateProgress_SplitsTheStageByTheCompletedPart()
         Dim org As New Org()
-        Dim page = org.Browse()
+        Dim page = org.Browse(org.WoNo)
+        Assert.Contains(C & "btnUpdatePR", page)
         org.Post(page, New Dictionary(Of String, String) From {{C & "gvWCBrowse$" & RowOf(page, org.Wc1) & "$cbSelect", "on"}, {C & "btnUpdatePR", "Update payment schedule"}})
         ' 6 of 10 units done on the 90% stage: the stage becomes 54% and a new stage holds the other 36%.
         Assert.Equal(54.0, CDbl(Scalar("SELECT PS_Percent FROM HighriseContracting..Payment_Schedule WHERE PS_Id = @P", "@P", org.Ps1)))
@@ -206,6 +213,7 @@ Public Class WorkCompletionTests
     <Fact>
     Public Sub WebMethods_ListTheLabourAndWorkOrders()
         Dim org As New Org()
+        Assert.Contains("\""Lib_No\"":" & org.LibNo, org.Site.PostJson("accountslinkages.aspx/GetProjectList", "{}"))
         Dim labour = org.Site.PostJson(Page & "/GETLabour", "{""ProjNo"":" & org.ProjNo & ",""Libno"":" & org.LibNo & "}")
         Assert.Contains("Mason", labour)
         Assert.Contains("Helper", labour)
@@ -217,7 +225,7 @@ Public Class WorkCompletionTests
     Public Sub Print_HandsTheViewerTheFilter()
         Dim org As New Org()
         Dim result = org.Site.PostJson(Page & "/printAll", "{""URLstring"":""FileName=WC Browse&Projectno=" & org.ProjNo & """}")
-        Assert.Contains("""Code"":""0""", WebUtility.HtmlDecode(result).Replace("\""", """"))
+        Assert.Contains("""Code"":""0"",""Data"":""""}", WebUtility.HtmlDecode(result).Replace("\""", """"))
     End Sub
 
     <Fact>
