@@ -2,8 +2,8 @@
 CREATE DATABASE IF NOT EXISTS AdminTool;
 USE AdminTool;
 
--- Modules (SP_Web_GetModules, AdminConfigService). Virtual_Directory "." is the site root: this site serves the
--- admin module's pages it uses (101: Login.aspx, Resources/Scripts) and Contracting (106) from one folder.
+-- Modules (SP_Web_GetModules, AdminConfigService). Each module is its own application: the admin module (101: login,
+-- session-ended and change-password pages) under /Highrise/, Contracting (106) at the site root (".").
 -- Landing pages as Constants names them; the encrypted hand-over follows the "?".
 CREATE TABLE Modules (
   Module_Id INT NOT NULL PRIMARY KEY,
@@ -12,7 +12,7 @@ CREATE TABLE Modules (
   Landing_Page VARCHAR(200) NULL
 );
 INSERT INTO Modules (Module_Id, Module_Name, Virtual_Directory, Landing_Page) VALUES
-  (101, 'Admin Tool', '.', 'Home.aspx?'),
+  (101, 'Admin Tool', 'Highrise', 'Home.aspx?'),
   (106, 'Contracting', '.', 'Default.aspx?');
 
 -- Organisations (GUID): Group_Code is the organisation code typed at login.

@@ -8,8 +8,8 @@ Public Class StartTests
 
     ' Logs in on a fresh login page; returns the page that answers.
     Private Shared Function LogIn(site As SiteClient, org As String, user As String, password As String) As String
-        Dim page = site.GetPage("Login.aspx")
-        Return site.PostBack("Login.aspx", page, New Dictionary(Of String, String) From {
+        Dim page = site.GetPage("Highrise/Login.aspx")
+        Return site.PostBack("Highrise/Login.aspx", page, New Dictionary(Of String, String) From {
             {"txtOrgCode", org}, {"ddlModule", "106"}, {"Login1$UserName", user}, {"Login1$Password", password},
             {"Login1$LoginButton", "Log in"}, {"hdAuthKey", "fp-login"}})
     End Function
@@ -39,11 +39,22 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub OpeningLoginLeavesTheModulePagesOnTheirDatabase()
+        Dim user As New TestUser()
+        Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm, PANNo, Organization_Type_ID, Group_Id) VALUES (@G, 'Gamma Civil', 'GAM1', 2, 0)", "@G", user.GUID)
+        Dim site = user.SignedIn()
+        LogIn(New SiteClient(), user.OrgCode, "nobody", "x")
+        Assert.Contains("Gamma Civil", site.PostJson("Contractor.aspx/BindContractor", "{}"))
+        site.GetPage("Login.aspx")
+        Assert.Equal("/Highrise/Login.aspx", site.LastUrl.AbsolutePath)
+    End Sub
+
+    <Fact>
     Public Sub ResetPasswordSetsTheDefaultPassword()
         Dim user As New TestUser()
         Dim site As New SiteClient()
-        Dim page = site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String), "lnkReset")
-        page = site.PostBack("Login.aspx", page, New Dictionary(Of String, String) From {{"txtUserName", user.Name}, {"btnReset", "Reset password"}})
+        Dim page = site.PostBack("Highrise/Login.aspx", site.GetPage("Highrise/Login.aspx"), New Dictionary(Of String, String), "lnkReset")
+        page = site.PostBack("Highrise/Login.aspx", page, New Dictionary(Of String, String) From {{"txtUserName", user.Name}, {"btnReset", "Reset password"}})
         Assert.Contains("Your New Password is &#39;Welcome@123&#39;", page)
         Assert.Equal("V2VsY29tZUAxMjM=", Scalar("SELECT Password FROM AdminTool..aspnet_Membership WHERE UserId = @UserId", "@UserId", user.UserId))
     End Sub
@@ -51,16 +62,16 @@ Public Class StartTests
     <Fact>
     Public Sub AgreementWithoutConsentKeepsTheUserOnTheLoginPage()
         Dim site As New SiteClient()
-        Dim page = site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String), "lnkContinue")
-        Assert.EndsWith("/Login.aspx", site.LastUrl.AbsolutePath)
+        Dim page = site.PostBack("Highrise/Login.aspx", site.GetPage("Highrise/Login.aspx"), New Dictionary(Of String, String), "lnkContinue")
+        Assert.Equal("/Highrise/Login.aspx", site.LastUrl.AbsolutePath)
         Assert.Contains("Login1$UserName", page)
     End Sub
 
     <Fact>
     Public Sub PasswordExpiryPromptsChangeGoesToTheAdminModule()
         Dim site As New SiteClient(followRedirects:=False)
-        site.PostBack("Login.aspx", site.GetPage("Login.aspx"), New Dictionary(Of String, String) From {{"txtOrgCode", "ORG1"}}, "lnkNo")
-        Assert.Equal("/" & TestUser.Encrypt("AC=InActive&M=101&U=&C=ORG1"), site.LastUrl.AbsolutePath)
+        site.PostBack("Highrise/Login.aspx", site.GetPage("Highrise/Login.aspx"), New Dictionary(Of String, String) From {{"txtOrgCode", "ORG1"}}, "lnkNo")
+        Assert.Equal("/Highrise/" & TestUser.Encrypt("AC=InActive&M=101&U=&C=ORG1"), site.LastUrl.AbsolutePath)
     End Sub
 
     <Fact>
@@ -100,7 +111,7 @@ Public Class StartTests
         Dim site = user.SignedIn()
         user.OpenLogin("10.1.2.3")
         site.GetPage("Default.aspx")
-        Assert.Contains(site.LastUrl.AbsolutePath, {"/SessionTimeout.aspx", "/Login.aspx"})
+        Assert.Contains(site.LastUrl.AbsolutePath, {"/Highrise/SessionTimeout.aspx", "/Highrise/Login.aspx"})
         Assert.Equal("?LogKillSession=True", site.LastUrl.Query)
     End Sub
 
@@ -110,7 +121,7 @@ Public Class StartTests
         Dim site = user.SignedIn()
         Scalar("UPDATE AdminTool..User_Logs SET Login_Status = 0 WHERE UserId = @UserId", "@UserId", user.UserId)
         site.GetPage("Default.aspx")
-        Assert.Contains(site.LastUrl.AbsolutePath, {"/SessionTimeout.aspx", "/Login.aspx"})
+        Assert.Contains(site.LastUrl.AbsolutePath, {"/Highrise/SessionTimeout.aspx", "/Highrise/Login.aspx"})
     End Sub
 
     <Fact>
@@ -119,7 +130,7 @@ Public Class StartTests
         Dim site = user.SignedIn()
         Dim page = site.GetPage("Default.aspx")
         site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "LoginStatus1"))
-        Assert.Equal("/Login.aspx", site.LastUrl.AbsolutePath)
+        Assert.Equal("/Highrise/Login.aspx", site.LastUrl.AbsolutePath)
         Assert.Equal("Manual Logout", Scalar("SELECT Remarks FROM AdminTool..User_Logs WHERE Log_Id = @LogID AND Login_Status = 0", "@LogID", user.LogID))
     End Sub
 
@@ -129,7 +140,7 @@ Public Class StartTests
         Dim site = user.SignedIn()
         Dim page = site.GetPage("Default.aspx")
         site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "lnkChangePwd"))
-        Assert.Equal("/Login.aspx", site.LastUrl.AbsolutePath)
+        Assert.Equal("/Highrise/Login.aspx", site.LastUrl.AbsolutePath)
         Assert.Equal("?" & TestUser.Encrypt("AC=Active&M=101"), site.LastUrl.Query)
     End Sub
 

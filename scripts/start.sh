@@ -1,6 +1,9 @@
 #!/bin/bash
 # The program's start: MariaDB (data in .db/, schema from Database/ on a fresh folder), the SQL Server stand-in,
-# fastcgi-mono-server4 serving Web/ and nginx on 127.0.0.1.
+# fastcgi-mono-server4 serving two applications and nginx on 127.0.0.1:
+#   /           Contracting (module 106): Web/ (also under /HighriseContracting/)
+#   /Highrise/  the admin module (101): login (Web/Login.aspx) and the stand-ins of its own pages (stubs/AdminModule),
+#               from .run/Highrise; /Login.aspx redirects there. Each application has its own data-layer connection.
 #   bash scripts/start.sh        start all, print the URL, stop all on Ctrl-C
 #   bash scripts/start.sh up     start all in the background (the tests use this)
 #   bash scripts/start.sh down   stop what 'up' started
@@ -67,8 +70,12 @@ start_site() {
 <configuration><dllmap dll="fpm_helper" target="libfpm_helper.so"/>
 <runtime><legacyUnhandledExceptionPolicy enabled="1"/></runtime></configuration>
 CONF
+  # The admin module's folder: login and what it links from Web/, the admin module's stand-in pages from stubs/.
+  rm -rf "$RUN/Highrise"; mkdir -p "$RUN/Highrise"
+  for f in bin Web.config Login.aspx Scripts Resources Images; do ln -s "$ROOT/Web/$f" "$RUN/Highrise/$f"; done
+  ln -s "$ROOT"/stubs/AdminModule/* "$RUN/Highrise/"
   (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/tools:$PATH" MONO_IOMAP=all mono "$RUN/fastcgi/fastcgi-mono-server4.exe" \
-    --applications=/:"$ROOT/Web" --socket=tcp:127.0.0.1:$FCGI_PORT --loglevels=Standard) > "$RUN/fcgi.log" 2>&1 &
+    --applications=/Highrise:"$RUN/Highrise",/:"$ROOT/Web" --socket=tcp:127.0.0.1:$FCGI_PORT --loglevels=Standard) > "$RUN/fcgi.log" 2>&1 &
   echo $! > "$RUN/fcgi.pid"
   mkdir -p "$RUN/nginx"
   cat > "$RUN/nginx/nginx.conf" <<CONF
@@ -78,6 +85,7 @@ http { access_log off; client_max_body_size 50m; client_body_temp_path $RUN/ngin
   proxy_temp_path $RUN/nginx/p; uwsgi_temp_path $RUN/nginx/u; scgi_temp_path $RUN/nginx/s;
   fastcgi_read_timeout 300s;
   server { listen 127.0.0.1:$SITE_PORT; root $ROOT/Web;
+    location ~* ^/(HighriseContracting/)?login\.aspx\$ { return 307 /Highrise/Login.aspx\$is_args\$args; }
     location /HighriseContracting/ { rewrite ^/HighriseContracting/(.*)\$ /\$1 last; }
     location / { index Default.aspx; fastcgi_index Default.aspx; fastcgi_pass 127.0.0.1:$FCGI_PORT;
       include /etc/nginx/fastcgi_params;
@@ -98,13 +106,13 @@ down() {
       rm -f "$RUN/$s.pid"
     fi
   done
-  pkill -f "fastcgi-mono-server4.exe --applications=/:$ROOT/Web " 2>/dev/null || true
+  pkill -f "fastcgi-mono-server4.exe --applications=/Highrise:$RUN/Highrise,/:$ROOT/Web " 2>/dev/null || true
 }
 
 up() {
   down
   start_db && start_tds && start_smtp && start_site || { down; exit 1; }
-  echo "The site: http://127.0.0.1:$SITE_PORT/Login.aspx"
+  echo "The site: http://127.0.0.1:$SITE_PORT/Highrise/Login.aspx (login); Contracting at http://127.0.0.1:$SITE_PORT/"
 }
 
 case "${1:-run}" in
