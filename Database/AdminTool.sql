@@ -175,7 +175,9 @@ BEGIN
 END //
 
 -- Every MainMaster page: a licence key in use elsewhere. Table 0: open logins of other users holding the key;
--- table 1: the user's open logins from another IP address or browser. Any row logs the user out.
+-- table 1: the user's open logins from another IP address. Any row logs the user out. (Login's paths write different
+-- values in Operating_System: the fingerprint on a plain login, the platform after the agreement or the old-session
+-- prompt; so that column is not compared.)
 CREATE PROCEDURE SP_Web_License_Usage_Type1(IN License_Key VARCHAR(100), IN User_Name VARCHAR(256), IN IPAddress VARCHAR(50),
   IN BrowserFingerPrintKey VARCHAR(500))
 BEGIN
@@ -183,8 +185,7 @@ BEGIN
     JOIN aspnet_Membership m ON m.UserId = u.UserId
   WHERE l.Login_Status = 1 AND m.LicenseKey = License_Key AND u.UserName <> User_Name;
   SELECT l.Log_Id, u.UserName, l.IP_Address FROM User_Logs l JOIN aspnet_Users u ON u.UserId = l.UserId
-  WHERE l.Login_Status = 1 AND u.UserName = User_Name
-    AND (l.IP_Address <> IPAddress OR l.Operating_System <> BrowserFingerPrintKey);
+  WHERE l.Login_Status = 1 AND u.UserName = User_Name AND l.IP_Address <> IPAddress;
 END //
 
 -- Reset password: the password becomes the default one that appSettings ResetPassword shows (Base64 as login sends it).
