@@ -20,7 +20,7 @@
                         <asp:BoundField DataField="Total_Percent" HeaderText="Total %" />
                         <asp:TemplateField>
                             <ItemTemplate>
-                                <asp:LinkButton ID="lnkEdit" runat="server" CommandName="Edit" Text="Edit" OnClientClick='<%# "PSTemplateEdit(" & Eval("T_Id") & ", this.parentNode.parentNode.cells[0].innerText); return false;" %>' />
+                                <asp:LinkButton ID="lnkEdit" runat="server" CommandName="Edit" Text="Edit" OnClientClick='<%# "PSTemplateEdit(" & Eval("T_Id") & ", this.parentNode.parentNode.cells[0].lastElementChild.innerText); return false;" %>' />
                                 <asp:LinkButton ID="lnkDelete" runat="server" CommandName="Delete" CommandArgument="0" Text="Delete" OnClientClick="return confirm('Delete this template?');" />
                             </ItemTemplate>
                         </asp:TemplateField>

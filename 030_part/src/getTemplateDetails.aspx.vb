@@ -80,8 +80,9 @@ Partial Public Class PaymentScheduleTemplate
             Return sRemovedOrgStaff
         Catch ex As Exception
             ' Failures come back as a normal reply with Result "Error" rather than as a server
-            ' error.
-            Dim sRemovedOrgStaff As String = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            ' error. The text is the message's first line (Mono's SqlException.Message repeats it
+            ' after a line feed), as a JSON string.
+            Dim sRemovedOrgStaff As String = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.ToString(ex.Message.Split(CChar(vbLf))(0)) & "}"
             Return sRemovedOrgStaff
         End Try
     End Function
@@ -99,7 +100,7 @@ Partial Public Class PaymentScheduleTemplate
             sRemovedOrgStaff = "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dt) & "}"
             Return sRemovedOrgStaff
         Catch ex As Exception
-            Dim sRemovedOrgStaff As String = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Dim sRemovedOrgStaff As String = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.ToString(ex.Message.Split(CChar(vbLf))(0)) & "}"
             Return sRemovedOrgStaff
         End Try
     End Function
@@ -116,7 +117,7 @@ Partial Public Class PaymentScheduleTemplate
             sRemovedOrgStaff = "{""Result"":""Success"",""Data"":""" & templateId.ToString & """}"
             Return sRemovedOrgStaff
         Catch ex As Exception
-            Dim sRemovedOrgStaff As String = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Dim sRemovedOrgStaff As String = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.ToString(ex.Message.Split(CChar(vbLf))(0)) & "}"
             Return sRemovedOrgStaff
         End Try
     End Function
@@ -229,10 +230,12 @@ Partial Public Class PaymentScheduleTemplate
 
     End Sub
     ''' <summary>
-    ''' Deletion is done in gvTemplateList_RowCommand. This handler does nothing.
+    ''' Deletion is done in gvTemplateList_RowCommand. The list is rebound here, after the grid has
+    ''' read the row of the command (Mono's GridView reads Rows(index) after RowCommand), so the
+    ''' deleted template disappears.
     ''' </summary>
     Protected Sub gvTemplateList_RowDeleting(sender As Object, e As EventArgs)
-
+        BindGrid()
     End Sub
     Protected Sub gvTemplateList_RowCommand(ByVal sender As Object, ByVal e As GridViewCommandEventArgs) Handles gvTemplateList.RowCommand
         Try
@@ -248,8 +251,6 @@ Partial Public Class PaymentScheduleTemplate
                 PSTempId = Convert.ToInt32(DirectCast(row.FindControl("lblTemplateId"), Label).Text.Trim())
                 objPSTempDL.DeletePSTemplate(PSTempId, Session("username"))
                 ShowMessage("Record Deleted Successfully!!!", "success")
-                ' The list is rebound so the deleted template disappears.
-                BindGrid()
             End If
         Catch ex As Exception
             Dim sbErrorInfo As New System.Text.StringBuilder()

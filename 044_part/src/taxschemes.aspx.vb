@@ -112,6 +112,8 @@ Partial Public Class Taxschemes
 
     Protected Sub Select_Change(ByVal sender As Object, ByVal e As EventArgs)
         Try
+            ' Mono raises SelectedNodeChanged also when the Close buttons clear the selection.
+            If tvOrganizationType.SelectedNode Is Nothing Then Exit Sub
 
             Dim dtTax As New DataTable
             TabContainer1.Tabs(1).Enabled = True
@@ -189,8 +191,8 @@ Partial Public Class Taxschemes
 
         ' The message goes inside a single-quoted JavaScript string, so apostrophes and line
         ' breaks would end or break the literal. For example, "Can't save" + vbCrLf becomes "Cant
-        ' save".
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        ' save". Mono's SqlException.Message repeats the text after a line feed: the first line is kept.
+        Message = Message.Split(CChar(vbLf))(0).Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
 
         Dim lscript As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
 
