@@ -1,5 +1,5 @@
 // Stands in for the suite theme's alert script: lists the user's pop-up alerts from Notifcationservice.asmx in
-// the Notify box (ulNotifyAlerts); clicking an unread one marks it read.
+// the Notify box (ulNotifyAlerts); clicking an unread one marks it read, "Mark all read" marks them all.
 function NotificationCall(method, data, done) {
     var request = new XMLHttpRequest();
     request.open('POST', '/Notifcationservice.asmx/' + method);
@@ -25,6 +25,10 @@ function LoadAlerts(pageIndex) {
             list.appendChild(item);
         });
     });
+}
+
+function MarkAllAlertsRead() {
+    NotificationCall('AllMarkRead_Notification', { Alert_Log_Id: '0' }, function () { LoadAlerts(1); });
 }
 
 window.addEventListener('load', function () { LoadAlerts(1); });
