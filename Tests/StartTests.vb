@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Reflection
+Imports System.Text
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -75,6 +77,49 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ChangePasswordHandOverStoresTheNewPasswordAsLoginsResetDoes()
+        Dim user As New TestUser()
+        Dim site As New SiteClient()
+        Dim path = "Highrise/" & TestUser.Encrypt("AC=InActive&M=101&U=" & user.Name & "&C=" & user.OrgCode)
+        Dim page = site.GetPage(path)
+        Assert.Contains("value=""" & user.OrgCode & """", page)
+        Dim form As New Dictionary(Of String, String) From {{"txtOrg", user.OrgCode}, {"txtUser", user.Name}, {"txtOld", "wrong"},
+            {"txtNew", "new" & user.GUID}, {"txtConfirm", "new" & user.GUID}, {"btnSave", "Change password"}}
+        Assert.Contains("Invalid organisation, user name or password.", site.PostBack(path, page, form))
+        form("txtOld") = user.Password
+        Assert.Contains("Your password has been changed.", site.PostBack(path, page, form))
+        Assert.Equal(Convert.ToBase64String(Encoding.UTF8.GetBytes("new" & user.GUID)), Scalar("SELECT Password FROM AdminTool..aspnet_Membership WHERE UserId = @UserId", "@UserId", user.UserId))
+    End Sub
+
+    ' Login's agreement and old-session paths record the platform (hdOS) where a plain login records the fingerprint.
+    <Fact>
+    Public Sub HandOverAfterTheAgreementOrOldSessionPathKeepsTheSession()
+        Dim user As New TestUser()
+        user.OpenLogin()
+        Scalar("UPDATE AdminTool..User_Logs SET Operating_System = 'Linux x86_64' WHERE Log_Id = @LogID", "@LogID", user.LogID)
+        Dim site As New SiteClient()
+        site.GetPage(user.HandOverUrl())
+        Dim page = site.GetPage("Default.aspx")
+        Assert.Equal("/Default.aspx", site.LastUrl.AbsolutePath)
+        Assert.Contains(">" & user.Name & "</span>", page)
+    End Sub
+
+    <Fact>
+    Public Sub TheImagesTheMarkupAndTheTreesNameAnswer()
+        Dim site = New TestUser().SignedIn()
+        Dim page = site.GetPage("LabourRateMaster.aspx")
+        Dim constants = Assembly.LoadFrom(Path.Combine(TestBin, "..", "..", "Web", "bin", "App.dll")).GetType("Constants").GetFields() _
+            .Where(Function(f) f.IsLiteral AndAlso TypeOf f.GetValue(Nothing) Is String).Select(Function(f) CStr(f.GetValue(Nothing))).Where(Function(v) v.Contains("Images"))
+        Dim images = Regex.Matches(page, "src=""/?(Images/[^""]*)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value) _
+            .Concat(constants.Select(Function(v) v.Replace("~", "").Replace("\", "/").TrimStart("/"c))).Distinct().ToList()
+        Assert.True(images.Count > 15)
+        For Each image In images
+            site.GetPage(image)
+            Assert.True(200 = site.LastStatus, image)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub HandOverSignsInAndShowsUserAndModules()
         Dim user As New TestUser()
         Dim site = user.SignedIn()
@@ -110,9 +155,11 @@ Public Class StartTests
         Dim user As New TestUser()
         Dim site = user.SignedIn()
         user.OpenLogin("10.1.2.3")
-        site.GetPage("Default.aspx")
-        Assert.Contains(site.LastUrl.AbsolutePath, {"/Highrise/SessionTimeout.aspx", "/Highrise/Login.aspx"})
+        Dim page = site.GetPage("Default.aspx")
+        Assert.Equal("/Highrise/SessionTimeout.aspx", site.LastUrl.AbsolutePath)
         Assert.Equal("?LogKillSession=True", site.LastUrl.Query)
+        Assert.Contains("your login is in use elsewhere", page)
+        Assert.Contains("href=""Login.aspx""", page)
     End Sub
 
     <Fact>
@@ -139,9 +186,10 @@ Public Class StartTests
         Dim user As New TestUser()
         Dim site = user.SignedIn()
         Dim page = site.GetPage("Default.aspx")
-        site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "lnkChangePwd"))
+        page = site.PostBack("Default.aspx", page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "lnkChangePwd"))
         Assert.Equal("/Highrise/Login.aspx", site.LastUrl.AbsolutePath)
         Assert.Equal("?" & TestUser.Encrypt("AC=Active&M=101"), site.LastUrl.Query)
+        Assert.Contains("<title>Change password</title>", page)
     End Sub
 
     <Fact>
@@ -191,6 +239,17 @@ Public Class StartTests
         Assert.Contains("Alert " & user.GUID, site.PostJson("Notifcationservice.asmx/GetAlerts", "{""pageIndex"":""1""}"))
         Assert.Contains("read", site.PostJson("Notifcationservice.asmx/MarkRead_Notification", "{""Alert_Log_Id"":""" & id & """}"))
         Assert.Equal(1, Convert.ToInt32(Scalar("SELECT Is_Read FROM AdminTool..Alert_Log WHERE Alert_Log_Id = @Id", "@Id", id)))
+    End Sub
+
+    <Fact>
+    Public Sub NotifyBoxMarksAllAlertsRead()
+        Dim user As New TestUser()
+        Scalar("INSERT INTO AdminTool..Alert_Log (GUID, User_Name, Alert_Type, Event_Id, Alert_Message, Alert_Date, Is_Read) VALUES (@GUID, @Name, 3, 33, 'One', NOW(), 0), (@GUID, @Name, 3, 33, 'Two', NOW(), 0)",
+               "@GUID", user.GUID, "@Name", user.Name)
+        Dim site = user.SignedIn()
+        Assert.Contains("MarkAllAlertsRead()", site.GetPage("Default.aspx"))
+        Assert.Contains("read", site.PostJson("Notifcationservice.asmx/AllMarkRead_Notification", "{""Alert_Log_Id"":""0""}"))
+        Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM AdminTool..Alert_Log WHERE GUID = @GUID AND Is_Read = 0", "@GUID", user.GUID)))
     End Sub
 
 End Class
