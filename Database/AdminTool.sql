@@ -2,8 +2,8 @@
 CREATE DATABASE IF NOT EXISTS AdminTool;
 USE AdminTool;
 
--- Modules (SP_Web_GetModules, AdminConfigService). Virtual_Directory "." is the site root: this site serves the
--- admin module's pages it uses (101: Login.aspx, Resources/Scripts) and Contracting (106) from one folder.
+-- Modules (SP_Web_GetModules, AdminConfigService). Each module is its own application: the admin module (101: login,
+-- session-ended and change-password pages) under /Highrise/, Contracting (106) at the site root (".").
 -- Landing pages as Constants names them; the encrypted hand-over follows the "?".
 CREATE TABLE Modules (
   Module_Id INT NOT NULL PRIMARY KEY,
@@ -12,7 +12,7 @@ CREATE TABLE Modules (
   Landing_Page VARCHAR(200) NULL
 );
 INSERT INTO Modules (Module_Id, Module_Name, Virtual_Directory, Landing_Page) VALUES
-  (101, 'Admin Tool', '.', 'Home.aspx?'),
+  (101, 'Admin Tool', 'Highrise', 'Home.aspx?'),
   (106, 'Contracting', '.', 'Default.aspx?');
 
 -- Organisations (GUID): Group_Code is the organisation code typed at login.
@@ -175,7 +175,9 @@ BEGIN
 END //
 
 -- Every MainMaster page: a licence key in use elsewhere. Table 0: open logins of other users holding the key;
--- table 1: the user's open logins from another IP address or browser. Any row logs the user out.
+-- table 1: the user's open logins from another IP address. Any row logs the user out. (Login's paths write different
+-- values in Operating_System: the fingerprint on a plain login, the platform after the agreement or the old-session
+-- prompt; so that column is not compared.)
 CREATE PROCEDURE SP_Web_License_Usage_Type1(IN License_Key VARCHAR(100), IN User_Name VARCHAR(256), IN IPAddress VARCHAR(50),
   IN BrowserFingerPrintKey VARCHAR(500))
 BEGIN
@@ -183,8 +185,7 @@ BEGIN
     JOIN aspnet_Membership m ON m.UserId = u.UserId
   WHERE l.Login_Status = 1 AND m.LicenseKey = License_Key AND u.UserName <> User_Name;
   SELECT l.Log_Id, u.UserName, l.IP_Address FROM User_Logs l JOIN aspnet_Users u ON u.UserId = l.UserId
-  WHERE l.Login_Status = 1 AND u.UserName = User_Name
-    AND (l.IP_Address <> IPAddress OR l.Operating_System <> BrowserFingerPrintKey);
+  WHERE l.Login_Status = 1 AND u.UserName = User_Name AND l.IP_Address <> IPAddress;
 END //
 
 -- Reset password: the password becomes the default one that appSettings ResetPassword shows (Base64 as login sends it).
