@@ -133,6 +133,57 @@ Public Class LabourRequisitionTests
         Assert.True(IO.File.Exists(ExcelFile(exported)), exported)
     End Sub
 
+    ''' <summary>Posts page's form with a file (multipart, as a browser sends an upload) in site's session.</summary>
+    Private Shared Function PostFile(site As SiteClient, page As String, fields As Dictionary(Of String, String), fileField As String, fileName As String, content As String) As String
+        Dim boundary = "----" & Guid.NewGuid().ToString("N"), body As New Text.StringBuilder()
+        Dim form = Regex.Matches(page, "<input type=""hidden"" name=""([^""]*)"" id=""[^""]*"" value=""([^""]*)""").Cast(Of Match)().
+            ToDictionary(Function(m) m.Groups(1).Value, Function(m) Net.WebUtility.HtmlDecode(m.Groups(2).Value))
+        For Each field In fields
+            form(field.Key) = field.Value
+        Next
+        For Each field In form
+            body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""" & field.Key & """" & vbCrLf & vbCrLf & field.Value & vbCrLf)
+        Next
+        body.Append("--" & boundary & vbCrLf & "Content-Disposition: form-data; name=""" & fileField & """; filename=""" & fileName & """" & vbCrLf & vbCrLf & content & vbCrLf & "--" & boundary & "--" & vbCrLf)
+        Dim request = DirectCast(Net.WebRequest.Create(SiteClient.BaseUrl & "LabourRequisition.aspx"), Net.HttpWebRequest)
+        request.Method = "POST"
+        request.ContentType = "multipart/form-data; boundary=" & boundary
+        request.CookieContainer = New Net.CookieContainer()
+        For Each name In {".MONOAUTH", "ASP.NET_SessionId"}
+            If site.Cookie(name) IsNot Nothing Then request.CookieContainer.Add(site.Cookie(name))
+        Next
+        Dim data = Text.Encoding.UTF8.GetBytes(body.ToString())
+        Using stream = request.GetRequestStream()
+            stream.Write(data, 0, data.Length)
+        End Using
+        Using response = request.GetResponse(), reader As New IO.StreamReader(response.GetResponseStream())
+            Return reader.ReadToEnd()
+        End Using
+    End Function
+
+    ' FileAttachment.ascx on LabourRequisition.aspx: the documents of the loaded project (type 86, the organisation's folder).
+    <Fact>
+    Public Sub Attachment_UploadsListsDownloadsAndDeletesTheProjectsDocuments()
+        Dim user As New TestUser()
+        Dim r As New Requirement(user)
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "labour-docs-" & user.GUID) & "/"
+        IO.Directory.CreateDirectory(folder)
+        Scalar("INSERT INTO TeldarexAdmin..Document_Path (GUID, DocType_Id, DocType_Name, Default_Location) VALUES (@G, 86, 'Labour requisition', @F)", "@G", user.GUID, "@F", folder)
+        Dim site = user.SignedIn()
+        Dim name = r.Project & "_plan.txt"
+
+        Dim uploaded = PostFile(site, LoadRequirement(site, r), Fields("FileAttachment1$txtRemark", "site plan", "FileAttachment1$btnUpload", "Attach"), F & "FileAttachment1$fuDocument", "plan.txt", "plan one")
+        Dim downloaded = site.PostBack("LabourRequisition.aspx", uploaded, Fields(), SiteClient.PostBackTarget(uploaded, "lnkDownload"))
+        Dim deleted = site.PostBack("LabourRequisition.aspx", uploaded, Fields(), SiteClient.PostBackTarget(uploaded, "lnkDelete"))
+
+        Assert.Contains(">" & name & "</a>", uploaded)
+        Assert.Contains(">site plan<", uploaded)
+        Assert.Contains("window.open('Temp/" & name & "')", downloaded)
+        Assert.Equal("plan one", IO.File.ReadAllText(IO.Path.Combine(TestBin, "..", "..", "Web", "Temp", name)))
+        Assert.DoesNotContain(name, deleted)
+        Assert.False(IO.File.Exists(folder & name))
+    End Sub
+
     <Fact>
     Public Sub Viewer_ShowsTheLabourRequisitionReport()
         Dim user As New TestUser()

@@ -1,6 +1,7 @@
 <%@ Page Language="VB" AutoEventWireup="false" MasterPageFile="~/MainMaster.master" Inherits="LabourControl" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/UCSyroTecTreeview.ascx" TagName="UCSyroTecTreeview" TagPrefix="uc" %>
+<%@ Register Src="~/UserControls/SearchModalPopup.ascx" TagName="SearchModalPopup" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
 <asp:UpdatePanel ID="UpPaymentSchedule" runat="server">
 <ContentTemplate>
@@ -40,6 +41,7 @@
             <uc:Pager ID="GridViewPager" runat="server" />
         </div>
     </div>
+    <uc:SearchModalPopup ID="SearchModalPop1" runat="server" />
     <asp:HiddenField ID="hdWBSTreeScrollPosition" runat="server" />
     <asp:HiddenField ID="hdLibraryTreeScrollPosition" runat="server" />
     <asp:HiddenField ID="hdNodePath" runat="server" />

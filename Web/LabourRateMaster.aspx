@@ -1,6 +1,7 @@
 <%@ Page Language="VB" AutoEventWireup="false" MasterPageFile="~/MainMaster.master" Inherits="LabourRateMaster" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+<script src="/Scripts/labour.js" type="text/javascript"></script>
 <asp:ObjectDataSource ID="odsLibrary" runat="server" TypeName="DataAccessLayer.RateMasterDL" SelectMethod="GetLibraryList">
     <SelectParameters><asp:SessionParameter Name="GUID" SessionField="GUID" Type="Int32" /></SelectParameters>
 </asp:ObjectDataSource>

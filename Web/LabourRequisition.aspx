@@ -4,12 +4,13 @@
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/labour.js" type="text/javascript"></script>
     <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>
     <asp:Panel ID="pnlFilterHead" runat="server"><asp:Image ID="imgArrows" runat="server" AlternateText="" /> Labour requisition</asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtender1" runat="server" TargetControlID="pnlFilter" CollapseControlID="pnlFilterHead" ExpandControlID="pnlFilterHead" ImageControlID="imgArrows" />
-    <asp:UpdatePanel ID="UpdatePanel2" runat="server">
-        <ContentTemplate>
-            <asp:Panel ID="pnlFilter" runat="server">
+    <asp:Panel ID="pnlFilter" runat="server">
+        <asp:UpdatePanel ID="UpdatePanel2" runat="server">
+            <ContentTemplate>
                 Project <asp:DropDownList ID="ddlProject" runat="server" onchange="CopyTo('hdProjNo', this.value)" />
                 Labour category <asp:DropDownList ID="ddlLabourCategory" runat="server" onchange="CopyTo('hdLabourCategory', this.value)" />
                 Labour <asp:DropDownList ID="ddlLabour" runat="server" onchange="CopyTo('hdLabourList', this.value)" />
@@ -19,22 +20,22 @@
                 </div>
                 <uc:SearchModalPopup ID="SearchModalPop1" runat="server" />
                 <uc:WBSTreePopup ID="WBSTreePopUp" runat="server" />
-                From <asp:TextBox ID="txtFromDate" runat="server" />
-                <asp:RegularExpressionValidator ID="RegularExpressionValidator1" runat="server" ControlToValidate="txtFromDate" ValidationExpression="\d{2}/\d{2}/\d{4}" ErrorMessage="dd/MM/yyyy" Display="Dynamic" />
-                <asp:RegularExpressionValidator ID="RegularExpressionValidator4" runat="server" ControlToValidate="txtFromDate" ValidationExpression=".+" ErrorMessage="Required" Display="Dynamic" />
-                <asp:CompareValidator ID="RegExDateCompare" runat="server" ControlToValidate="txtToDate" ControlToCompare="txtFromDate" Operator="GreaterThanEqual" Type="Date" ErrorMessage="To date before from date" Display="Dynamic" />
-                to <asp:TextBox ID="txtToDate" runat="server" />
-                <asp:RegularExpressionValidator ID="RegularExpressionValidator2" runat="server" ControlToValidate="txtToDate" ValidationExpression="\d{2}/\d{2}/\d{4}" ErrorMessage="dd/MM/yyyy" Display="Dynamic" />
-                <asp:RegularExpressionValidator ID="RegularExpressionValidator3" runat="server" ControlToValidate="txtToDate" ValidationExpression=".+" ErrorMessage="Required" Display="Dynamic" />
-                <asp:RadioButtonList ID="rbGroupby" runat="server" RepeatDirection="Horizontal">
-                    <asp:ListItem Value="0" Text="Labour wise" Selected="True" />
-                    <asp:ListItem Value="1" Text="Task wise" />
-                </asp:RadioButtonList>
-                <asp:Button ID="imgBtnLoadData" runat="server" Text="Load" />
-                <asp:Button ID="imgBtnReset" runat="server" Text="Reset" CausesValidation="false" />
-            </asp:Panel>
-        </ContentTemplate>
-    </asp:UpdatePanel>
+            </ContentTemplate>
+        </asp:UpdatePanel>
+        From <asp:TextBox ID="txtFromDate" runat="server" />
+        <asp:RegularExpressionValidator ID="RegularExpressionValidator1" runat="server" ControlToValidate="txtFromDate" ValidationExpression="\d{2}/\d{2}/\d{4}" ErrorMessage="dd/MM/yyyy" Display="Dynamic" />
+        <asp:RegularExpressionValidator ID="RegularExpressionValidator4" runat="server" ControlToValidate="txtFromDate" ValidationExpression=".+" ErrorMessage="Required" Display="Dynamic" />
+        <asp:CompareValidator ID="RegExDateCompare" runat="server" ControlToValidate="txtToDate" ControlToCompare="txtFromDate" Operator="GreaterThanEqual" Type="Date" ErrorMessage="To date before from date" Display="Dynamic" />
+        to <asp:TextBox ID="txtToDate" runat="server" />
+        <asp:RegularExpressionValidator ID="RegularExpressionValidator2" runat="server" ControlToValidate="txtToDate" ValidationExpression="\d{2}/\d{2}/\d{4}" ErrorMessage="dd/MM/yyyy" Display="Dynamic" />
+        <asp:RegularExpressionValidator ID="RegularExpressionValidator3" runat="server" ControlToValidate="txtToDate" ValidationExpression=".+" ErrorMessage="Required" Display="Dynamic" />
+        <asp:RadioButtonList ID="rbGroupby" runat="server" RepeatDirection="Horizontal">
+            <asp:ListItem Value="0" Text="Labour wise" Selected="True" />
+            <asp:ListItem Value="1" Text="Task wise" />
+        </asp:RadioButtonList>
+        <asp:Button ID="imgBtnLoadData" runat="server" Text="Load" />
+        <asp:Button ID="imgBtnReset" runat="server" Text="Reset" CausesValidation="false" />
+    </asp:Panel>
     <asp:Panel ID="pnlAddHead" runat="server"><asp:Image ID="imgArrows2" runat="server" AlternateText="" /> Requirement against requisition <asp:Label ID="lblRateListName" runat="server" /></asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtender3" runat="server" TargetControlID="pnlAdd" CollapseControlID="pnlAddHead" ExpandControlID="pnlAddHead" ImageControlID="imgArrows2" />
     <asp:Panel ID="pnlAdd" runat="server">
@@ -104,7 +105,7 @@
     <asp:HiddenField ID="hdProjName" runat="server" />
     <asp:UpdatePanel ID="UpdatePanel1" runat="server">
         <ContentTemplate>
-            <uc:FileAttachment ID="FileAttachment1" runat="server" />
+            <uc:FileAttachment ID="FileAttachment1" runat="server" RefField="hdProjNo" />
         </ContentTemplate>
     </asp:UpdatePanel>
 </asp:Content>

@@ -2,6 +2,7 @@
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/labour.js" type="text/javascript"></script>
     <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>
     <asp:Panel ID="pnlFilterHead" runat="server"><asp:Image ID="imgArrows" runat="server" AlternateText="" /> Labour requisition browse</asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtender1" runat="server" TargetControlID="pnlFilter" CollapseControlID="pnlFilterHead" ExpandControlID="pnlFilterHead" ImageControlID="imgArrows" />
@@ -75,7 +76,7 @@
     <asp:HiddenField ID="hdLabourName" runat="server" />
     <asp:UpdatePanel ID="UpPaymentSchedule" runat="server">
         <ContentTemplate>
-            <uc:FileAttachment ID="FileAttachment1" runat="server" />
+            <uc:FileAttachment ID="FileAttachment1" runat="server" RefField="hdProjNo" />
         </ContentTemplate>
     </asp:UpdatePanel>
 </asp:Content>

@@ -543,11 +543,12 @@ Public Class LabourRateMaster
             imgBtnSave.Enabled = False
             ShowMessage("Record Saved Successfully!!!", "success")
             ' When the page was opened with a LabourCat query string, the user is sent to
-            ' RaiseWorkOrder.aspx with the category id and text chosen in the entry form.
+            ' RaiseWorkOrder.aspx with the entry form's category (hdNewLabourCatId, as the browser
+            ' chose it) and the category text the page was opened with.
             If Request.QueryString("LabourCat") IsNot Nothing Then
                 Response.Clear()
                 ''''Initilationg the Response
-                Dim url As String = "RaiseWorkOrder.aspx?LabourCat=" + ddlNewLabourCat.SelectedValue.ToString().Trim() + "&LabourCatText=" + ddlNewLabourCat.SelectedItem.Text.Trim()
+                Dim url As String = "RaiseWorkOrder.aspx?LabourCat=" + hdNewLabourCatId.Value.Trim() + "&LabourCatText=" + Request.QueryString("LabourCatText")
                 ' Passing False keeps the request thread from being aborted, so the rest of this
                 ' handler still runs. The grid is then reloaded from the first page so the new row
                 ' shows, which also re-enables imgBtnSave.
