@@ -49,7 +49,9 @@ function LabourReqLoad() {
 }
 
 // LabourRateMaster.aspx: the filter's and the entry form's pickers of the library in hdFilterLibId. A category change
-// clears that side's labour; the drop-downs post back, and the lists are filled again from the hidden fields.
+// clears that side's labour, a library change every choice of the library; the drop-downs post back, and the lists are
+// filled again from the hidden fields. Opened from RaiseWorkOrder (?LabourCat=&Labour=&Contractor=), the entry form starts
+// from the category, labour and contractor it names.
 function LabourRateCall(method, data, done) {
     PageCall('LabourRateMaster.aspx/' + method, data, function (r) { if (r.Result === 'Success') done(r.Data); else MsgBox('error', r.ErrorDesc); });
 }
@@ -79,6 +81,9 @@ function LabourRateLoad() {
     LabourRateCall('GetUnitFromLibID', { Libid: lib }, function (rows) { FillList('ddlCommUnit', rows, 'Unit_Name', 'Unit_No', 'hdNewComUnit'); });
     if (LabourValue('hdNewLabourListId') > 0)
         LabourRateCall('GetUnitDetailsLabourwise', { LabourId: LabourValue('hdNewLabourListId') }, function (rows) { if (rows.length) LabourSet('txtEstUnit', rows[0].Unit_Name); });
+    LabourField('ddlFilterLibNo').addEventListener('change', function () {
+        ['hdFilterLabourCatId', 'hdFilterLabourListId', 'hdNewLabourCatId', 'hdNewLabourListId', 'hdNewComUnit'].forEach(function (f) { LabourSet(f, 0); });
+    });
     LabourField('ddlFilterLabourCat').addEventListener('change', function () { LabourSet('hdFilterLabourCatId', this.value); LabourSet('hdFilterLabourListId', 0); });
     LabourField('ddlNewLabourCat').addEventListener('change', function () { LabourSet('hdNewLabourCatId', this.value); LabourSet('hdNewLabourListId', 0); });
     LabourField('txtRate').onchange = LabourField('txtMaterialRate').onchange = LabourRateTaxes;
