@@ -3,6 +3,7 @@
 <%@ Register Src="~/UserControls/WBSTreePopup.ascx" TagName="WBSTreePopup" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/GSTRegistration.ascx" TagName="GSTRegistration" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+<script src="/Scripts/workorders.js" type="text/javascript"></script>
     <asp:HiddenField ID="hdLibNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdProjNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdProject" runat="server" />
@@ -73,7 +74,7 @@
                         </ItemTemplate>
                     </asp:TemplateField>
                     <asp:TemplateField HeaderText="WO Qty">
-                        <ItemTemplate><asp:TextBox ID="txtWOQty" runat="server" Columns="8" /></ItemTemplate>
+                        <ItemTemplate><asp:TextBox ID="txtWOQty" runat="server" Columns="8" data-task='<%# Eval("Task_No") %>' data-labour='<%# Eval("Labour_No") %>' /></ItemTemplate>
                     </asp:TemplateField>
                     <asp:TemplateField HeaderText="Rate">
                         <ItemTemplate>
@@ -132,7 +133,7 @@
             <div id="div1" runat="server">
                 <asp:Button ID="btnAddRate" runat="server" Text="Add Rate" />
                 <asp:LinkButton ID="LinkButton1" runat="server" Text="Close" />
-                <asp:GridView ID="gvContractorRateList" runat="server" AutoGenerateColumns="false" CssClass="gridview_style" EmptyDataText="No rate found.">
+                <asp:GridView ID="gvContractorRateList" runat="server" AutoGenerateColumns="false" CssClass="gridview_style" EmptyDataText="No rate found." ShowHeaderWhenEmpty="true">
                     <Columns>
                         <asp:TemplateField HeaderText="">
                             <ItemTemplate>
@@ -177,7 +178,7 @@
         <asp:Panel ID="Panel2" runat="server">
             <div id="div4" runat="server">
                 <asp:LinkButton ID="LinkButton2" runat="server" Text="Close" />
-                <asp:GridView ID="gvWorkOrderList" runat="server" AutoGenerateColumns="false" CssClass="gridview_style" EmptyDataText="No work order yet.">
+                <asp:GridView ID="gvWorkOrderList" runat="server" AutoGenerateColumns="false" CssClass="gridview_style" EmptyDataText="No work order yet." ShowHeaderWhenEmpty="true">
                     <Columns>
                         <asp:BoundField DataField="WO_SrNo" HeaderText="WO No" />
                         <asp:BoundField DataField="Wo_Date" HeaderText="Date" />

@@ -1,6 +1,7 @@
 <%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Culture="en-IN" Inherits="WOTaxEdit" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+<script src="/Scripts/workorders.js" type="text/javascript"></script>
 <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>
 <asp:UpdatePanel ID="UpPaymentSchedule" runat="server">
 <ContentTemplate>

@@ -3,6 +3,7 @@
 <%@ Register Src="~/UserControls/WBSTreePopup.ascx" TagName="WBSTreePopup" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+<script src="/Scripts/workorders.js" type="text/javascript"></script>
 <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait ...</ProgressTemplate></asp:UpdateProgress>
 <asp:UpdatePanel ID="UpPaymentSchedule" runat="server">
 <ContentTemplate>
