@@ -929,6 +929,7 @@ Partial Class WorkOrderBrowse
                 CollapsiblePanelExtender6.AutoExpand = True
 
                 pnlMoreRemark.Visible = True
+                BindRemarks()
 
                 lblWOSummaryHeadingDetails.Text = lnkWoDWoNo.Text
                 secWOHeader.Visible = False
@@ -1697,7 +1698,14 @@ Partial Class WorkOrderBrowse
             ShowMessage("Record not Saved Successfully", "error")
         Else
             ShowMessage("Record Saved Successfully", "success")
+            BindRemarks()
         End If
+    End Sub
+
+    ' The remark lines of the clicked work order (its Remark_Master lines with what was written under each).
+    Private Sub BindRemarks()
+        gvRemark.DataSource = New DataAccessLayer.ContractorDL().GetRemarkdetails(4, Val(hdfWO_No.Value), SessionManager.GUID)
+        gvRemark.DataBind()
     End Sub
 #End Region
 
