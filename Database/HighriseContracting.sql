@@ -1725,8 +1725,8 @@ BEGIN
 END //
 
 -- LabourControlDL.GetLabourControl: the lead times of labour Labour_No (a group: of it and the labours
--- under it) in the projects of ProjNoList ("12,15"). The page reads the project name as the second
--- column, selects on projno and binds Proj_No.
+-- under it; 0, the report's "no labour chosen": every labour) in the projects of ProjNoList ("12,15").
+-- The page reads the project name as the second column, selects on projno and binds Proj_No.
 DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_GetLabourControl //
 CREATE PROCEDURE HighriseContracting.SP_Web_GetLabourControl(IN Labour_No INT, IN ProjNoList VARCHAR(4000), IN GUID INT)
 BEGIN
@@ -1734,7 +1734,7 @@ BEGIN
   FROM HighriseContracting.Labour_Control c
   JOIN SyroTec.Project p ON p.Projno = c.Proj_No
   JOIN SyroTec.Labour l ON l.Labour_No = c.Labour_No
-  JOIN SyroTec.Labour s ON s.Labour_No = Labour_No AND l.Tree_ID LIKE CONCAT(s.Tree_ID, '%') AND l.Lib_No = s.Lib_No
+  JOIN SyroTec.Labour s ON (s.Labour_No = Labour_No AND l.Tree_ID LIKE CONCAT(s.Tree_ID, '%') AND l.Lib_No = s.Lib_No) OR (IFNULL(Labour_No, 0) = 0 AND s.Labour_No = l.Labour_No)
   WHERE FIND_IN_SET(c.Proj_No, REPLACE(ProjNoList, ' ', '')) > 0 AND p.GUID = GUID
   ORDER BY p.Projnm, l.Tree_ID;
 END //

@@ -224,6 +224,22 @@ Public Class WorkOrderBrowseTests
     End Sub
 
     <Fact>
+    Public Sub SaveRemark_StoresTheLinesWrittenUnderTheClickedWorkOrder()
+        Dim o As New Org()
+        Dim heading = CInt(Scalar("INSERT INTO HighriseContracting..Remark_Master (GUID, Type, Parent_Id, Header_Name) VALUES (@G, 4, 0, 'Quality'); SELECT MAX(Header_ID) FROM HighriseContracting..Remark_Master WHERE GUID = @G", "@G", o.User.GUID))
+        Scalar("INSERT INTO HighriseContracting..Remark_Master (GUID, Type, Parent_Id, Header_Name) VALUES (@G, 4, @H, 'Finish')", "@G", o.User.GUID, "@H", heading)
+        Dim details = o.Details(o.WoA)
+        Assert.Contains(">Finish</span>", details)
+        Dim box = Regex.Match(details, "name=""([^""]*gvRemark\$ctl03\$txtRemark)""").Groups(1).Value
+        Dim saved = o.Post(details, New Dictionary(Of String, String) From {{box, "Smooth plaster"}, {C & "btnSaveRemark", "Save Remark"}})
+        Assert.Contains("text:'Record Saved Successfully'", saved)
+        Assert.Equal("Smooth plaster", CStr(Scalar("SELECT Description FROM HighriseContracting..Remark_Detail WHERE Ref_ID = @W AND Type = 4", "@W", o.WoA)))
+        ' saved again from the page it shows: the line is updated, not added twice
+        o.Post(saved, New Dictionary(Of String, String) From {{box, "Rough plaster"}, {C & "btnSaveRemark", "Save Remark"}})
+        Assert.Equal("Rough plaster", CStr(Scalar("SELECT GROUP_CONCAT(Description) FROM HighriseContracting..Remark_Detail WHERE Ref_ID = @W AND Type = 4", "@W", o.WoA)))
+    End Sub
+
+    <Fact>
     Public Sub AddRemark_StoresItUnderTheWorkOrderWithTodaysDate()
         Dim o As New Org()
         Dim line = CInt(Scalar("INSERT INTO HighriseContracting..Remark_Master (GUID, Type, Parent_Id, Header_Name) VALUES (@G, 4, 0, 'Safety'); SELECT MAX(Header_ID) FROM HighriseContracting..Remark_Master WHERE GUID = @G", "@G", o.User.GUID))
@@ -454,6 +470,11 @@ Public Class WorkOrderBrowseTests
         ' shown again: the user's earlier rows are replaced
         o.Site.GetPage(Viewer & "LabourControlReport&materialNo=" & mason & "&ProjectList=" & o.ProjNo)
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..Rpt_LabourControl WHERE GUID = @G", "@G", o.User.GUID)))
+        ' no labour picked (the page hands an empty materialNo): every labour of the projects
+        Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name) SELECT Lib_No, 'Bar bender' FROM SyroTec..Labour WHERE Labour_No = @L;" &
+               "INSERT INTO HighriseContracting..Labour_Control (Labour_No, Proj_No, Lead_Time, WO_LeadTime) VALUES (LAST_INSERT_ID(), @P, 2, 1)", "@L", mason, "@P", o.ProjNo)
+        Assert.Contains("Report: Labour_Control.rpt", o.Site.GetPage(Viewer & "LabourControlReport&materialNo=&ProjectList=" & o.ProjNo))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..Rpt_LabourControl WHERE GUID = @G", "@G", o.User.GUID)))
     End Sub
 
     <Fact>

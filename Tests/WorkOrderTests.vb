@@ -237,6 +237,18 @@ Public Class WorkOrderTests
     End Sub
 
     <Fact>
+    Public Sub WithNothingToListTheWOsAndRatePopupsSayItInsteadOfFailing()
+        Dim o As New Org(False, 100000)
+        Scalar("DELETE FROM HighriseContracting..LRM_Detail WHERE Contractor_Id = @C", "@C", o.ContNo)
+        Dim page = o.Load()
+        Dim list = o.Post(page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "gvWorkOrder$ctl02$lnkWODetails"))
+        Assert.Contains("No work order yet.", list)
+        Dim rates = o.Post(page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "gvWorkOrder$ctl02$lblRate1"))
+        Assert.Contains("No rate found.", rates)
+        Assert.Contains(">Footings<", rates)
+    End Sub
+
+    <Fact>
     Public Sub LookupsGiveTheAccountsTypesStatesSchemesAndOrders()
         Dim o As New Org(False, 100000)
         o.Post(o.PickRate(o.Load(), 1), SaveForm(o, {1}, "4"))

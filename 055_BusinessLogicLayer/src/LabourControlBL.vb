@@ -37,9 +37,9 @@ Public Class LabourControlBL
         Return objLabourControlDL.GetProjectistLibraryWiseCount(RoleId, intLibNo, GUID, UserId)
     End Function
 
-    Public Function GetRPTLabourControl(ByVal intMaterialNo As Integer, ByVal strProjectList As String, ByVal GUID As Integer) As DataTable
+    Public Function GetRPTLabourControl(ByVal intMaterialNo As String, ByVal strProjectList As String, ByVal GUID As Integer) As DataTable
         Dim objLabourControlDL As New LabourControlDL
-        Return objLabourControlDL.GetRPTLabourControl(intMaterialNo, strProjectList, GUID)
+        Return objLabourControlDL.GetRPTLabourControl(Val(intMaterialNo), strProjectList, GUID)
     End Function
 
     Public Function DeleteRPTLabourControl(ByVal User_Name As String, ByVal Comp_Name As String) As Integer
