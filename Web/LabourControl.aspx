@@ -51,6 +51,7 @@
     <asp:HiddenField ID="hdLabourName" runat="server" />
     <asp:HiddenField ID="HdSelectDropdownPinned" runat="server" />
 </ContentTemplate>
+<Triggers><asp:PostBackTrigger ControlID="btnPrint" /></Triggers>
 </asp:UpdatePanel>
 <asp:UpdateProgress ID="PageUpdateProgress" runat="server" AssociatedUpdatePanelID="UpPaymentSchedule"><ProgressTemplate>Please wait...</ProgressTemplate></asp:UpdateProgress>
 </asp:Content>
