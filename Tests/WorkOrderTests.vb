@@ -273,7 +273,7 @@ Public Class WorkOrderTests
         Dim page = o.Load()
         Assert.Contains("27GSTIN", o.Post(page, New Dictionary(Of String, String) From {{C & "imgbtnGstRegistration", "GST"}}))
         o.Post(page, New Dictionary(Of String, String) From {{C & "btnAddRate", "Add Rate"}})
-        Assert.Contains("LabourRateMaster.aspx?LabourCat=0", o.Site.LastUrl.ToString())
+        Assert.Contains("LabourRateMaster.aspx?LabourCat=" & o.Cat & "&", o.Site.LastUrl.ToString())
     End Sub
 
     ' WOTaxEdit.aspx: a raised order's lines (Helper 4 at 50 = 2 units, Mason 4 at 100) edited.

@@ -227,9 +227,9 @@
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtender6" runat="server" TargetControlID="pnlremark" ExpandControlID="div5" CollapseControlID="div5" />
 
     <span id="lblErrorPopupMsg" runat="server"></span>
+    <uc:FileAttachment ID="FileAttachment1" runat="server" RefField="hdfWO_No" />
 </ContentTemplate>
 </asp:UpdatePanel>
-    <uc:FileAttachment ID="FileAttachment1" runat="server" />
     <asp:FileUpload ID="FileUpload2" runat="server" />
     Document remark <asp:TextBox ID="txtDocRemark" runat="server" />
 </asp:Content>

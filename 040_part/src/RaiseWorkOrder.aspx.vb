@@ -961,7 +961,7 @@ Public Class RaiseWorkOrder
 
     Protected Sub btnAddRate_Click(sender As Object, e As EventArgs) Handles btnAddRate.Click
 
-        Response.Redirect("LabourRateMaster.aspx?LabourCat=" & ddlLabourCategory.SelectedValue & "&LabourCatText=" & ddlLabourCategory.SelectedItem.Text & "&Labour=" & ddlLabour.SelectedValue.ToString() & "&LabourText=" & ddlLabour.SelectedItem.ToString() & "&Contractor=" & Val(hdContractor.Value))
+        Response.Redirect("LabourRateMaster.aspx?LabourCat=" & hdLabourCategory.Value & "&LabourCatText=" & ddlLabourCategory.SelectedItem.Text & "&Labour=" & hdLabourList.Value & "&LabourText=" & ddlLabour.SelectedItem.ToString() & "&Contractor=" & Val(hdContractor.Value))
 
     End Sub
 
