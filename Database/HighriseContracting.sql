@@ -1381,8 +1381,10 @@ BEGIN
     Status, Entry_Date, User_Name, Address);
 END //
 
--- contractormerge.aspx (ContractorMergeDL.MergeContractorOffline): moves the old contractor's categories, account links,
--- registered suppliers, GST numbers and remarks to the new one and removes the old contractor. Rows changed > 0 = merged.
+-- contractormerge.aspx (ContractorMergeDL.MergeContractorOffline): moves every row that names the old contractor (categories,
+-- accounts, project account links, registered suppliers, GST numbers, remarks, documents (type 45), insurance policies, work
+-- orders, RA bills, vouchers, work completions (executed by), rate lines, quotations, comparisons, enquiry floats and the
+-- report staging rows) to the new one and removes the old contractor. Rows changed > 0 = merged.
 DROP PROCEDURE IF EXISTS SP_Web_ContractorMerge_Offline //
 CREATE PROCEDURE SP_Web_ContractorMerge_Offline(IN OldContractor_Id INT, IN NewContractor_Id INT, IN UserName VARCHAR(100), IN HostName VARCHAR(100))
 BEGIN
@@ -1404,6 +1406,22 @@ BEGIN
     FROM HighrisePurchase.Statewise_RegNos g WHERE g.Ref_Id = OldContractor_Id AND g.Ref_Type = 2;
   DELETE FROM HighrisePurchase.Statewise_RegNos WHERE Ref_Id = OldContractor_Id AND Ref_Type = 2;
   UPDATE Remark_Detail d SET d.Ref_ID = NewContractor_Id WHERE d.Ref_ID = OldContractor_Id AND d.Type = 7;
+  UPDATE IGNORE AcntLink l SET l.Ref = NewContractor_Id WHERE l.type = 2 AND l.Ref = OldContractor_Id;
+  DELETE FROM AcntLink WHERE type = 2 AND Ref = OldContractor_Id;
+  UPDATE TELDAREXAdmin.Documents d SET d.Ref_Id = NewContractor_Id WHERE d.Ref_Id = OldContractor_Id AND d.DocType_Id = 45;
+  UPDATE Insurance_Details i SET i.Cont_no = NewContractor_Id WHERE i.Cont_no = OldContractor_Id;
+  UPDATE WO_Header h SET h.Contractor_Id = NewContractor_Id WHERE h.Contractor_Id = OldContractor_Id;
+  UPDATE RABills b SET b.Cont_No = NewContractor_Id WHERE b.Cont_No = OldContractor_Id;
+  UPDATE RABills b SET b.Exec_By = NewContractor_Id WHERE b.Exec_By = OldContractor_Id;
+  UPDATE Cont_Voucher v SET v.Cont_No = NewContractor_Id WHERE v.Cont_No = OldContractor_Id;
+  UPDATE Cont_Voucher v SET v.Executed_By = NewContractor_Id WHERE v.Executed_By = OldContractor_Id;
+  UPDATE Work_Completion w SET w.Exec_by = NewContractor_Id WHERE w.Exec_by = OldContractor_Id;
+  UPDATE LRM_Detail r SET r.Contractor_Id = NewContractor_Id WHERE r.Contractor_Id = OldContractor_Id;
+  UPDATE Cont_Quotation_Header q SET q.Contractor_Id = NewContractor_Id WHERE q.Contractor_Id = OldContractor_Id;
+  UPDATE QuotComp_Detail c SET c.Contractor_Id = NewContractor_Id WHERE c.Contractor_Id = OldContractor_Id;
+  UPDATE TempQotationComparison t SET t.Contractor_Id = NewContractor_Id WHERE t.Contractor_Id = OldContractor_Id;
+  UPDATE Enquiry_Float_Web f SET f.Contractor_Id = NewContractor_Id WHERE f.Contractor_Id = OldContractor_Id;
+  UPDATE Rpt_WOSummary r SET r.ContNo = NewContractor_Id WHERE r.ContNo = OldContractor_Id;
   DELETE FROM Contractor WHERE contno = OldContractor_Id;
 END //
 

@@ -133,6 +133,37 @@ Public Class ContractorMoreTests
         Assert.Contains("""ClientMessage"":""No Record""", none)
     End Sub
 
+    ' ---------- ContractorListReport.aspx, ContractorPaymentReport.aspx ----------
+
+    Private Shared Function OpenedReport(o As Org, page As String) As String
+        Return o.Site.GetPage(Regex.Match(page, "window.open\('([^']*)'").Groups(1).Value)
+    End Function
+
+    <Fact>
+    Public Sub ContractorListPrintsTheTickedCategoriesAndAllOfTheOrganisation()
+        Dim o As New Org()
+        Const List As String = "ContractorListReport.aspx"
+        Dim cat = CInt(Scalar("INSERT INTO SyroTec..Labour_Category (Lib_No, Category_name) VALUES (@L, 'Masonry'); SELECT MAX(Category_code) FROM SyroTec..Labour_Category WHERE Lib_No = @L", "@L", o.LibNo))
+        Dim page = o.Site.PostBack(List, o.Site.GetPage(List), New Dictionary(Of String, String) From {{C & "ddlLibrary", CStr(o.LibNo)}}, C & "ddlLibrary")
+        Dim report = OpenedReport(o, o.Site.PostBack(List, page, New Dictionary(Of String, String) From {{C & "chkContList$0", CStr(cat)}, {C & "btnPrint", "Print"}}))
+        Assert.Contains("Selection: {Contractor_Category.Category_Code} = " & cat & " and {Contractor.GUID} = " & o.User.GUID, report)
+        report = OpenedReport(o, o.Site.PostBack(List, page, New Dictionary(Of String, String) From {{C & "btnPrintAll", "Print All"}}))
+        Assert.Contains("Selection: {Contractor.GUID} = " & o.User.GUID, report)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentReportsOpenWithTheirSelection()
+        Dim o As New Org()
+        Const Payment As String = "ContractorPaymentReport.aspx"
+        Dim page = o.Site.GetPage(Payment)
+        For Each r In {"1|Contractors_Payment_Report.rpt", "2|Contractors_Payment_Report_det1.rpt", "3|Cont_DateTracking_Report.rpt"}
+            Dim report = OpenedReport(o, o.Site.PostBack(Payment, page, New Dictionary(Of String, String) From {{C & "txtFromDate", "01/04/2026"}, {C & "txtToDate", "31/03/2027"},
+                                                                                                              {C & "chklistProjectList$0", CStr(o.Proj1)}, {C & "rbtnReoprtType", r.Split("|"c)(0)}, {C & "btnPrint", "Print"}}))
+            Assert.Contains("Report: " & r.Split("|"c)(1), report)
+            Assert.Contains("Selection: {V_Contrating.R_Date} in date(2026,4,1) to date(2027,3,31) and ({V_Contrating.proj_no}=" & o.Proj1 & ")", report)
+        Next
+    End Sub
+
     ' ---------- accountslinkages.aspx ----------
 
     Private Const Links As String = "accountslinkages.aspx"

@@ -160,14 +160,18 @@ Public Class ContractorTests
     End Sub
 
     <Fact>
-    Public Sub RegisteredSuppliersAreSavedForTheChosenContractor()
+    Public Sub RegisteredSuppliersAreSavedForTheChosenContractorAndMarkedWhenItIsChosen()
         Dim o As New Org(True, "Alpha Builders")
-        Dim no = o.ContNo("Alpha Builders"), supp = CInt(Scalar("SELECT MAX(suppno) FROM HighrisePurchase..Supplier WHERE GUID = @G", "@G", o.User.GUID))
-        Dim r = o.Post(o.Site.GetPage(Page), New Dictionary(Of String, String) From {{C & "btnregSupplier", "x"}})
-        Assert.Contains(">Cement Co<", r)
-        r = o.Post(r, New Dictionary(Of String, String) From {{C & "ddlCont", CStr(no)}, {C & "chkSupplierids", CStr(supp)}, {C & "btnSaveRegCont", "Register"}})
+        Dim no = o.ContNo("Alpha Builders")
+        Dim supp = CInt(Scalar("INSERT INTO HighrisePurchase..Supplier (GUID, suppnm) VALUES (@G, 'Steel Co'); SELECT MAX(suppno) FROM HighrisePurchase..Supplier WHERE GUID = @G", "@G", o.User.GUID))
+        Dim list = o.Post(o.Site.GetPage(Page), New Dictionary(Of String, String) From {{C & "btnregSupplier", "x"}})
+        Assert.Contains(">Cement Co<", list)
+        Dim r = o.Post(list, New Dictionary(Of String, String) From {{C & "ddlCont", CStr(no)}, {C & "chkSupplierids", CStr(supp)}, {C & "btnSaveRegCont", "Register"}})
         Assert.Contains(Alert("Supplier Register Successfully"), r)
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..Cont_Registered_Suppliers WHERE Cont_No = @N AND Supp_No = @S", "@N", no, "@S", supp)))
+        ' Steel Co is second in the list but the contractor's only registered row.
+        Dim chosen = o.Post(list, New Dictionary(Of String, String) From {{C & "ddlCont", CStr(no)}}, C & "ddlCont")
+        Assert.Contains("<option selected=""selected"" value=""" & supp & """>Steel Co</option>", chosen)
     End Sub
 
     <Fact>
@@ -182,6 +186,16 @@ Public Class ContractorTests
                                                                        {rowName & "txtRemark", "Head office"}, {C & "GSTRegistration1$imgSave", "Save GST"}})
         Assert.Contains(Alert("GST Registration Save Successfully"), saved)
         Assert.Equal("Head office", CStr(Scalar("SELECT Remark FROM HighrisePurchase..Statewise_RegNos WHERE Ref_Id = @N AND Ref_Type = 2 AND State_Id = @S", "@N", no, "@S", stateId)))
+    End Sub
+
+    <Fact>
+    Public Sub GstPopUpIsHiddenByClose()
+        Dim o As New Org(True, "Alpha Builders")
+        Dim gst = o.Post(o.Open("Alpha Builders"), New Dictionary(Of String, String) From {{C & "imgbtnGstRegistration", "GST"}})
+        Assert.Contains("GSTRegistration1_GSTModel"" style=""display:block;""", gst)
+        Dim closed = o.Post(gst, New Dictionary(Of String, String), C & "GSTRegistration1$lnkClose")
+        Assert.Contains("GSTRegistration1_GSTModel"" style=""display:none""", closed)
+        Assert.Contains("GSTRegistration1_GSTMask"" style=""display:none""", closed)
     End Sub
 
     <Fact>
@@ -216,10 +230,16 @@ Public Class ContractorTests
         Dim o As New Org(True, "Alpha Builders", "Alpha Builders Old")
         Dim keep = o.ContNo("Alpha Builders"), old = o.ContNo("Alpha Builders Old")
         Scalar("INSERT INTO HighriseContracting..Contractor_Category (contno, Category_Code, GUID) SELECT @O, MAX(Category_code), @G FROM SyroTec..Labour_Category WHERE Lib_No = @L", "@O", old, "@G", o.User.GUID, "@L", o.LibNo)
+        Scalar("INSERT INTO HighriseContracting..Insurance_Details (Cont_no, Proj_no, policy_no) VALUES (@O, 0, 'POL-M');" &
+               "INSERT INTO HighriseContracting..AcntLink (type, Ref, Proj, CrAcnt_no) VALUES (2, @O, 1, 5);" &
+               "INSERT INTO HighriseContracting..WO_Header (WO_SrNo, Project_Id, Contractor_Id) VALUES ('WO/M/1', 0, @O)", "@O", old)
         Assert.Contains("Both contractor can not be the same.", o.Site.PostJson("contractormerge.aspx/MergeContractorDetails", "{""objectMerge"":{""intContractorTobeMerge"":" & old & ",""intContractorMergeInto"":" & old & ",""strHostName"":""t""}}"))
         Assert.Contains("Contractor merged successfully.", o.Site.PostJson("contractormerge.aspx/MergeContractorDetails", "{""objectMerge"":{""intContractorTobeMerge"":" & old & ",""intContractorMergeInto"":" & keep & ",""strHostName"":""t""}}"))
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..Contractor WHERE contno = @O", "@O", old)))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..Contractor_Category WHERE contno = @K", "@K", keep)))
+        Assert.Equal("POL-M", CStr(Scalar("SELECT policy_no FROM HighriseContracting..Insurance_Details WHERE Cont_no = @K", "@K", keep)))
+        Assert.Equal(5, CInt(Scalar("SELECT CrAcnt_no FROM HighriseContracting..AcntLink WHERE type = 2 AND Ref = @K", "@K", keep)))
+        Assert.Equal("WO/M/1", CStr(Scalar("SELECT WO_SrNo FROM HighriseContracting..WO_Header WHERE Contractor_Id = @K", "@K", keep)))
     End Sub
 
     ''' <summary>Posts the page's form with a file, as the browser does for the document upload (multipart), in o's session.</summary>

@@ -108,7 +108,7 @@ Partial Class Contractor
                     Dim lstitem = From row As DataRow In dt.AsEnumerable
                                   Where item.Value = row.Field(Of Integer)("Supp_no")
                     If lstitem.Any Then
-                        If Not IsDBNull(dt.Rows(i)("Supp_no")) Then
+                        If Not IsDBNull(lstitem.First()("Supp_no")) Then
                             item.Selected = True
                         Else
                             item.Selected = False

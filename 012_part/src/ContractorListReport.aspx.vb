@@ -160,11 +160,11 @@ Partial Public Class ContractorListReport
             Next
 
             ' For example, ticked codes 3, 7 and 12 become "3;7;12", and nothing ticked gives "".
-            ' The report page gets the selection through session, not the query string.
+            ' The report page reads the selection (and the organisation) from the query string.
             Dim selectedCodes As String = String.Join(";", selectedItems.ToArray())
             Session("ContractorList") = selectedCodes
             Dim s As String
-            s = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=ContractorList&SelectionFormulas=" & Server.UrlEncode(strFormulas.ToString()) & "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');</script>"
+            s = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=ContractorList&SelectionFormulas=" & Server.UrlEncode(strFormulas.ToString()) & "&ContractorList=" & Server.UrlEncode(selectedCodes) & "&GUID=" & SessionManager.GUID & "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');</script>"
             ' Both print buttons register under key "r", and only one runs per postback.
             Page.ClientScript.RegisterStartupScript(Me.GetType(), "r", s)
 
@@ -189,7 +189,7 @@ Partial Public Class ContractorListReport
     End Sub
 
     ''' <summary>
-    ''' Opens the full report by FileName alone. Session("ContractorList") is neither read nor
+    ''' Opens the full report by FileName and the organisation's GUID. Session("ContractorList") is neither read nor
     ''' cleared here.
     ''' </summary>
     Protected Sub btnPrintAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrintAll.Click
@@ -199,7 +199,7 @@ Partial Public Class ContractorListReport
 
             Dim strFormulas As StringBuilder = New StringBuilder
             Dim s As String
-            s = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=AllContractorList&SelectionFormulas=" & Server.UrlEncode(strFormulas.ToString()) & "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');</script>"
+            s = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=AllContractorList&SelectionFormulas=" & Server.UrlEncode(strFormulas.ToString()) & "&GUID=" & SessionManager.GUID & "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');</script>"
             Page.ClientScript.RegisterStartupScript(Me.GetType(), "r", s)
 
         Catch ex As Exception

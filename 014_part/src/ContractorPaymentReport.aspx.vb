@@ -389,7 +389,7 @@ Partial Class ContractorPaymentReport
                     strUrl = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=PaymentSummery" & _
                                       "&FromDate=" & Server.UrlEncode(txtFromDate.Text) & _
                                       "&ToDate=" & Server.UrlEncode(txtToDate.Text) & _
-                                      "&SelectionFormulas=" & Server.UrlEncode(FormulaName.ToString) & _
+                                      "&sbSelectionFormula_payment=" & Server.UrlEncode(FormulaName.ToString) & _
                                       "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, " & _
                                        "top=0, left=0, width=1000, height=650');</script>"
                     Page.ClientScript.RegisterStartupScript(Me.GetType(), "r", strUrl)
@@ -398,7 +398,7 @@ Partial Class ContractorPaymentReport
                     strUrl = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=PaymentDetail" & _
                                       "&FromDate=" & Server.UrlEncode(txtFromDate.Text) & _
                                       "&ToDate=" & Server.UrlEncode(txtToDate.Text) & _
-                                      "&SelectionFormulas=" & Server.UrlEncode(FormulaName.ToString) & _
+                                      "&sbSelectionFormula_payment=" & Server.UrlEncode(FormulaName.ToString) & _
                                       "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, " & _
                                        "top=0, left=0, width=1000, height=650');</script>"
                     Page.ClientScript.RegisterStartupScript(Me.GetType(), "r", strUrl)
@@ -407,7 +407,7 @@ Partial Class ContractorPaymentReport
                     strUrl = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=DateTracking" & _
                                       "&FromDate=" & Server.UrlEncode(txtFromDate.Text) & _
                                       "&ToDate=" & Server.UrlEncode(txtToDate.Text) & _
-                                      "&SelectionFormulas=" & Server.UrlEncode(FormulaName.ToString) & _
+                                      "&sbSelectionFormula_payment=" & Server.UrlEncode(FormulaName.ToString) & _
                                       "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, " & _
                                        "top=0, left=0, width=1000, height=650');</script>"
                     Page.ClientScript.RegisterStartupScript(Me.GetType(), "r", strUrl)

@@ -249,11 +249,12 @@ Partial Class UserControls_GSTRegistration
     End Sub
 
     ''' <summary>
-    ''' Hides the popup with inline display:none; ShowGST sets display:block again to reopen it.
+    ''' Hides the popup with inline display:none, written to the style attribute itself (Mono's Style.Add keeps
+    ''' the markup's parse of it, so it would leave view state's display:block); ShowGST sets display:block again.
     ''' </summary>
     Protected Sub lnkClose_Click(sender As Object, e As EventArgs) Handles lnkClose.Click
-        GSTModel.Style.Add("display", "none")
-        GSTMask.Style.Add("display", "none")
+        GSTModel.Attributes("style") = "display:none"
+        GSTMask.Attributes("style") = "display:none"
     End Sub
 
     ''' <summary>

@@ -1,8 +1,8 @@
 <%@ Control Language="VB" AutoEventWireup="false" Inherits="UserControls_GSTRegistration" %>
+<asp:UpdatePanel ID="upgst" runat="server">
+    <ContentTemplate>
 <div id="GSTMask" runat="server" style="display: none"></div>
 <div id="GSTModel" runat="server" style="display: none">
-    <asp:UpdatePanel ID="upgst" runat="server">
-        <ContentTemplate>
             <asp:LinkButton ID="lnkClose" runat="server" Text="Close" />
             <span id="lblErrorPopupMsg" runat="server"></span>
             <span id="lblGSTRegisterName" runat="server"></span>
@@ -34,6 +34,6 @@
                     </Columns>
                 </asp:GridView>
             </div>
-        </ContentTemplate>
-    </asp:UpdatePanel>
 </div>
+    </ContentTemplate>
+</asp:UpdatePanel>
