@@ -68,6 +68,7 @@ Public Class ContractorTests
         Assert.Contains(">Alpha Builders<", list)
         Assert.Contains(">Gamma Roads<", list)
         Assert.Contains("of 1 (3 records)", list)
+        Assert.Contains("<script src=""/Scripts/contractors.js""", list)
         Dim found = o.Post(list, New Dictionary(Of String, String) From {{C & "txtContractorName", "beta"}, {C & "imgSearchContractor.x", "1"}, {C & "imgSearchContractor.y", "1"}})
         Assert.Contains("<span class='SearchTextHighlight'>Beta</span> Works", found)
         Assert.DoesNotContain(">Alpha Builders<", found)

@@ -3,6 +3,7 @@
 <%@ Register Src="~/UserControls/GSTRegistration.ascx" TagName="GSTRegistration" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/DocumentUpload.ascx" TagName="DocumentUpload" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/contractors.js" type="text/javascript"></script>
     <asp:HiddenField ID="hdConnNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdLibNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdContractorNo" runat="server" Value="0" />
@@ -24,6 +25,12 @@
         <asp:Button ID="btnregSupplier" runat="server" Text="Registered Suppliers" />
         <asp:Button ID="btnAddGroup" runat="server" Text="Contractor Groups" />
         <asp:Button ID="imgbtnNew" runat="server" Text="New" />
+        <input type="button" value="Mandatory fields" onclick="ContMandatoryShow();" />
+        <div id="divMandatory" style="display: none">
+            Page <select id="ddlMandatoryPage" onchange="ContMandatoryControls();"></select>
+            <table id="tblMandatory"></table>
+            <input type="button" value="Save mandatory fields" onclick="ContMandatorySave();" />
+        </div>
         <asp:GridView ID="gvContractorList" runat="server" AutoGenerateColumns="false" CssClass="gridview_style">
             <Columns>
                 <asp:TemplateField HeaderText="No">
@@ -87,7 +94,7 @@
             VAT <asp:TextBox ID="txtVATNo" runat="server" />
             CST <asp:TextBox ID="txtCSTNo" runat="server" />
             LBT <asp:TextBox ID="txtLBTNo" runat="server" />
-            PAN <asp:TextBox ID="txtPanNo" runat="server" />
+            PAN <asp:TextBox ID="txtPanNo" runat="server" onchange="ContCheckPAN(this);" />
             TAN <asp:TextBox ID="txtTanNo" runat="server" />
             ST <asp:TextBox ID="txtSTNo" runat="server" />
             Shop act <asp:TextBox ID="txtShopActNo" runat="server" />
@@ -147,6 +154,7 @@
         <asp:Button ID="imgbtnCreateAccount" runat="server" Text="Create Account" Visible="false" />
         <asp:Button ID="imgbtnGst" runat="server" Text="GST" Visible="false" />
         <uc:GSTRegistration ID="GSTRegistration1" runat="server" />
+        <input type="button" id="btnGstNumbers" value="Save GST numbers" onclick="return ContGstSave();" style="display: none" />
 
         <asp:Panel ID="pnlCont" runat="server"><asp:Image ID="imgArrows51" runat="server" /> Accounts</asp:Panel>
         <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtender7" runat="server" TargetControlID="pnlContractAccount" ExpandControlID="pnlCont" CollapseControlID="pnlCont" />
@@ -167,7 +175,7 @@
                                 <asp:TemplateField HeaderText="Company">
                                     <ItemTemplate><asp:Label ID="lblCompanyID" runat="server" Text='<%# Eval("Company_No") %>' /> <%# Eval("Company_Name") %></ItemTemplate>
                                 </asp:TemplateField>
-                                <asp:TemplateField HeaderText="Account"><ItemTemplate><asp:Label ID="lblAccount" runat="server" /></ItemTemplate></asp:TemplateField>
+                                <asp:TemplateField HeaderText="Account"><ItemTemplate><asp:Label ID="lblAccount" runat="server" /> <select class="contAccountList"></select></ItemTemplate></asp:TemplateField>
                                 <asp:TemplateField HeaderText="Group">
                                     <ItemTemplate><asp:DropDownList ID="ddlGroupName" runat="server" AutoPostBack="true" OnSelectedIndexChanged="ddlGroupName_SelectedIndexChanged" /></ItemTemplate>
                                 </asp:TemplateField>
