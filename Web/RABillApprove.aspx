@@ -2,6 +2,7 @@
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/rabills.js" type="text/javascript"></script>
     <asp:HiddenField ID="hdRef" runat="server" />
     <asp:HiddenField ID="hdProject" runat="server" />
     <asp:HiddenField ID="hdLibNo" runat="server" Value="0" />

@@ -4,6 +4,7 @@
 <%@ Register Src="~/UserControls/SearchModalPopup.ascx" TagName="SearchModalPopup" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/rabills.js" type="text/javascript"></script>
     <asp:HiddenField ID="hdLibNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdProjNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdProject" runat="server" />

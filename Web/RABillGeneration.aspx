@@ -4,6 +4,7 @@
 <%@ Register Src="~/UserControls/appimagegallery.ascx" TagName="AppImageGallery" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
+    <script src="/Scripts/rabills.js" type="text/javascript"></script>
     <asp:HiddenField ID="hidBal" runat="server" Value="0" />
     <asp:HiddenField ID="hidDebit" runat="server" Value="0" />
     <asp:HiddenField ID="hdWOtype" runat="server" Value="0" />
