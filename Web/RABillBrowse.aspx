@@ -1,4 +1,4 @@
-<%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Culture="en-IN" Inherits="RABillBrowse" %>
+<%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Inherits="RABillBrowse" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/WBSTreePopup.ascx" TagName="WBSTreePopup" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/SearchModalPopup.ascx" TagName="SearchModalPopup" TagPrefix="uc" %>
@@ -16,9 +16,6 @@
     <asp:HiddenField ID="hdExeBy" runat="server" Value="0" />
     <asp:HiddenField ID="hdStatus" runat="server" Value="0" />
     <asp:HiddenField ID="hdWBSTreeid" runat="server" />
-    <asp:HiddenField ID="hdViewRANO" runat="server" />
-    <asp:HiddenField ID="hdViewContractor" runat="server" />
-    <asp:HiddenField ID="hdViewWONO" runat="server" />
     <asp:HiddenField ID="hdGUID" runat="server" />
     <asp:HiddenField ID="hdDocTypeID" runat="server" />
     <asp:HiddenField ID="hdfPCUSERId" runat="server" />
@@ -26,6 +23,9 @@
     <asp:HiddenField ID="hdProjName" runat="server" />
     <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait...</ProgressTemplate></asp:UpdateProgress>
     <asp:UpdatePanel ID="UpPaymentSchedule" runat="server"><ContentTemplate>
+    <asp:HiddenField ID="hdViewRANO" runat="server" />
+    <asp:HiddenField ID="hdViewContractor" runat="server" />
+    <asp:HiddenField ID="hdViewWONO" runat="server" />
 
     <asp:Panel ID="pnlAddHead" runat="server"><asp:Image ID="imgArrows2" runat="server" AlternateText="" /> RA Bill Browse</asp:Panel>
     <asp:Panel ID="pnlAdd" runat="server">

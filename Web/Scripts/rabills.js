@@ -12,7 +12,7 @@ function RAIn(element, id) {
     for (var i = 0; i < found.length; i++) if (pattern.test(found[i].id)) return found[i];
     return null;
 }
-function RAIsoDate(text) { var p = text.split('/'); return p.length == 3 ? p[2] + '-' + p[1] + '-' + p[0] : text; }
+function RAIsoDate(text) { var p = text.split(/[\/-]/); return p.length == 3 ? p[2] + '-' + p[1] + '-' + p[0] : text; }
 
 // RAList(page, method, data, idEnd, text, value, hidden, changed): fills a drop-down from a WebMethod's Data; changed runs
 // on each choice (and after filling, when the hidden field already holds one).
@@ -105,9 +105,80 @@ function RAGenLoad() {
     if (lines && !lines.raTotals) { lines.addEventListener('change', RAGenTotals); lines.raTotals = true; }
 }
 
+// ---- RABillApprove.aspx ----
+function RAApproveBills() {
+    RAList('RABillApprove.aspx/GetWONOANDRABillNo', { projNo: parseInt(RAValue('hdProjNo'), 10) || 0, WONo: parseInt(RAValue('hdWONO'), 10) || 0,
+        Checked: RAField('chkPending') && RAField('chkPending').checked ? 1 : 0 }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdWONORABillNo');
+}
+function RAApproveWorkOrders() {
+    RAList('RABillApprove.aspx/GetWONO', { projNo: parseInt(RAValue('hdProjNo'), 10) || 0 }, 'ddlWONo', 'Name', 'Id', 'hdWONO', RAApproveBills);
+    RAApproveBills();
+}
+function RAApproveLoad() {
+    if (!RAField('hdWONORABillNo')) return;
+    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RAApproveWorkOrders);
+    RAApproveWorkOrders();
+    var pending = RAField('chkPending');
+    if (pending && !pending.raChanged) { pending.addEventListener('change', RAApproveBills); pending.raChanged = true; }
+}
+
+// ---- RABillBrowse.aspx ----
+function RABrowseWorkOrders() {
+    var proj = parseInt(RAValue('hdProjNo'), 10) || 0;
+    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: proj, Cont: parseInt(RAValue('hdContractor'), 10) || 0, labour: parseInt(RAValue('hdLabourList'), 10) || 0 },
+        'ddlWONo', 'Name', 'Id', 'hdWONo', RABrowseBills);
+    RABrowseBills();
+}
+function RABrowseBills() {
+    var wo = parseInt(RAValue('hdWONo'), 10) || 0;
+    RAList('RABillBrowse.aspx/GETRAbillNo', { WONO: wo }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdRabillNo');
+    RAList('workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: parseInt(RAValue('hdProjNo'), 10) || 0, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
+}
+function RABrowseProject(list) {
+    var row = RARow(list);
+    RASet('hdLibNo', row ? row.Lib_No : 0);
+    RASet('hdProjName', row ? row.Name : '');
+    RABrowseLabour();
+    RABrowseWorkOrders();
+}
+function RABrowseLabour() {
+    RAList('WorkCompletionBrowse.aspx/GETLabour', { ProjNo: parseInt(RAValue('hdProjNo'), 10) || 0, Libno: parseInt(RAValue('hdLibNo'), 10) || 0 },
+        'ddlLabour', 'Name', 'Id', 'hdLabourList', RABrowseWorkOrders);
+}
+// The bill the report is of: the one clicked in the list, else the one of the filter.
+function RABrowseQuery(fileName) {
+    return 'FileName=' + fileName + '&ProjId=' + RAValue('hdProjNo') + '&WONo=' + (RAValue('hdViewWONO') || RAValue('hdWONo')) +
+        '&RaBillsNo=' + (RAValue('hdViewRANO') || RAValue('hdRabillNo')) + '&LabourNo=' + RAValue('hdLabourList') + '&ContractorID=' + RAValue('hdContractor') +
+        '&Status=' + RAValue('hdStatus') + '&TreeID=' + RAValue('hdWBSTreeid') + '&dtFromDate=' + RAIsoDate(RAValue('txtFromDate')) + '&dtToDate=' + RAIsoDate(RAValue('txtToDate'));
+}
+function RABrowsePrint(fileName) {
+    PrintReport('ViewWOBudgetReport.aspx?' + encodeURI(RABrowseQuery(fileName)));
+    return false;
+}
+function RABrowseExcel() {
+    PageMethods.ExcelSummary('1', RAValue('hdProjNo'), RAValue('hdWBSTreeid'), RAValue('hdContractor'), RAValue('hdLabourList'), RAValue('hdWONo'),
+        RAValue('hdWORevision'), RAValue('hdRabillNo'), RAIsoDate(RAValue('txtFromDate')), RAIsoDate(RAValue('txtToDate')), RAValue('hdStatus'),
+        function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
+    return false;
+}
+function RABrowseLoad() {
+    if (!RAField('rdbtnApprovedlst')) return;
+    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RABrowseProject);
+    RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', RABrowseWorkOrders);
+    RABrowseLabour();
+    RABrowseWorkOrders();
+    var status = RAField('rdbtnApprovedlst');
+    status.value = RAValue('hdStatus') || '0';
+    status.onchange = function () { RASet('hdStatus', status.value); };
+    var buttons = { btnPrint: function () { return RABrowsePrint('RABill'); }, btnPrintMat: function () { return RABrowsePrint('RABillMaterial'); }, btnExcel: RABrowseExcel };
+    for (var id in buttons) { var button = RAField(id); if (button) button.onclick = buttons[id]; }
+}
+
 // On load and after each partial postback (the pickers sit in UpdatePanels, which render them anew).
 function RAPageLoad() {
     RAGenLoad();
+    RAApproveLoad();
+    RABrowseLoad();
 }
 window.addEventListener('load', function () {
     RAPageLoad();
