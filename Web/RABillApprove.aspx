@@ -3,7 +3,6 @@
 <%@ Register Src="~/UserControls/FileAttachment.ascx" TagName="FileAttachment" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
     <script src="/Scripts/rabills.js" type="text/javascript"></script>
-    <asp:HiddenField ID="hdRef" runat="server" />
     <asp:HiddenField ID="hdProject" runat="server" />
     <asp:HiddenField ID="hdLibNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdProjNo" runat="server" Value="0" />
@@ -13,6 +12,7 @@
     <asp:HiddenField ID="hdGUID" runat="server" />
     <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait...</ProgressTemplate></asp:UpdateProgress>
     <asp:UpdatePanel ID="UpPaymentSchedule" runat="server"><ContentTemplate>
+    <asp:HiddenField ID="hdRef" runat="server" />
 
     <asp:Panel ID="pnlFilterHead" runat="server"><asp:Image ID="imgArrow" runat="server" AlternateText="" /> RA Bill Approve</asp:Panel>
     <asp:Panel ID="pnlFilter" runat="server">

@@ -8,18 +8,13 @@
     <asp:HiddenField ID="hidBal" runat="server" Value="0" />
     <asp:HiddenField ID="hidDebit" runat="server" Value="0" />
     <asp:HiddenField ID="hdWOtype" runat="server" Value="0" />
-    <asp:HiddenField ID="SERVICEPROVIDER_PERCENT" runat="server" Value="100" />
-    <asp:HiddenField ID="SERVICERECEIVER_PERCENT" runat="server" Value="0" />
-    <asp:HiddenField ID="SERVICETAX_SCHEME_ID" runat="server" Value="0" />
     <asp:HiddenField ID="TDSPER" runat="server" Value="0" />
     <asp:HiddenField ID="TDSAC" runat="server" Value="0" />
     <asp:HiddenField ID="WCTACNO" runat="server" Value="0" />
     <asp:HiddenField ID="WCTPER" runat="server" Value="0" />
     <asp:HiddenField ID="WCTONPER" runat="server" Value="0" />
-    <asp:HiddenField ID="hdTAXAFTERDRCR" runat="server" Value="0" />
     <asp:HiddenField ID="hdLibNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdProjNo" runat="server" Value="0" />
-    <asp:HiddenField ID="hdContractor" runat="server" Value="0" />
     <asp:HiddenField ID="hdWONo" runat="server" Value="0" />
     <asp:HiddenField ID="hdExeBy" runat="server" Value="0" />
     <asp:HiddenField ID="hdState" runat="server" Value="0" />
@@ -42,13 +37,18 @@
     <asp:HiddenField ID="hdftotalamtPFEMPR" runat="server" Value="0" />
     <asp:HiddenField ID="hdftotalamtesiEMP" runat="server" Value="0" />
     <asp:HiddenField ID="hdftotalamtesiEMPR" runat="server" Value="0" />
-    <asp:HiddenField ID="hdRaBillId" runat="server" Value="0" />
-    <asp:HiddenField ID="hdDocTypeID" runat="server" Value="0" />
-    <asp:HiddenField ID="hdGUID" runat="server" Value="0" />
     <asp:HiddenField ID="hdWOTypeId" runat="server" Value="0" />
     <asp:UpdateProgress ID="PageUpdateProgress" runat="server"><ProgressTemplate>Please wait...</ProgressTemplate></asp:UpdateProgress>
     <asp:Label ID="xyz" runat="server" />
     <asp:UpdatePanel ID="UpdatePanel1" runat="server"><ContentTemplate>
+    <asp:HiddenField ID="SERVICEPROVIDER_PERCENT" runat="server" Value="100" />
+    <asp:HiddenField ID="SERVICERECEIVER_PERCENT" runat="server" Value="0" />
+    <asp:HiddenField ID="SERVICETAX_SCHEME_ID" runat="server" Value="0" />
+    <asp:HiddenField ID="hdTAXAFTERDRCR" runat="server" Value="0" />
+    <asp:HiddenField ID="hdContractor" runat="server" Value="0" />
+    <asp:HiddenField ID="hdRaBillId" runat="server" Value="0" />
+    <asp:HiddenField ID="hdDocTypeID" runat="server" Value="0" />
+    <asp:HiddenField ID="hdGUID" runat="server" Value="0" />
 
     <asp:Panel ID="pnlFilterHead" runat="server"><asp:Image ID="imgArrows" runat="server" AlternateText="" /> RA Bill Generation</asp:Panel>
     <asp:Panel ID="pnlFilter" runat="server">

@@ -44,7 +44,7 @@ function RAGenWorkOrder(list) {
         var a = (r.Data || [])[0];
         if (!a) return;
         RASet('TDSAC', a.TDS_Account); RASet('TDSPER', a.TDS_Per); RASet('WCTACNO', a.WCT_AC_No); RASet('WCTPER', a.WCT_Per);
-        RASet('WCTONPER', a.WCT_On_Per); RASet('SERVICETAX_SCHEME_ID', a.ServiceTax_Scheme_ID);
+        RASet('WCTONPER', a.WCT_On_Per);
         RASet('hdfLABOURCESSONPERVal', a.Labour_Cess_OnPer); RASet('hdfLABOURCESSPERVal', a.Labour_Cess_Per); RASet('hdfINSURANCEPERVal', a.Insurance_Cess_Per);
         RASet('hdState', a.State_Id);
         var state = RAField('ddlstateContractorwise');
