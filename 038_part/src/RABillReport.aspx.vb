@@ -216,6 +216,7 @@ Partial Class RABillReport
             ' project 12 and contractor 7 give "12|0|7". Val turns a blank or non-numeric value
             ' into 0.
             SearchPopWorkOrder.AutoExtenderContextKey = Val(SearchPopupProject.SelectedValue) & "|" & 0 & "|" & Val(SearchPopContractor.SelectedValue)
+            SearchPopWorkOrder.BindDropDownList()
 
         Catch ex As Exception
             Dim exceptionInfo As New StringBuilder()
