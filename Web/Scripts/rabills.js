@@ -174,11 +174,125 @@ function RABrowseLoad() {
     for (var id in buttons) { var button = RAField(id); if (button) button.onclick = buttons[id]; }
 }
 
+// ---- ReportsbyCategory.aspx ----
+// The criteria each report reads (the ids of their boxes); a picked report (hrdPrint) shows only its own.
+var RAReportCriteria = {
+    Contractors_List_Category: ['divContractorlist'],
+    DateTracking: ['divPaymentDetailsrpt', 'divContractor', 'divFromdate', 'divTodate'],
+    PaymentSummery: ['divPaymentDetailsrpt', 'divContractor', 'divFromdate', 'divTodate'],
+    PaymentDetail: ['divPaymentDetailsrpt', 'divContractor', 'divFromdate', 'divTodate'],
+    AgingDetails: ['divPaymentDetailsrpt', 'divContractor', 'divFromdate', 'divTodate'],
+    AgingSummery: ['divPaymentDetailsrpt', 'divContractor', 'divFromdate', 'divTodate'],
+    Labour_Summary: ['divProject', 'divWONo'],
+    Labour_Summary_WOwise: ['divProject', 'divWONo', 'divWORevision'],
+    Labour_Summary_RABillwise: ['divProject', 'divWONo', 'divRABillNo'],
+    MPCBill: ['divProject', 'divWONo', 'divMWCBillNo'],
+    WPCRpt: ['divProject', 'divWONo', 'divRABillNo']
+};
+var RAReportBoxes = ['divContractorlist', 'divPaymentDetailsrpt', 'divrdbtnlst', 'divProject', 'divContractor', 'divFromdate', 'divTodate', 'RAbillAging',
+    'divWONo', 'divWORevision', 'divExecutedBy', 'divRABillNo', 'divMWCBillNo', 'divSupplier'];
+function RAReportShow() {
+    var shown = RAReportCriteria[RAValue('hrdPrint')] || [];
+    RAReportBoxes.forEach(function (id) { var box = RAField(id); if (box) box.style.display = shown.indexOf(id) >= 0 ? '' : 'none'; });
+}
+function RAReportPick(link) {
+    RASet('hrdPrint', link.getAttribute('data-report'));
+    RAField('lblreportName').textContent = link.textContent;
+    RAReportShow();
+    RAReportWorkOrder();
+    return false;
+}
+// The chosen options of a multiple list, joined by sep.
+function RAChosen(idEnd, sep) {
+    var list = RAField(idEnd);
+    return list ? [].filter.call(list.options, function (o) { return o.selected && o.value != '0'; }).map(function (o) { return o.value; }).join(sep) : '';
+}
+function RAReportWorkOrders() {
+    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: parseInt(RAValue('hdProjNo'), 10) || 0, Cont: 0, labour: 0 }, 'ddlWO', 'Name', 'Id', 'hdWONo', RAReportWorkOrder);
+}
+// A work order chosen: its revisions, its bills (approved ones for the payment certificate) and its MWC bills.
+function RAReportWorkOrder() {
+    var proj = parseInt(RAValue('hdProjNo'), 10) || 0, wo = parseInt(RAValue('hdWONo'), 10) || 0;
+    var enable = function (list) { list.disabled = false; };
+    RAList('ReportsbyCategory.aspx/GETWoRevision', { ProjNO: proj, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
+    if (RAValue('hrdPrint') == 'WPCRpt') RAList('ReportsbyCategory.aspx/GETApprovedRAbillNo', { ProjNo: proj, WONO: wo, ExecuteBy: parseInt(RAValue('hdExeBy'), 10) || 0 }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
+    else RAList('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
+    RAList('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlMWCBill', 'raBill_Srno', 'ra_Billno', 'hdMVCBillNo');
+    ['ddlWORevNo', 'ddlRABillNo', 'ddlMWCBill'].forEach(function (id) { var list = RAField(id); if (list) enable(list); });
+}
+function RAReportProjects() { return RAValue('hrdPrint') in { DateTracking: 1, PaymentSummery: 1, PaymentDetail: 1, AgingDetails: 1, AgingSummery: 1 } ? RAValue('hdMultiProj') : RAValue('hdProjNo'); }
+function RAReportExcel() {
+    if (!RAValue('hrdPrint')) { MsgBox('error', 'Select a report'); return false; }
+    PageMethods.excel(RAValue('hrdPrint'), RAChosen('ddlCategoryid', ','), RAValue('hdProjName'), RAValue('hdWONo'), RAReportProjects(), RAValue('hdWORevision'),
+        RAValue('hdRabillNo'), RAValue('txtFromDate'), RAValue('txtToDate'), RAValue('hdContractor'), function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
+    return false;
+}
+function RAReportExcelAll() {
+    PageMethods.excelAll(function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
+    return false;
+}
+// RAReportOpen(query): the report server's address for the query (printAll), else the contractor report viewer.
+function RAReportOpen(query) {
+    PageMethods.printAll(query, function (r) {
+        var res = JSON.parse(r);
+        PrintReport(res.Code == '1' ? res.Data : 'ViewContractorReport.aspx?' + query);
+    });
+}
+function RAReportPrint() {
+    var name = RAValue('hrdPrint'), q = encodeURIComponent, proj = RAValue('hdProjNo'), wo = RAValue('hdWONo'), bill = RAValue('hdRabillNo');
+    var dates = '&FromDate=' + RAIsoDate(RAValue('txtFromDate')) + '&ToDate=' + RAIsoDate(RAValue('txtToDate'));
+    var projects = RAValue('hdMultiProj'), cont = parseInt(RAValue('hdContractor'), 10) || 0;
+    var payment = (projects ? '{RA_bills.Proj_No} in [' + projects + ']' : '{RA_bills.RA_BillNo} > 0') + (cont ? ' and {RA_bills.Cont_No} = ' + cont : '');
+    if (name == 'Contractors_List_Category') RAReportOpen('FileName=ContractorList&GUID=' + RAValue('hdGUID') + '&ContractorList=' + RAChosen('ddlCategoryid', ';'));
+    else if (name in { PaymentSummery: 1, PaymentDetail: 1, DateTracking: 1 }) RAReportOpen('FileName=' + name + dates + '&sbSelectionFormula_payment=' + q(payment));
+    else if (name in { AgingDetails: 1, AgingSummery: 1 }) RAReportOpen('FileName=' + name + dates + '&Contractor=' + cont + '&ProjList=' + q(projects) + '&SelectionFormulas=' + q(payment));
+    else if (name == 'Labour_Summary') RAReportOpen('FileName=LabourSummery&ProjName=' + q(RAValue('hdProjName')) + '&SelectionFormulas=' + q('{WO_Header.Project_Id} = ' + proj + (wo != '0' ? ' and {WO_Header.WO_No} = ' + wo : '')));
+    else if (name == 'Labour_Summary_WOwise') RAReportOpen('FileName=WOWise&SelectionFormulas=' + q('{WO_Header.WO_No} = ' + wo));
+    else if (name == 'Labour_Summary_RABillwise') PageMethods.GetWoriginal(parseInt(wo, 10) || 0, function (r) {
+        var res = JSON.parse(r);
+        RAReportOpen('FileName=RABillWise&WOoriginalvalue=' + (res.WoOriginal || 0) + '&WO_RevisionValue=' + (res.WORevisionValue || 0) + '&SelectionFormulas=' + q('{Work_Completion.RABill_Id} = ' + bill));
+    });
+    else if (name == 'MPCBill') PageMethods.GetVoucherAmt(function (r) {
+        RAReportOpen('FileName=MPCBill&ADVANCE=' + (JSON.parse(r).Advance || 0) + '&SelectionFormulas=' + q('{RA_bills.RA_BillNo} = ' + RAValue('hdMVCBillNo')));
+    });
+    else if (name == 'WPCRpt') PageMethods.InsertWPCReport(parseInt(proj, 10) || 0, parseInt(wo, 10) || 0, parseInt(bill, 10) || 0, function (r) {
+        RAReportOpen('FileName=WPCRpt&SelectionFormulas=' + q("{WPC_Report.User_Name} = '" + JSON.parse(r).Uname + "'"));
+    });
+    else MsgBox('error', 'Select a report');
+    return false;
+}
+function RAReportPrintAll() {
+    RAReportOpen('FileName=AllContractorList&GUID=' + RAValue('hdGUID'));
+    return false;
+}
+function RAReportReset() {
+    ['hdProjNo', 'hdProjName', 'hdContractor', 'hdWONo', 'hdWORevision', 'hdRabillNo', 'hdMVCBillNo', 'hdMultiProj', 'hdLibid'].forEach(function (id) { RASet(id, ''); });
+    [].forEach.call(RAField('divcontrol').querySelectorAll('select'), function (list) { list.selectedIndex = list.multiple ? -1 : 0; });
+    return false;
+}
+function RAReportLoad() {
+    if (!RAField('hrdPrint')) return;
+    [].forEach.call(document.querySelectorAll('a.report-link'), function (link) { link.onclick = function () { return RAReportPick(link); }; });
+    RAReportShow();
+    RAList('ReportsbyCategory.aspx/GetLibraryList', {}, 'ddlLibrary', 'Lib_Name', 'Lib_No', 'hdLibid', function (list) {
+        RAList('ReportsbyCategory.aspx/GetContCat', { LibNo: parseInt(list.value, 10) || 0 }, 'ddlCategoryid', 'Category_Name', 'Category_Code');
+    });
+    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function (list) { RASet('hdProjName', list.options[list.selectedIndex].text); RAReportWorkOrders(); });
+    RAList('accountslinkages.aspx/GetProjectList', {}, 'ProjectCheckList', 'Name', 'Id', null, function () { RASet('hdMultiProj', RAChosen('ProjectCheckList', ',')); });
+    RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlCont', 'Name', 'Id', 'hdContractor');
+    RAList('ReportsbyCategory.aspx/GetSupplier', {}, 'ddlSupplier', 'suppnm', 'suppno');
+    RAReportWorkOrders();
+    RAReportWorkOrder();
+    var buttons = { btnExcel: RAReportExcel, btnExcelAll: RAReportExcelAll, btnPrint: RAReportPrint, btnPrintAll: RAReportPrintAll, btnReset: RAReportReset };
+    for (var id in buttons) { var button = RAField(id); if (button) button.onclick = buttons[id]; }
+}
+
 // On load and after each partial postback (the pickers sit in UpdatePanels, which render them anew).
 function RAPageLoad() {
     RAGenLoad();
     RAApproveLoad();
     RABrowseLoad();
+    RAReportLoad();
 }
 window.addEventListener('load', function () {
     RAPageLoad();
