@@ -148,6 +148,8 @@ Public Class RABillTests
         Assert.Matches("lblRetentionSum""[^>]*>50.00<", page)
         Assert.Contains(">UnApproved<", page)
         Assert.Contains(">Approved<", page)
+        ' the page's dates in the form its validators take (dd/MM/yyyy)
+        Assert.Matches("value=""\d\d/\d\d/\d{4}"" name=""" & Regex.Escape(C & "txtFromDate") & """", page)
     End Sub
 
     <Fact>
@@ -464,6 +466,45 @@ Public Class RABillTests
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM HighriseContracting..RABills WHERE WO_No = @W", "@W", o.Wo)))
         Assert.Equal(0, CInt(Scalar("SELECT RABill_Id FROM HighriseContracting..Work_Completion WHERE WC_Id = @W", "@W", o.Wc2)))
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM SyroTec..Budget_Consume WHERE WB_Id = @H", "@H", head)))
+    End Sub
+
+    ''' <summary>The fields of a postback the browser makes through the update panel (an async postback: the answer holds
+    ''' only the panel, so a hidden field the server sets reaches the browser only from inside it).</summary>
+    Private Shared Function InPanel(panel As String, button As String, label As String, ParamArray fields() As String) As Dictionary(Of String, String)
+        Dim f As New Dictionary(Of String, String) From {{"ctl00$ScriptManager1", C & panel & "|" & C & button}, {"__ASYNCPOST", "true"}, {C & button, label}}
+        For i = 0 To fields.Length - 1 Step 2
+            f(C & fields(i)) = fields(i + 1)
+        Next
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Approve_ShowInThePanel_SendsTheBillsContractorBack()
+        Dim o As New Org()
+        Dim part = o.Post("RABillApprove.aspx", o.Site.GetPage("RABillApprove.aspx"),
+                          InPanel("UpPaymentSchedule", "imgbtnRefresh", "Show", "hdProjNo", CStr(o.ProjNo), "hdWONO", CStr(o.Wo), "hdWONORABillNo", CStr(o.Bill)))
+        Assert.Contains("|updatePanel|ctl00_contentMain_UpPaymentSchedule|", part)
+        Assert.Contains("name=""" & C & "hdRef"" value=""" & o.ContNo & """", part)
+    End Sub
+
+    <Fact>
+    Public Sub Generation_LoadInThePanel_SendsTheWorkOrdersContractorBack()
+        Dim o As New Org()
+        Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
+        Dim part = o.Post("RABillGeneration.aspx", o.Site.GetPage("RABillGeneration.aspx"),
+                          InPanel("UpdatePanel1", "imgBtnLoadData", "Load", "hdProjNo", CStr(o.ProjNo), "hdWONo", CStr(o.Wo), "hdWOtype", "1"))
+        Assert.Contains("|updatePanel|ctl00_contentMain_UpdatePanel1|", part)
+        Assert.Contains("name=""" & C & "hdContractor"" value=""" & o.ContNo & """", part)
+    End Sub
+
+    <Fact>
+    Public Sub Report_AChosenContractor_ListsItsWorkOrdersOnTheProject()
+        Dim o As New Org()
+        Const Page As String = "RABillReport.aspx"
+        Dim choose = Function(text As String, control As String, value As Integer) o.Post(Page, text,
+            New Dictionary(Of String, String) From {{C & control & "$ddlSearchDropDown", CStr(value)}}, C & control & "$ddlSearchDropDown")
+        Dim shown = choose(choose(o.Site.GetPage(Page), "SearchPopupProject", o.ProjNo), "SearchPopContractor", o.ContNo)
+        Assert.Contains("<option value=""" & o.Wo & """>WO" & o.User.GUID & "</option>", shown)
     End Sub
 
 End Class
