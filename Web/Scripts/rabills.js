@@ -14,8 +14,8 @@ function RAIn(element, id) {
 }
 function RAIsoDate(text) { var p = text.split(/[\/-]/); return p.length == 3 ? p[2] + '-' + p[1] + '-' + p[0] : text; }
 
-// RAList(page, method, data, idEnd, text, value, hidden, changed): fills a drop-down from a WebMethod's Data; changed runs
-// on each choice (and after filling, when the hidden field already holds one).
+// RAList(method, data, idEnd, text, value, hidden, changed): fills a drop-down from a WebMethod's Data (FillList, the
+// choice copied into the hidden field); changed runs on each choice.
 function RAList(method, data, idEnd, text, value, hidden, changed) {
     PageCall(method, data, function (r) {
         var list = FillList(idEnd, r.Data || [], text, value, hidden);
@@ -25,7 +25,7 @@ function RAList(method, data, idEnd, text, value, hidden, changed) {
     });
 }
 function RARow(list) {
-    for (var i = 0; i < (list.rows || []).length; i++) if (String(list.rows[i][list.raValue || 'Id']) === list.value) return list.rows[i];
+    for (var i = 0; i < (list.rows || []).length; i++) if (String(list.rows[i].Id) === list.value) return list.rows[i];
     return null;
 }
 
@@ -84,14 +84,52 @@ function RAGenTotals() {
     'ABCDEFGHIJKLMNO'.split('').forEach(function (sr) { if (rows[sr]) net += (rows[sr].sign == '-' ? -1 : 1) * RANumber(rows[sr].box.value); });
     put('P', net);
 }
+// The TDS account deducted (hdlDeductTDS, TDSAC) and its percentage (TDSPER).
+function RAGenTDS(list) {
+    RASet('TDSAC', list.value);
+    PageCall('RABillGeneration.aspx/GetTDSAccountDetails', { TDSAC: parseInt(list.value, 10) || 0 }, function (r) {
+        RASet('TDSPER', (r.Data || [])[0] ? r.Data[0].TDS_Per : 0);
+        RAGenTotals();
+    });
+}
+function RAGenTDSAccounts() {
+    RAList('RaiseWorkOrder.aspx/GetTDSAccountList', { projNo: parseInt(RAValue('hdProjNo'), 10) || 0 }, 'ddlDeductTDS', 'account_name', 'account_no', 'hdlDeductTDS', RAGenTDS);
+}
+// A line's tax scheme changed: its taxes on the line's amount (GetTaxCalculationsDetails1) into its tax table.
+function RAGenTaxScheme(list) {
+    var tr = list.closest('tr'), amount = RAIn(tr, 'lblCurrAmt');
+    PageCall('RABillGeneration.aspx/GetTaxCalculationsDetails1', { taxSchemeid: parseInt(list.value, 10) || 0, BasAmt: amount ? RANumber(amount.textContent) : 0 }, function (r) {
+        var tax = (r.Data || [])[0], total = 0;
+        if (!tax) return;
+        var rows = RAIn(tr, 'tbldetailsTax') ? RAIn(tr, 'tbldetailsTax').querySelectorAll('tr') : [];
+        for (var i = 1; i < rows.length && i <= 8; i++) {
+            RAIn(rows[i], 'hdTax_Amount').value = tax['Tax_' + i];
+            rows[i].cells[1].lastChild.textContent = tax['Tax_' + i];
+            rows[i].cells[2].textContent = tax['Tax' + i + '_Pro'];
+            rows[i].cells[3].textContent = tax['Tax' + i + '_Rec'];
+        }
+        for (var k = 1; k <= 8; k++) total += RANumber(tax['Tax' + k + '_Pro']);
+        RAIn(tr, 'lblTotalTaxP').textContent = total.toFixed(2);
+        RAGenTotals();
+    });
+}
 function RAGenLoad() {
     if (!RAField('ddlBillTypeDrCr')) return;
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RAGenWorkOrders);
+    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function () { RAGenWorkOrders(); RAGenTDSAccounts(); });
     RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', function (list) {
         RAGenWorkOrders();
         RAList('RaiseWorkOrder.aspx/GetState', { contractorid: parseInt(list.value, 10) || 0 }, 'ddlstateContractorwise', 'State_Name', 'State_Id', 'hdState');
     });
     RAGenWorkOrders();
+    RAGenTDSAccounts();
+    // the contractor's registration in the chosen state, as the state list's title
+    var state = RAField('ddlstateContractorwise');
+    if (state) state.onchange = function () {
+        PageCall('RABillGeneration.aspx/GetContractorRegStatus', { Ref_Id: parseInt(RAValue('hdContractor'), 10) || 0, State_Id: parseInt(state.value, 10) || 0 }, function (r) {
+            state.title = r.Status || '';
+        });
+    };
+    [].forEach.call(document.querySelectorAll('select[name*="gvWorkOrder"][name$="$ddlTaxScheme"]'), function (list) { list.onchange = function () { RAGenTaxScheme(list); }; });
     if (RAValue('hdWONo') != '0') {
         RAList('RABillGeneration.aspx/GETExecutedBy', { WONO: parseInt(RAValue('hdWONo'), 10) }, 'ddlExecutedBy', 'Name', 'Id', 'hdExeBy');
         PageCall('RaiseWorkOrder.aspx/GetState', { contractorid: parseInt(RAValue('hdContractor'), 10) || 0 }, function (r) {
