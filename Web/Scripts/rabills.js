@@ -130,8 +130,8 @@ function RAGenLoad() {
         });
     };
     [].forEach.call(document.querySelectorAll('select[name*="gvWorkOrder"][name$="$ddlTaxScheme"]'), function (list) { list.onchange = function () { RAGenTaxScheme(list); }; });
+    // (after a postback the executed-by list is not asked again: GETExecutedBy also clears the bill's material rows)
     if (RAValue('hdWONo') != '0') {
-        RAList('RABillGeneration.aspx/GETExecutedBy', { WONO: parseInt(RAValue('hdWONo'), 10) }, 'ddlExecutedBy', 'Name', 'Id', 'hdExeBy');
         PageCall('RaiseWorkOrder.aspx/GetState', { contractorid: parseInt(RAValue('hdContractor'), 10) || 0 }, function (r) {
             FillList('ddlstateContractorwise', r.Data || [], 'State_Name', 'State_Id', 'hdState');
         });
