@@ -78,7 +78,7 @@
         Remarks <asp:TextBox ID="txtRemarks" runat="server" TextMode="MultiLine" />
         <asp:Button ID="btnApprove" runat="server" Text="Approve" />
         <asp:Button ID="btnAttachment" runat="server" Text="Attachments" OnClientClick="return false;" />
-        <uc:FileAttachment ID="FileAttachment1" runat="server" />
+        <uc:FileAttachment ID="FileAttachment1" runat="server" RefField="hdWONORABillNo" />
     </asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtenderUpdateStatus" runat="server" TargetControlID="pnlApproveContent" />
     </ContentTemplate></asp:UpdatePanel>

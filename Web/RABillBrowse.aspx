@@ -151,6 +151,6 @@
     </asp:Panel>
     <ajaxToolkit:ModalPopupExtender ID="ModalPopupImportWC" runat="server" TargetControlID="HiddenHL" PopupControlID="pnlImportWC" CancelControlID="imgbtnClose" />
     <uc:SearchModalPopup ID="SearchModalPop1" runat="server" />
-    <uc:FileAttachment ID="FileAttachment1" runat="server" />
+    <uc:FileAttachment ID="FileAttachment1" runat="server" RefField="hdViewRANO" />
     </ContentTemplate></asp:UpdatePanel>
 </asp:Content>

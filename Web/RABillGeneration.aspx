@@ -156,7 +156,7 @@
         <asp:Button ID="btnAddNew" runat="server" Text="New" />
         <span id="iBtnSave" runat="server" style="display:none"><asp:Button ID="btnSave" runat="server" Text="Save" /></span>
         <asp:Button ID="btnAttachment" runat="server" Text="Attachments" OnClientClick="return false;" />
-        <uc:FileAttachment ID="FileAttachment1" runat="server" />
+        <uc:FileAttachment ID="FileAttachment1" runat="server" RefField="hdRaBillId" />
     </asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtender3" runat="server" TargetControlID="pnlAdd" />
 
