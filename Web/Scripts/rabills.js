@@ -203,6 +203,8 @@ function RABrowseLoad() {
     if (!RAField('rdbtnApprovedlst')) return;
     RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RABrowseProject);
     RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', RABrowseWorkOrders);
+    // Executed by: a contractor of the organisation, as on WorkCompletionBrowse.
+    RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlExeBy', 'Name', 'Id', 'hdExeBy');
     RABrowseLabour();
     RABrowseWorkOrders();
     var status = RAField('rdbtnApprovedlst');
