@@ -22,6 +22,7 @@
                 <asp:RegularExpressionValidator ID="RegularExpressionValidator2" runat="server" ControlToValidate="txtToDate" ValidationExpression="\d{2}/\d{2}/\d{4}" ErrorMessage="dd/MM/yyyy" Display="Dynamic" />
                 <asp:RegularExpressionValidator ID="RegularExpressionValidator3" runat="server" ControlToValidate="txtToDate" ValidationExpression=".+" ErrorMessage="Required" Display="Dynamic" />
                 <asp:Button ID="imgBtnLoadData" runat="server" Text="Load" />
+                <input type="button" value="Print" onclick="return QuotationComparisonBrowsePrint();" />
                 <asp:Button ID="imgBtnReset" runat="server" Text="Reset" CausesValidation="false" OnClientClick="this.form.reset(); return false;" />
             </asp:Panel>
             <asp:Panel ID="pnlAddHead" runat="server"><asp:Image ID="imgArrows2" runat="server" AlternateText="" /> Comparisons

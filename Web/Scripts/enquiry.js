@@ -108,3 +108,7 @@ function EnquiryFloatPrint() {
 function QuotationComparisonPrint() {
     return EnqPrint('FileName=QuotationComparison&QuotationCompareId=' + EnqValue('hdQuotNo') + '&GUID=' + EnqValue('hdGuid'));
 }
+// QuotationComparisonBrowse: the chosen comparison (hdCompareId).
+function QuotationComparisonBrowsePrint() {
+    return EnqPrint('FileName=QuotationComparison&QuotationCompareId=' + EnqValue('hdCompareId') + '&GUID=' + EnqValue('hdGuid'));
+}
