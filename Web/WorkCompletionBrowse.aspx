@@ -1,6 +1,7 @@
 <%@ Page Language="VB" MasterPageFile="~/MainMaster.master" AutoEventWireup="false" Inherits="WorkCompletionBrowse" Culture="en-GB" UICulture="en-GB" %>
 <%@ Register Src="~/UserControls/Pager.ascx" TagName="Pager" TagPrefix="uc" %>
 <%@ Register Src="~/UserControls/measurementbook.ascx" TagName="MeasurementBook" TagPrefix="uc" %>
+<%@ Register Src="~/UserControls/SearchModalPopup.ascx" TagName="SearchModalPopup" TagPrefix="uc" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="contentMain" runat="server">
     <script src="/Scripts/wc.js" type="text/javascript"></script>
     <asp:HiddenField ID="hdProjectSearchType" runat="server" />
@@ -9,6 +10,7 @@
     <asp:HiddenField ID="hdLabourSearchType" runat="server" />
     <asp:HiddenField ID="hdExecutedbySearchType" runat="server" />
     <asp:HiddenField ID="hdnSearchList" runat="server" Value="-1" />
+    <uc:SearchModalPopup ID="SearchModalPop1" runat="server" />
     <asp:HiddenField ID="hdProjNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdLibNo" runat="server" Value="0" />
     <asp:HiddenField ID="hdProject" runat="server" />
