@@ -1,6 +1,5 @@
 // Contractor.aspx: the page's client part, calling its WebMethods (through site.js's PageCall).
 
-function ContField(idEnd) { return document.querySelector('[id$="' + idEnd + '"]'); }
 function ContRowField(row, nameEnd) { return row.querySelector('[name$="$' + nameEnd + '"]'); }
 
 // The accounts grid: each company row lists the accounts of the account group chosen in it (GetAccounts), the row's own
@@ -23,7 +22,7 @@ function ContAccountLists() {
 
 // The PAN check: another contractor with the PAN typed (GetContPAN) is named.
 function ContCheckPAN(box) {
-    PageCall('Contractor.aspx/GetContPAN', { PAN: box.value, ContractorNo: ContField('hdContractorNo').value }, function (rows) {
+    PageCall('Contractor.aspx/GetContPAN', { PAN: box.value, ContractorNo: Field('hdContractorNo').value }, function (rows) {
         if (rows.length > 0) MsgBox('error', 'PAN ' + box.value + ' is already given to ' + rows.map(function (r) { return r.contnm; }).join(', '));
     });
 }
@@ -32,7 +31,7 @@ function ContCheckPAN(box) {
 // box opens its Registered box, and Registered opens the GST number, date and Composite.
 function ContGstRows() { return document.querySelectorAll('[id*="gvGstRegister"] tr'); }
 function ContGstShow() {
-    var model = ContField('GSTModel'), button = document.getElementById('btnGstNumbers');
+    var model = Field('GSTModel'), button = document.getElementById('btnGstNumbers');
     if (button) button.style.display = model && model.style.display == 'block' ? '' : 'none';
     var rows = ContGstRows();
     for (var i = 0; i < rows.length; i++) {
@@ -60,7 +59,7 @@ function ContGstSave() {
             Reg_No: ContRowField(rows[i], 'txtRegisterNo').value.trim().toUpperCase(), Reg_date: ContIsoDate(ContRowField(rows[i], 'txtRegisterDate').value),
             Remark: ContRowField(rows[i], 'txtRemark').value, Status: 1, Address: ContRowField(rows[i], 'txtAddress').value });
     }
-    var contractor = ContField('ddlSearchDropDown').value;
+    var contractor = Field('ddlSearchDropDown').value;
     PageCall('Contractor.aspx/InsertUpdate', { objGst: { Ref_Id: parseInt(contractor, 10), User_Name: '', lstGstDtl: list } }, function (r) {
         if (r.Result == 'Success') MsgBox('success', 'GST numbers saved'); else MsgBox('error', r.ErrorDesc);
     });

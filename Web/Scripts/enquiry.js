@@ -2,9 +2,7 @@
 // the pickers filled from the WebMethods that answer their lists, each choice copied into the hidden field the page's
 // code reads; Quotation's line tax (BindTaxDetails); the float and comparison prints.
 
-function EnqField(idEnd) { return document.querySelector('[id$="' + idEnd + '"]'); }
-function EnqValue(idEnd) { var f = EnqField(idEnd); return f ? f.value : ''; }
-function EnqInt(idEnd) { return parseInt(EnqValue(idEnd), 10) || 0; }
+function EnqInt(idEnd) { return parseInt(FieldValue(idEnd), 10) || 0; }
 
 // The lists of each page: drop-down id -> hidden field, WebMethod, its arguments, text and value columns, and the lists
 // that hang on the choice (filled again when it changes).
@@ -42,16 +40,16 @@ var EnqPages = {
 function EnqFill(lists, idEnd) {
     var spec = lists[idEnd], list = document.querySelector('select[id$="' + idEnd + '"]');
     if (!list) return;
-    var hidden = EnqField(spec.hidden);
+    var hidden = Field(spec.hidden);
     if (!list.enqBound) {
         list.enqBound = true;
         list.addEventListener('change', function () {
             hidden.value = list.value;
             if (spec.libraryOf) {
                 var row = (list.enqRows || []).filter(function (r) { return String(r[spec.value]) === list.value; })[0];
-                EnqField('hdLibNo').value = row ? row.Lib_No : '0';
+                Field('hdLibNo').value = row ? row.Lib_No : '0';
             }
-            (spec.then || []).forEach(function (next) { EnqField(lists[next].hidden).value = '0'; EnqFill(lists, next); });
+            (spec.then || []).forEach(function (next) { Field(lists[next].hidden).value = '0'; EnqFill(lists, next); });
         });
     }
     if (!spec.url) { if (hidden.value) list.value = hidden.value; return; }
@@ -102,13 +100,13 @@ function EnqPrint(query) {
 function EnquiryFloatPrint() {
     var ids = [], ticks = document.querySelectorAll('input[type=checkbox][id*="chkListContractor"]:checked');
     for (var i = 0; i < ticks.length; i++) ids.push(document.getElementById(ticks[i].id.replace('chkListContractor', 'lblContractorNo')).textContent.trim());
-    return EnqPrint('FileName=EnquiryFloat&EnquiryId=' + EnqField('hdfilterEnquiryId').textContent.trim() + '&ContractorIds=' + ids.join(',') + '&GUID=' + EnqValue('hdGuid'));
+    return EnqPrint('FileName=EnquiryFloat&EnquiryId=' + Field('hdfilterEnquiryId').textContent.trim() + '&ContractorIds=' + ids.join(',') + '&GUID=' + FieldValue('hdGuid'));
 }
 // QuotationComparison: the saved comparison (hdQuotNo).
 function QuotationComparisonPrint() {
-    return EnqPrint('FileName=QuotationComparison&QuotationCompareId=' + EnqValue('hdQuotNo') + '&GUID=' + EnqValue('hdGuid'));
+    return EnqPrint('FileName=QuotationComparison&QuotationCompareId=' + FieldValue('hdQuotNo') + '&GUID=' + FieldValue('hdGuid'));
 }
 // QuotationComparisonBrowse: the chosen comparison (hdCompareId).
 function QuotationComparisonBrowsePrint() {
-    return EnqPrint('FileName=QuotationComparison&QuotationCompareId=' + EnqValue('hdCompareId') + '&GUID=' + EnqValue('hdGuid'));
+    return EnqPrint('FileName=QuotationComparison&QuotationCompareId=' + FieldValue('hdCompareId') + '&GUID=' + FieldValue('hdGuid'));
 }

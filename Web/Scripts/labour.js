@@ -3,9 +3,7 @@
 // a rate). The lists come from accountslinkages.aspx's list WebMethods and the rate master's own; each choice goes into
 // the hidden field the page's code reads. Lists are filled again after every (partial) postback.
 
-function LabourField(idEnd) { return document.querySelector('[id$="' + idEnd + '"]'); }
-function LabourValue(idEnd) { var f = LabourField(idEnd); return f ? +f.value || 0 : 0; }
-function LabourSet(idEnd, value) { var f = LabourField(idEnd); if (f) f.value = value; }
+function LabourValue(idEnd) { var f = Field(idEnd); return f ? +f.value || 0 : 0; }
 function LabourText(list) { return list.selectedIndex > 0 ? list.options[list.selectedIndex].text : ''; }
 function LabourList(method, data, done) {
     PageCall('accountslinkages.aspx/' + method, data, function (r) { done(r.Data || []); });
@@ -30,22 +28,22 @@ function LabourReqCategories() {
 }
 function LabourReqProject(list) {
     var project = LabourProjects.filter(function (p) { return String(p.Id) === list.value; })[0];
-    LabourSet('hdLibNo', project ? project.Lib_No : 0);
-    LabourSet('hdProjName', LabourText(list));
-    LabourSet('hdLabourCategory', 0);
-    LabourSet('hdLabourList', 0);
+    SetField('hdLibNo', project ? project.Lib_No : 0);
+    SetField('hdProjName', LabourText(list));
+    SetField('hdLabourCategory', 0);
+    SetField('hdLabourList', 0);
     LabourReqCategories();
 }
 function LabourReqLoad() {
     LabourList('GetProjectList', {}, function (rows) {
         LabourProjects = rows;
         var list = FillList('ddlProject', rows, 'Name', 'Id', 'hdProjNo');
-        list.onchange = function () { LabourSet('hdProjNo', list.value); LabourReqProject(list); };
+        list.onchange = function () { SetField('hdProjNo', list.value); LabourReqProject(list); };
     });
     LabourReqCategories();
-    var category = LabourField('ddlLabourCategory'), labour = LabourField('ddlLabour');
-    category.onchange = function () { LabourSet('hdLabourCategory', category.value); LabourSet('hdLabourList', 0); LabourReqLabours(); };
-    labour.onchange = function () { LabourSet('hdLabourList', labour.value); LabourSet('hdLabourName', LabourText(labour)); };
+    var category = Field('ddlLabourCategory'), labour = Field('ddlLabour');
+    category.onchange = function () { SetField('hdLabourCategory', category.value); SetField('hdLabourList', 0); LabourReqLabours(); };
+    labour.onchange = function () { SetField('hdLabourList', labour.value); SetField('hdLabourName', LabourText(labour)); };
 }
 
 // LabourRateMaster.aspx: the filter's and the entry form's pickers of the library in hdFilterLibId. A category change
@@ -58,9 +56,9 @@ function LabourRateCall(method, data, done) {
 function LabourRateLoad() {
     var lib = LabourValue('hdFilterLibId'), query = new URLSearchParams(location.search);
     if (query.get('LabourCat') && LabourValue('hdNewLabourCatId') === 0) {
-        LabourSet('hdNewLabourCatId', query.get('LabourCat'));
-        LabourSet('hdNewLabourListId', query.get('Labour') || 0);
-        LabourSet('hdNewContractorId', query.get('Contractor') || 0);
+        SetField('hdNewLabourCatId', query.get('LabourCat'));
+        SetField('hdNewLabourListId', query.get('Labour') || 0);
+        SetField('hdNewContractorId', query.get('Contractor') || 0);
     }
     LabourList('GetLabourCategoryListFromLib', { Libid: lib }, function (rows) {
         FillList('ddlFilterLabourCat', rows, 'Category_Name', 'Category_Code', 'hdFilterLabourCatId');
@@ -68,25 +66,25 @@ function LabourRateLoad() {
     });
     LabourList('GetLabourListFromLibCat', { Libid: lib, catID: LabourValue('hdFilterLabourCatId'), LabourName: '' }, function (rows) {
         var list = FillList('ddlFilterLabour', rows, 'Name', 'Id', 'hdFilterLabourListId');
-        list.addEventListener('change', function () { LabourSet('hdLabourName', LabourText(list)); });
+        list.addEventListener('change', function () { SetField('hdLabourName', LabourText(list)); });
     });
     LabourList('GetLabourListFromLibCat', { Libid: lib, catID: LabourValue('hdNewLabourCatId'), LabourName: '' }, function (rows) {
         FillList('ddlNewLabour', rows, 'Name', 'Id', 'hdNewLabourListId');
     });
     LabourList('GetContractorListGUIDWISE', {}, function (rows) {
         var list = FillList('ddlFilterContractor', rows, 'Name', 'Id', 'hdFilterContractorId');
-        list.addEventListener('change', function () { LabourSet('hdContractorName', LabourText(list)); });
+        list.addEventListener('change', function () { SetField('hdContractorName', LabourText(list)); });
         FillList('ddlNewContractor', rows, 'Name', 'Id', 'hdNewContractorId');
     });
     LabourRateCall('GetUnitFromLibID', { Libid: lib }, function (rows) { FillList('ddlCommUnit', rows, 'Unit_Name', 'Unit_No', 'hdNewComUnit'); });
     if (LabourValue('hdNewLabourListId') > 0)
-        LabourRateCall('GetUnitDetailsLabourwise', { LabourId: LabourValue('hdNewLabourListId') }, function (rows) { if (rows.length) LabourSet('txtEstUnit', rows[0].Unit_Name); });
-    LabourField('ddlFilterLibNo').addEventListener('change', function () {
-        ['hdFilterLabourCatId', 'hdFilterLabourListId', 'hdNewLabourCatId', 'hdNewLabourListId', 'hdNewComUnit'].forEach(function (f) { LabourSet(f, 0); });
+        LabourRateCall('GetUnitDetailsLabourwise', { LabourId: LabourValue('hdNewLabourListId') }, function (rows) { if (rows.length) SetField('txtEstUnit', rows[0].Unit_Name); });
+    Field('ddlFilterLibNo').addEventListener('change', function () {
+        ['hdFilterLabourCatId', 'hdFilterLabourListId', 'hdNewLabourCatId', 'hdNewLabourListId', 'hdNewComUnit'].forEach(function (f) { SetField(f, 0); });
     });
-    LabourField('ddlFilterLabourCat').addEventListener('change', function () { LabourSet('hdFilterLabourCatId', this.value); LabourSet('hdFilterLabourListId', 0); });
-    LabourField('ddlNewLabourCat').addEventListener('change', function () { LabourSet('hdNewLabourCatId', this.value); LabourSet('hdNewLabourListId', 0); });
-    LabourField('txtRate').onchange = LabourField('txtMaterialRate').onchange = LabourRateTaxes;
+    Field('ddlFilterLabourCat').addEventListener('change', function () { SetField('hdFilterLabourCatId', this.value); SetField('hdFilterLabourListId', 0); });
+    Field('ddlNewLabourCat').addEventListener('change', function () { SetField('hdNewLabourCatId', this.value); SetField('hdNewLabourListId', 0); });
+    Field('txtRate').onchange = Field('txtMaterialRate').onchange = LabourRateTaxes;
 }
 // The taxes of rate + material rate under the chosen tax scheme, their heads' names, total tax and net rate.
 function LabourRateTaxes() {
@@ -94,16 +92,16 @@ function LabourRateTaxes() {
     if (scheme === 0) return;
     LabourRateCall('GetTaxDetails', { TaxId: scheme, rate: String(amount) }, function (taxes) {
         var boxes = ['txtET', 'txtStax', 'txtV125', 'txtV4', 'txtOct3', 'txtSRTX', 'txtWCT', 'txtT8'], total = 0;
-        for (var i = 0; i < boxes.length; i++) { LabourSet(boxes[i], taxes[i].toFixed(2)); total += +taxes[i].toFixed(2); }
-        LabourSet('txtTottax', total.toFixed(2));
-        LabourSet('txtNetRate', String(amount + total));
+        for (var i = 0; i < boxes.length; i++) { SetField(boxes[i], taxes[i].toFixed(2)); total += +taxes[i].toFixed(2); }
+        SetField('txtTottax', total.toFixed(2));
+        SetField('txtNetRate', String(amount + total));
     });
     LabourRateCall('GetTaxHeadDetails', { TaxId: scheme }, function (rows) {
-        for (var i = 1; i <= 8; i++) LabourField('lblhead' + i).textContent = (rows[0] && rows[0]['TaxHeadName' + i]) || 'T' + i;
+        for (var i = 1; i <= 8; i++) Field('lblhead' + i).textContent = (rows[0] && rows[0]['TaxHeadName' + i]) || 'T' + i;
     });
 }
 
 LabourOnLoad(function () {
-    if (LabourField('ddlFilterLabourCat')) LabourRateLoad();
-    else if (LabourField('ddlProject')) LabourReqLoad();
+    if (Field('ddlFilterLabourCat')) LabourRateLoad();
+    else if (Field('ddlProject')) LabourReqLoad();
 });

@@ -2,9 +2,6 @@
 // WebMethods (projects and contractors from accountslinkages.aspx, states from RaiseWorkOrder.aspx), each choice copied
 // into the hidden field the page's code reads, the bill summary totalled and the buttons joined to their WebMethods.
 
-function RAField(idEnd) { return document.querySelector('[id$="' + idEnd + '"]'); }
-function RAValue(idEnd) { var field = RAField(idEnd); return field ? field.value : ''; }
-function RASet(idEnd, value) { var field = RAField(idEnd); if (field) field.value = value; }
 function RANumber(text) { var n = parseFloat(String(text).replace(/,/g, '')); return isNaN(n) ? 0 : n; }
 // RAIn(element, id): the control of that id inside a grid row (Mono suffixes the ids of rows' controls with "_n").
 function RAIn(element, id) {
@@ -31,30 +28,30 @@ function RARow(list) {
 
 // ---- RABillGeneration.aspx ----
 function RAGenWorkOrders() {
-    RAList('RABillGeneration.aspx/GETWONO', { ProjNo: parseInt(RAValue('hdProjNo'), 10) || 0, Cont: parseInt(RAValue('hdContractor'), 10) || 0 },
+    RAList('RABillGeneration.aspx/GETWONO', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Cont: parseInt(FieldValue('hdContractor'), 10) || 0 },
         'ddlWONo', 'Name', 'Id', 'hdWONo', RAGenWorkOrder);
 }
 // A work order chosen: its type, executing contractors, state and the percentages and accounts the bill uses.
 function RAGenWorkOrder(list) {
     var wo = parseInt(list.value, 10) || 0, row = RARow(list);
-    RASet('hdWOtype', row ? row.WOType_Id : 0);
-    RASet('hdWOTypeId', row ? row.WOType_Id : 0);
+    SetField('hdWOtype', row ? row.WOType_Id : 0);
+    SetField('hdWOTypeId', row ? row.WOType_Id : 0);
     RAList('RABillGeneration.aspx/GETExecutedBy', { WONO: wo }, 'ddlExecutedBy', 'Name', 'Id', 'hdExeBy');
     PageCall('RABillGeneration.aspx/GETWOAcctAmountPer', { WONO: wo }, function (r) {
         var a = (r.Data || [])[0];
         if (!a) return;
-        RASet('TDSAC', a.TDS_Account); RASet('TDSPER', a.TDS_Per); RASet('WCTACNO', a.WCT_AC_No); RASet('WCTPER', a.WCT_Per);
-        RASet('WCTONPER', a.WCT_On_Per);
-        RASet('hdfLABOURCESSONPERVal', a.Labour_Cess_OnPer); RASet('hdfLABOURCESSPERVal', a.Labour_Cess_Per); RASet('hdfINSURANCEPERVal', a.Insurance_Cess_Per);
-        RASet('hdState', a.State_Id);
-        var state = RAField('ddlstateContractorwise');
+        SetField('TDSAC', a.TDS_Account); SetField('TDSPER', a.TDS_Per); SetField('WCTACNO', a.WCT_AC_No); SetField('WCTPER', a.WCT_Per);
+        SetField('WCTONPER', a.WCT_On_Per);
+        SetField('hdfLABOURCESSONPERVal', a.Labour_Cess_OnPer); SetField('hdfLABOURCESSPERVal', a.Labour_Cess_Per); SetField('hdfINSURANCEPERVal', a.Insurance_Cess_Per);
+        SetField('hdState', a.State_Id);
+        var state = Field('ddlstateContractorwise');
         if (state) state.value = String(a.State_Id);
     });
 }
 // The bill summary (grdConf): gross, retention, service tax, VAT and GST of the ticked lines; WCT and TDS at the work
 // order's percentages on the bases the Basis column names; the net adds up rows A to O by their +/- column.
 function RAGenTotals() {
-    var grid = RAField('grdConf');
+    var grid = Field('grdConf');
     if (!grid) return;
     var sum = { A: 0, F: 0, G: 0, H: 0, I: 0 };
     var lines = document.querySelectorAll('input[name*="gvWorkOrder"][name$="$chkSelect"]');
@@ -76,24 +73,24 @@ function RAGenTotals() {
     var put = function (sr, value) { rows[sr].box.value = value.toFixed(2); };
     for (var k in sum) put(k, sum[k]);
     var adv = RANumber(rows.D.box.value);
-    put('J', (sum.A - adv) * RANumber(RAValue('WCTPER')) * RANumber(RAValue('WCTONPER')) * 0.0001);
-    rows.J.percent.textContent = RAValue('WCTPER');
-    put('K', (sum.A - adv + sum.I) * RANumber(RAValue('TDSPER')) * 0.01);
-    rows.K.percent.textContent = RAValue('TDSPER');
+    put('J', (sum.A - adv) * RANumber(FieldValue('WCTPER')) * RANumber(FieldValue('WCTONPER')) * 0.0001);
+    rows.J.percent.textContent = FieldValue('WCTPER');
+    put('K', (sum.A - adv + sum.I) * RANumber(FieldValue('TDSPER')) * 0.01);
+    rows.K.percent.textContent = FieldValue('TDSPER');
     var net = 0;
     'ABCDEFGHIJKLMNO'.split('').forEach(function (sr) { if (rows[sr]) net += (rows[sr].sign == '-' ? -1 : 1) * RANumber(rows[sr].box.value); });
     put('P', net);
 }
 // The TDS account deducted (hdlDeductTDS, TDSAC) and its percentage (TDSPER).
 function RAGenTDS(list) {
-    RASet('TDSAC', list.value);
+    SetField('TDSAC', list.value);
     PageCall('RABillGeneration.aspx/GetTDSAccountDetails', { TDSAC: parseInt(list.value, 10) || 0 }, function (r) {
-        RASet('TDSPER', (r.Data || [])[0] ? r.Data[0].TDS_Per : 0);
+        SetField('TDSPER', (r.Data || [])[0] ? r.Data[0].TDS_Per : 0);
         RAGenTotals();
     });
 }
 function RAGenTDSAccounts() {
-    RAList('RaiseWorkOrder.aspx/GetTDSAccountList', { projNo: parseInt(RAValue('hdProjNo'), 10) || 0 }, 'ddlDeductTDS', 'account_name', 'account_no', 'hdlDeductTDS', RAGenTDS);
+    RAList('RaiseWorkOrder.aspx/GetTDSAccountList', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0 }, 'ddlDeductTDS', 'account_name', 'account_no', 'hdlDeductTDS', RAGenTDS);
 }
 // A line's tax scheme changed: its taxes on the line's amount (GetTaxCalculationsDetails1) into its tax table.
 function RAGenTaxScheme(list) {
@@ -114,7 +111,7 @@ function RAGenTaxScheme(list) {
     });
 }
 function RAGenLoad() {
-    if (!RAField('ddlBillTypeDrCr')) return;
+    if (!Field('ddlBillTypeDrCr')) return;
     RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function () { RAGenWorkOrders(); RAGenTDSAccounts(); });
     RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', function (list) {
         RAGenWorkOrders();
@@ -123,95 +120,95 @@ function RAGenLoad() {
     RAGenWorkOrders();
     RAGenTDSAccounts();
     // the contractor's registration in the chosen state, as the state list's title
-    var state = RAField('ddlstateContractorwise');
+    var state = Field('ddlstateContractorwise');
     if (state) state.onchange = function () {
-        PageCall('RABillGeneration.aspx/GetContractorRegStatus', { Ref_Id: parseInt(RAValue('hdContractor'), 10) || 0, State_Id: parseInt(state.value, 10) || 0 }, function (r) {
+        PageCall('RABillGeneration.aspx/GetContractorRegStatus', { Ref_Id: parseInt(FieldValue('hdContractor'), 10) || 0, State_Id: parseInt(state.value, 10) || 0 }, function (r) {
             state.title = r.Status || '';
         });
     };
     [].forEach.call(document.querySelectorAll('select[name*="gvWorkOrder"][name$="$ddlTaxScheme"]'), function (list) { list.onchange = function () { RAGenTaxScheme(list); }; });
     // (after a postback the executed-by list is not asked again: GETExecutedBy also clears the bill's material rows)
-    if (RAValue('hdWONo') != '0') {
-        PageCall('RaiseWorkOrder.aspx/GetState', { contractorid: parseInt(RAValue('hdContractor'), 10) || 0 }, function (r) {
+    if (FieldValue('hdWONo') != '0') {
+        PageCall('RaiseWorkOrder.aspx/GetState', { contractorid: parseInt(FieldValue('hdContractor'), 10) || 0 }, function (r) {
             FillList('ddlstateContractorwise', r.Data || [], 'State_Name', 'State_Id', 'hdState');
         });
     }
     RAList('RABillGeneration.aspx/GetRABillType', { cat_id: 0 }, 'ddlBillType', 'RABillType_Name', 'RABillType_Id', 'hdbilltype');
     RAGenTotals();
-    var grid = RAField('grdConf'), lines = RAField('gvWorkOrder');
+    var grid = Field('grdConf'), lines = Field('gvWorkOrder');
     if (grid && !grid.raTotals) { grid.addEventListener('input', RAGenTotals); grid.raTotals = true; }
     if (lines && !lines.raTotals) { lines.addEventListener('change', RAGenTotals); lines.raTotals = true; }
 }
 
 // ---- RABillApprove.aspx ----
 function RAApproveBills() {
-    RAList('RABillApprove.aspx/GetWONOANDRABillNo', { projNo: parseInt(RAValue('hdProjNo'), 10) || 0, WONo: parseInt(RAValue('hdWONO'), 10) || 0,
-        Checked: RAField('chkPending') && RAField('chkPending').checked ? 1 : 0 }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdWONORABillNo');
+    RAList('RABillApprove.aspx/GetWONOANDRABillNo', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0, WONo: parseInt(FieldValue('hdWONO'), 10) || 0,
+        Checked: Field('chkPending') && Field('chkPending').checked ? 1 : 0 }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdWONORABillNo');
 }
 function RAApproveWorkOrders() {
-    RAList('RABillApprove.aspx/GetWONO', { projNo: parseInt(RAValue('hdProjNo'), 10) || 0 }, 'ddlWONo', 'Name', 'Id', 'hdWONO', RAApproveBills);
+    RAList('RABillApprove.aspx/GetWONO', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0 }, 'ddlWONo', 'Name', 'Id', 'hdWONO', RAApproveBills);
     RAApproveBills();
 }
 function RAApproveLoad() {
-    if (!RAField('hdWONORABillNo')) return;
+    if (!Field('hdWONORABillNo')) return;
     RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RAApproveWorkOrders);
     RAApproveWorkOrders();
-    var pending = RAField('chkPending');
+    var pending = Field('chkPending');
     if (pending && !pending.raChanged) { pending.addEventListener('change', RAApproveBills); pending.raChanged = true; }
 }
 
 // ---- RABillBrowse.aspx ----
 function RABrowseWorkOrders() {
-    var proj = parseInt(RAValue('hdProjNo'), 10) || 0;
-    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: proj, Cont: parseInt(RAValue('hdContractor'), 10) || 0, labour: parseInt(RAValue('hdLabourList'), 10) || 0 },
+    var proj = parseInt(FieldValue('hdProjNo'), 10) || 0;
+    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: proj, Cont: parseInt(FieldValue('hdContractor'), 10) || 0, labour: parseInt(FieldValue('hdLabourList'), 10) || 0 },
         'ddlWONo', 'Name', 'Id', 'hdWONo', RABrowseBills);
     RABrowseBills();
 }
 function RABrowseBills() {
-    var wo = parseInt(RAValue('hdWONo'), 10) || 0;
+    var wo = parseInt(FieldValue('hdWONo'), 10) || 0;
     RAList('RABillBrowse.aspx/GETRAbillNo', { WONO: wo }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdRabillNo');
-    RAList('workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: parseInt(RAValue('hdProjNo'), 10) || 0, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
+    RAList('workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
 }
 function RABrowseProject(list) {
     var row = RARow(list);
-    RASet('hdLibNo', row ? row.Lib_No : 0);
-    RASet('hdProjName', row ? row.Name : '');
+    SetField('hdLibNo', row ? row.Lib_No : 0);
+    SetField('hdProjName', row ? row.Name : '');
     RABrowseLabour();
     RABrowseWorkOrders();
 }
 function RABrowseLabour() {
-    RAList('WorkCompletionBrowse.aspx/GETLabour', { ProjNo: parseInt(RAValue('hdProjNo'), 10) || 0, Libno: parseInt(RAValue('hdLibNo'), 10) || 0 },
+    RAList('WorkCompletionBrowse.aspx/GETLabour', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Libno: parseInt(FieldValue('hdLibNo'), 10) || 0 },
         'ddlLabour', 'Name', 'Id', 'hdLabourList', RABrowseWorkOrders);
 }
 // The bill the report is of: the one clicked in the list, else the one of the filter.
 function RABrowseQuery(fileName) {
-    return 'FileName=' + fileName + '&ProjId=' + RAValue('hdProjNo') + '&WONo=' + (RAValue('hdViewWONO') || RAValue('hdWONo')) +
-        '&RaBillsNo=' + (RAValue('hdViewRANO') || RAValue('hdRabillNo')) + '&LabourNo=' + RAValue('hdLabourList') + '&ContractorID=' + RAValue('hdContractor') +
-        '&Status=' + RAValue('hdStatus') + '&TreeID=' + RAValue('hdWBSTreeid') + '&dtFromDate=' + RAIsoDate(RAValue('txtFromDate')) + '&dtToDate=' + RAIsoDate(RAValue('txtToDate'));
+    return 'FileName=' + fileName + '&ProjId=' + FieldValue('hdProjNo') + '&WONo=' + (FieldValue('hdViewWONO') || FieldValue('hdWONo')) +
+        '&RaBillsNo=' + (FieldValue('hdViewRANO') || FieldValue('hdRabillNo')) + '&LabourNo=' + FieldValue('hdLabourList') + '&ContractorID=' + FieldValue('hdContractor') +
+        '&Status=' + FieldValue('hdStatus') + '&TreeID=' + FieldValue('hdWBSTreeid') + '&dtFromDate=' + RAIsoDate(FieldValue('txtFromDate')) + '&dtToDate=' + RAIsoDate(FieldValue('txtToDate'));
 }
 function RABrowsePrint(fileName) {
     PrintReport('ViewWOBudgetReport.aspx?' + encodeURI(RABrowseQuery(fileName)));
     return false;
 }
 function RABrowseExcel() {
-    PageMethods.ExcelSummary('1', RAValue('hdProjNo'), RAValue('hdWBSTreeid'), RAValue('hdContractor'), RAValue('hdLabourList'), RAValue('hdWONo'),
-        RAValue('hdWORevision'), RAValue('hdRabillNo'), RAIsoDate(RAValue('txtFromDate')), RAIsoDate(RAValue('txtToDate')), RAValue('hdStatus'),
+    PageMethods.ExcelSummary('1', FieldValue('hdProjNo'), FieldValue('hdWBSTreeid'), FieldValue('hdContractor'), FieldValue('hdLabourList'), FieldValue('hdWONo'),
+        FieldValue('hdWORevision'), FieldValue('hdRabillNo'), RAIsoDate(FieldValue('txtFromDate')), RAIsoDate(FieldValue('txtToDate')), FieldValue('hdStatus'),
         function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
     return false;
 }
 function RABrowseLoad() {
-    if (!RAField('rdbtnApprovedlst')) return;
+    if (!Field('rdbtnApprovedlst')) return;
     RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RABrowseProject);
     RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', RABrowseWorkOrders);
     // Executed by: a contractor of the organisation, as on WorkCompletionBrowse.
     RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlExeBy', 'Name', 'Id', 'hdExeBy');
     RABrowseLabour();
     RABrowseWorkOrders();
-    var status = RAField('rdbtnApprovedlst');
-    status.value = RAValue('hdStatus') || '0';
-    status.onchange = function () { RASet('hdStatus', status.value); };
+    var status = Field('rdbtnApprovedlst');
+    status.value = FieldValue('hdStatus') || '0';
+    status.onchange = function () { SetField('hdStatus', status.value); };
     var buttons = { btnPrint: function () { return RABrowsePrint('RABill'); }, btnPrintMat: function () { return RABrowsePrint('RABillMaterial'); }, btnExcel: RABrowseExcel };
-    for (var id in buttons) { var button = RAField(id); if (button) button.onclick = buttons[id]; }
+    for (var id in buttons) { var button = Field(id); if (button) button.onclick = buttons[id]; }
 }
 
 // ---- ReportsbyCategory.aspx ----
@@ -232,39 +229,39 @@ var RAReportCriteria = {
 var RAReportBoxes = ['divContractorlist', 'divPaymentDetailsrpt', 'divrdbtnlst', 'divProject', 'divContractor', 'divFromdate', 'divTodate', 'RAbillAging',
     'divWONo', 'divWORevision', 'divExecutedBy', 'divRABillNo', 'divMWCBillNo', 'divSupplier'];
 function RAReportShow() {
-    var shown = RAReportCriteria[RAValue('hrdPrint')] || [];
-    RAReportBoxes.forEach(function (id) { var box = RAField(id); if (box) box.style.display = shown.indexOf(id) >= 0 ? '' : 'none'; });
+    var shown = RAReportCriteria[FieldValue('hrdPrint')] || [];
+    RAReportBoxes.forEach(function (id) { var box = Field(id); if (box) box.style.display = shown.indexOf(id) >= 0 ? '' : 'none'; });
 }
 function RAReportPick(link) {
-    RASet('hrdPrint', link.getAttribute('data-report'));
-    RAField('lblreportName').textContent = link.textContent;
+    SetField('hrdPrint', link.getAttribute('data-report'));
+    Field('lblreportName').textContent = link.textContent;
     RAReportShow();
     RAReportWorkOrder();
     return false;
 }
 // The chosen options of a multiple list, joined by sep.
 function RAChosen(idEnd, sep) {
-    var list = RAField(idEnd);
+    var list = Field(idEnd);
     return list ? [].filter.call(list.options, function (o) { return o.selected && o.value != '0'; }).map(function (o) { return o.value; }).join(sep) : '';
 }
 function RAReportWorkOrders() {
-    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: parseInt(RAValue('hdProjNo'), 10) || 0, Cont: 0, labour: 0 }, 'ddlWO', 'Name', 'Id', 'hdWONo', RAReportWorkOrder);
+    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Cont: 0, labour: 0 }, 'ddlWO', 'Name', 'Id', 'hdWONo', RAReportWorkOrder);
 }
 // A work order chosen: its revisions, its bills (approved ones for the payment certificate) and its MWC bills.
 function RAReportWorkOrder() {
-    var proj = parseInt(RAValue('hdProjNo'), 10) || 0, wo = parseInt(RAValue('hdWONo'), 10) || 0;
+    var proj = parseInt(FieldValue('hdProjNo'), 10) || 0, wo = parseInt(FieldValue('hdWONo'), 10) || 0;
     var enable = function (list) { list.disabled = false; };
     RAList('ReportsbyCategory.aspx/GETWoRevision', { ProjNO: proj, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
-    if (RAValue('hrdPrint') == 'WPCRpt') RAList('ReportsbyCategory.aspx/GETApprovedRAbillNo', { ProjNo: proj, WONO: wo, ExecuteBy: parseInt(RAValue('hdExeBy'), 10) || 0 }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
+    if (FieldValue('hrdPrint') == 'WPCRpt') RAList('ReportsbyCategory.aspx/GETApprovedRAbillNo', { ProjNo: proj, WONO: wo, ExecuteBy: parseInt(FieldValue('hdExeBy'), 10) || 0 }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
     else RAList('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
     RAList('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlMWCBill', 'raBill_Srno', 'ra_Billno', 'hdMVCBillNo');
-    ['ddlWORevNo', 'ddlRABillNo', 'ddlMWCBill'].forEach(function (id) { var list = RAField(id); if (list) enable(list); });
+    ['ddlWORevNo', 'ddlRABillNo', 'ddlMWCBill'].forEach(function (id) { var list = Field(id); if (list) enable(list); });
 }
-function RAReportProjects() { return RAValue('hrdPrint') in { DateTracking: 1, PaymentSummery: 1, PaymentDetail: 1, AgingDetails: 1, AgingSummery: 1 } ? RAValue('hdMultiProj') : RAValue('hdProjNo'); }
+function RAReportProjects() { return FieldValue('hrdPrint') in { DateTracking: 1, PaymentSummery: 1, PaymentDetail: 1, AgingDetails: 1, AgingSummery: 1 } ? FieldValue('hdMultiProj') : FieldValue('hdProjNo'); }
 function RAReportExcel() {
-    if (!RAValue('hrdPrint')) { MsgBox('error', 'Select a report'); return false; }
-    PageMethods.excel(RAValue('hrdPrint'), RAChosen('ddlCategoryid', ','), RAValue('hdProjName'), RAValue('hdWONo'), RAReportProjects(), RAValue('hdWORevision'),
-        RAValue('hdRabillNo'), RAValue('txtFromDate'), RAValue('txtToDate'), RAValue('hdContractor'), function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
+    if (!FieldValue('hrdPrint')) { MsgBox('error', 'Select a report'); return false; }
+    PageMethods.excel(FieldValue('hrdPrint'), RAChosen('ddlCategoryid', ','), FieldValue('hdProjName'), FieldValue('hdWONo'), RAReportProjects(), FieldValue('hdWORevision'),
+        FieldValue('hdRabillNo'), FieldValue('txtFromDate'), FieldValue('txtToDate'), FieldValue('hdContractor'), function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
     return false;
 }
 function RAReportExcelAll() {
@@ -279,21 +276,21 @@ function RAReportOpen(query) {
     });
 }
 function RAReportPrint() {
-    var name = RAValue('hrdPrint'), q = encodeURIComponent, proj = RAValue('hdProjNo'), wo = RAValue('hdWONo'), bill = RAValue('hdRabillNo');
-    var dates = '&FromDate=' + RAIsoDate(RAValue('txtFromDate')) + '&ToDate=' + RAIsoDate(RAValue('txtToDate'));
-    var projects = RAValue('hdMultiProj'), cont = parseInt(RAValue('hdContractor'), 10) || 0;
+    var name = FieldValue('hrdPrint'), q = encodeURIComponent, proj = FieldValue('hdProjNo'), wo = FieldValue('hdWONo'), bill = FieldValue('hdRabillNo');
+    var dates = '&FromDate=' + RAIsoDate(FieldValue('txtFromDate')) + '&ToDate=' + RAIsoDate(FieldValue('txtToDate'));
+    var projects = FieldValue('hdMultiProj'), cont = parseInt(FieldValue('hdContractor'), 10) || 0;
     var payment = (projects ? '{RA_bills.Proj_No} in [' + projects + ']' : '{RA_bills.RA_BillNo} > 0') + (cont ? ' and {RA_bills.Cont_No} = ' + cont : '');
-    if (name == 'Contractors_List_Category') RAReportOpen('FileName=ContractorList&GUID=' + RAValue('hdGUID') + '&ContractorList=' + RAChosen('ddlCategoryid', ';'));
+    if (name == 'Contractors_List_Category') RAReportOpen('FileName=ContractorList&GUID=' + FieldValue('hdGUID') + '&ContractorList=' + RAChosen('ddlCategoryid', ';'));
     else if (name in { PaymentSummery: 1, PaymentDetail: 1, DateTracking: 1 }) RAReportOpen('FileName=' + name + dates + '&sbSelectionFormula_payment=' + q(payment));
     else if (name in { AgingDetails: 1, AgingSummery: 1 }) RAReportOpen('FileName=' + name + dates + '&Contractor=' + cont + '&ProjList=' + q(projects) + '&SelectionFormulas=' + q(payment));
-    else if (name == 'Labour_Summary') RAReportOpen('FileName=LabourSummery&ProjName=' + q(RAValue('hdProjName')) + '&SelectionFormulas=' + q('{WO_Header.Project_Id} = ' + proj + (wo != '0' ? ' and {WO_Header.WO_No} = ' + wo : '')));
+    else if (name == 'Labour_Summary') RAReportOpen('FileName=LabourSummery&ProjName=' + q(FieldValue('hdProjName')) + '&SelectionFormulas=' + q('{WO_Header.Project_Id} = ' + proj + (wo != '0' ? ' and {WO_Header.WO_No} = ' + wo : '')));
     else if (name == 'Labour_Summary_WOwise') RAReportOpen('FileName=WOWise&SelectionFormulas=' + q('{WO_Header.WO_No} = ' + wo));
     else if (name == 'Labour_Summary_RABillwise') PageMethods.GetWoriginal(parseInt(wo, 10) || 0, function (r) {
         var res = JSON.parse(r);
         RAReportOpen('FileName=RABillWise&WOoriginalvalue=' + (res.WoOriginal || 0) + '&WO_RevisionValue=' + (res.WORevisionValue || 0) + '&SelectionFormulas=' + q('{Work_Completion.RABill_Id} = ' + bill));
     });
     else if (name == 'MPCBill') PageMethods.GetVoucherAmt(function (r) {
-        RAReportOpen('FileName=MPCBill&ADVANCE=' + (JSON.parse(r).Advance || 0) + '&SelectionFormulas=' + q('{RA_bills.RA_BillNo} = ' + RAValue('hdMVCBillNo')));
+        RAReportOpen('FileName=MPCBill&ADVANCE=' + (JSON.parse(r).Advance || 0) + '&SelectionFormulas=' + q('{RA_bills.RA_BillNo} = ' + FieldValue('hdMVCBillNo')));
     });
     else if (name == 'WPCRpt') PageMethods.InsertWPCReport(parseInt(proj, 10) || 0, parseInt(wo, 10) || 0, parseInt(bill, 10) || 0, function (r) {
         RAReportOpen('FileName=WPCRpt&SelectionFormulas=' + q("{WPC_Report.User_Name} = '" + JSON.parse(r).Uname + "'"));
@@ -302,29 +299,29 @@ function RAReportPrint() {
     return false;
 }
 function RAReportPrintAll() {
-    RAReportOpen('FileName=AllContractorList&GUID=' + RAValue('hdGUID'));
+    RAReportOpen('FileName=AllContractorList&GUID=' + FieldValue('hdGUID'));
     return false;
 }
 function RAReportReset() {
-    ['hdProjNo', 'hdProjName', 'hdContractor', 'hdWONo', 'hdWORevision', 'hdRabillNo', 'hdMVCBillNo', 'hdMultiProj', 'hdLibid'].forEach(function (id) { RASet(id, ''); });
-    [].forEach.call(RAField('divcontrol').querySelectorAll('select'), function (list) { list.selectedIndex = list.multiple ? -1 : 0; });
+    ['hdProjNo', 'hdProjName', 'hdContractor', 'hdWONo', 'hdWORevision', 'hdRabillNo', 'hdMVCBillNo', 'hdMultiProj', 'hdLibid'].forEach(function (id) { SetField(id, ''); });
+    [].forEach.call(Field('divcontrol').querySelectorAll('select'), function (list) { list.selectedIndex = list.multiple ? -1 : 0; });
     return false;
 }
 function RAReportLoad() {
-    if (!RAField('hrdPrint')) return;
+    if (!Field('hrdPrint')) return;
     [].forEach.call(document.querySelectorAll('a.report-link'), function (link) { link.onclick = function () { return RAReportPick(link); }; });
     RAReportShow();
     RAList('ReportsbyCategory.aspx/GetLibraryList', {}, 'ddlLibrary', 'Lib_Name', 'Lib_No', 'hdLibid', function (list) {
         RAList('ReportsbyCategory.aspx/GetContCat', { LibNo: parseInt(list.value, 10) || 0 }, 'ddlCategoryid', 'Category_Name', 'Category_Code');
     });
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function (list) { RASet('hdProjName', list.options[list.selectedIndex].text); RAReportWorkOrders(); });
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ProjectCheckList', 'Name', 'Id', null, function () { RASet('hdMultiProj', RAChosen('ProjectCheckList', ',')); });
+    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function (list) { SetField('hdProjName', list.options[list.selectedIndex].text); RAReportWorkOrders(); });
+    RAList('accountslinkages.aspx/GetProjectList', {}, 'ProjectCheckList', 'Name', 'Id', null, function () { SetField('hdMultiProj', RAChosen('ProjectCheckList', ',')); });
     RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlCont', 'Name', 'Id', 'hdContractor');
     RAList('ReportsbyCategory.aspx/GetSupplier', {}, 'ddlSupplier', 'suppnm', 'suppno');
     RAReportWorkOrders();
     RAReportWorkOrder();
     var buttons = { btnExcel: RAReportExcel, btnExcelAll: RAReportExcelAll, btnPrint: RAReportPrint, btnPrintAll: RAReportPrintAll, btnReset: RAReportReset };
-    for (var id in buttons) { var button = RAField(id); if (button) button.onclick = buttons[id]; }
+    for (var id in buttons) { var button = Field(id); if (button) button.onclick = buttons[id]; }
 }
 
 // On load and after each partial postback (the pickers sit in UpdatePanels, which render them anew).

@@ -73,6 +73,12 @@ function PageCall(url, data, done) {
     request.send(JSON.stringify(data || {}));
 }
 
+// Field(idEnd): the page's element whose id ends in idEnd (ASP.NET prefixes the ids); FieldValue(idEnd): its value,
+// '' where there is none; SetField(idEnd, value): sets it where it exists.
+function Field(idEnd) { return document.querySelector('[id$="' + idEnd + '"]'); }
+function FieldValue(idEnd) { var field = Field(idEnd); return field ? field.value : ''; }
+function SetField(idEnd, value) { var field = Field(idEnd); if (field) field.value = value; }
+
 // FillList(idEnd, rows, text, value, hiddenIdEnd): the drop-down whose id ends in idEnd gets "--Select--" and one option a
 // row; with hiddenIdEnd, the hidden field the page's code reads takes each choice, and the value it already holds (after
 // a postback) is chosen again.
@@ -157,10 +163,6 @@ function Confirm(text) {
 }
 
 // WorkCompletionBrowse.aspx: the filter as the page's hidden fields and boxes hold it.
-function WCBrowseValue(idEnd) {
-    var field = document.querySelector('[id$="' + idEnd + '"]');
-    return field ? field.value : '';
-}
 function WCBrowseStatus() {
     var checked = document.querySelector('[id*="rdbtnStatuslst"]:checked');
     return checked ? checked.value : '2';
@@ -171,10 +173,10 @@ function WCBrowseIsoDate(text) {
 }
 // WCBrowsePrint(): the "WC Browse" report of the filter (printAll gives the report server's address, or 0 for the viewer).
 function WCBrowsePrint() {
-    var query = 'FileName=WC Browse&Projectno=' + WCBrowseValue('hdProjNo') + '&LabourNo=' + WCBrowseValue('hdLabourNo') +
-        '&WONO=' + WCBrowseValue('hdWONo') + '&ExecutedBy=' + WCBrowseValue('hdExeBy') + '&ContractorNo=' + WCBrowseValue('hdContractorId') +
-        '&WORevNo=' + WCBrowseValue('hdWORevision') + '&FromDate=' + WCBrowseIsoDate(WCBrowseValue('txtFromDate')) +
-        '&ToDate=' + WCBrowseIsoDate(WCBrowseValue('txtToDate')) + '&Billed=' + (WCBrowseStatus() == '1') + '&UnBilled=' + (WCBrowseStatus() == '0');
+    var query = 'FileName=WC Browse&Projectno=' + FieldValue('hdProjNo') + '&LabourNo=' + FieldValue('hdLabourNo') +
+        '&WONO=' + FieldValue('hdWONo') + '&ExecutedBy=' + FieldValue('hdExeBy') + '&ContractorNo=' + FieldValue('hdContractorId') +
+        '&WORevNo=' + FieldValue('hdWORevision') + '&FromDate=' + WCBrowseIsoDate(FieldValue('txtFromDate')) +
+        '&ToDate=' + WCBrowseIsoDate(FieldValue('txtToDate')) + '&Billed=' + (WCBrowseStatus() == '1') + '&UnBilled=' + (WCBrowseStatus() == '0');
     PageMethods.printAll(query, function (r) {
         var res = JSON.parse(r);
         if (res.Code == '1') PrintReport(res.Data); else PrintReport('viewotherreports.aspx?' + encodeURI(query));
@@ -183,9 +185,9 @@ function WCBrowsePrint() {
 }
 // WCBrowseExcel(): the workbook of the filter.
 function WCBrowseExcel() {
-    PageMethods.Excel(WCBrowseValue('hdProjNo'), WCBrowseValue('hdContractorId'), WCBrowseValue('hdLabourNo'), WCBrowseValue('hdWONo'),
-        WCBrowseValue('hdWORevision'), WCBrowseIsoDate(WCBrowseValue('txtFromDate')), WCBrowseIsoDate(WCBrowseValue('txtToDate')), '',
-        WCBrowseValue('hdExeBy'), WCBrowseStatus(), '0', '', function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
+    PageMethods.Excel(FieldValue('hdProjNo'), FieldValue('hdContractorId'), FieldValue('hdLabourNo'), FieldValue('hdWONo'),
+        FieldValue('hdWORevision'), WCBrowseIsoDate(FieldValue('txtFromDate')), WCBrowseIsoDate(FieldValue('txtToDate')), '',
+        FieldValue('hdExeBy'), WCBrowseStatus(), '0', '', function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
     return false;
 }
 
@@ -202,7 +204,6 @@ function PSTemplateCall(method, data, done) {
     };
     request.send(JSON.stringify(data));
 }
-function PSTemplateField(id) { return document.querySelector('[id$="' + id + '"]'); }
 function PSTemplateAddRow(detId, desc, percent) {
     var row = document.getElementById('tblTemplateDetail').insertRow(-1);
     row.setAttribute('data-detid', detId);
@@ -212,10 +213,10 @@ function PSTemplateAddRow(detId, desc, percent) {
     row.cells[1].firstChild.value = percent;
 }
 function PSTemplateEdit(id, name) {
-    PSTemplateField('hdTemplateID').value = id;
-    PSTemplateField('hdMode').value = id ? 'Edit' : 'Add';
-    PSTemplateField('txtTemplatenm').value = name.trim();
-    PSTemplateField('divTemplateAdd').style.display = '';
+    Field('hdTemplateID').value = id;
+    Field('hdMode').value = id ? 'Edit' : 'Add';
+    Field('txtTemplatenm').value = name.trim();
+    Field('divTemplateAdd').style.display = '';
     if (!id) { PSTemplateAddRow(0, '', ''); return; }
     PSTemplateCall('getTemplateDetails', { templateId: id }, function (rows) {
         for (var i = 0; i < rows.length; i++) PSTemplateAddRow(rows[i].T_DETID, rows[i].PS_Desc, rows[i].PS_Percent);
@@ -226,10 +227,10 @@ function PSTemplateSave() {
     var next = function () {
         if (i >= rows.length) { MsgBox('success', 'Record Saved Successfully!!!'); location.reload(); return; }
         var row = rows[i++];
-        PSTemplateCall('SubmitTemplate', { templateId: PSTemplateField('hdTemplateID').value || 0, TemplateName: PSTemplateField('txtTemplatenm').value,
+        PSTemplateCall('SubmitTemplate', { templateId: Field('hdTemplateID').value || 0, TemplateName: Field('txtTemplatenm').value,
             Detid: row.getAttribute('data-detid'), Desription: row.cells[0].firstChild.value, percentage: row.cells[1].firstChild.value || 0 }, function (data) {
             var ids = data.split('#');
-            PSTemplateField('hdTemplateID').value = ids[0];
+            Field('hdTemplateID').value = ids[0];
             row.setAttribute('data-detid', ids[1]);
             next();
         });
@@ -254,9 +255,9 @@ function AdvanceAndDebitDrCr(optionId) {
     });
 }
 function AdvanceAndDebitExcel() {
-    PageMethods.Excel(WCBrowseValue('hdProjNo'), WCBrowseValue('hdContractor'), WCBrowseValue('hdWONo'), WCBrowseIsoDate(WCBrowseValue('txtFromDate')),
-        WCBrowseIsoDate(WCBrowseValue('txtToDate')), document.querySelector('[id$="chkUnbilledOnly"]').checked ? '1' : '0',
-        document.querySelector('[id$="chkNormalOnly"]').checked ? '1' : '0', WCBrowseValue('hdStatus'), WCBrowseValue('hdCriteria'),
+    PageMethods.Excel(FieldValue('hdProjNo'), FieldValue('hdContractor'), FieldValue('hdWONo'), WCBrowseIsoDate(FieldValue('txtFromDate')),
+        WCBrowseIsoDate(FieldValue('txtToDate')), document.querySelector('[id$="chkUnbilledOnly"]').checked ? '1' : '0',
+        document.querySelector('[id$="chkNormalOnly"]').checked ? '1' : '0', FieldValue('hdStatus'), FieldValue('hdCriteria'),
         function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
     return false;
 }

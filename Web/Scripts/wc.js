@@ -2,9 +2,7 @@
 // pickers filled from the site's WebMethods, each choice copied into the hidden field the page's code reads; Reset; the
 // browse print of AdvanceAndDebit.
 
-function WCField(idEnd) { return document.querySelector('[id$="' + idEnd + '"]'); }
-function WCNumber(idEnd) { var field = WCField(idEnd); return field ? parseInt(field.value, 10) || 0 : 0; }
-function WCSet(idEnd, value) { var field = WCField(idEnd); if (field) field.value = value; }
+function WCNumber(idEnd) { var field = Field(idEnd); return field ? parseInt(field.value, 10) || 0 : 0; }
 
 // The organisation's projects and contractors as the pages' search pop-up lists them (project, contractor, executed by):
 // accountslinkages.aspx answers the same lists.
@@ -44,10 +42,10 @@ function WCBrowseRevisions() {
 }
 // The lists below the changed one (project > labour > work order > revision; contractor > work order) start again.
 function WCBrowseChanged(idEnd) {
-    if (idEnd == 'hdProjNo') { WCSet('hdLabourNo', 0); WCBrowseLabour(); }
-    if (idEnd != 'hdWONo') WCSet('hdWONo', 0);
-    WCSet('hdnSearchList', '27|' + WCNumber('hdWONo'));
-    WCSet('hdWORevision', 0);
+    if (idEnd == 'hdProjNo') { SetField('hdLabourNo', 0); WCBrowseLabour(); }
+    if (idEnd != 'hdWONo') SetField('hdWONo', 0);
+    SetField('hdnSearchList', '27|' + WCNumber('hdWONo'));
+    SetField('hdWORevision', 0);
     if (idEnd != 'hdWONo') WCBrowseWorkOrders();
     WCBrowseRevisions();
 }
@@ -55,7 +53,7 @@ function WCBrowseLists() {
     WCProjects(function (rows) {
         WCFill('ddlProject', rows, 'Name', 'Id', 'hdProjNo', function () {
             var list = this, row = rows.filter(function (p) { return String(p.Id) == list.value; })[0];
-            WCSet('hdLibNo', row ? row.Lib_No : 0);
+            SetField('hdLibNo', row ? row.Lib_No : 0);
             WCBrowseChanged('hdProjNo');
         });
     });
@@ -77,7 +75,7 @@ function AdvWorkOrders() {
     });
 }
 function AdvLists() {
-    var changed = function () { WCSet('hdWONo', 0); AdvWorkOrders(); };
+    var changed = function () { SetField('hdWONo', 0); AdvWorkOrders(); };
     WCProjects(function (rows) { WCFill('ddlProject', rows, 'Name', 'Id', 'hdProjNo', changed); });
     WCContractors(function (rows) {
         WCFill('ddlContract', rows, 'Name', 'Id', 'hdContractor', changed);
@@ -88,11 +86,11 @@ function AdvLists() {
 
 // AdvanceAndDebit.aspx Print: the vouchers of the filter (the viewer's AdvanceDebit report, with the filter the row print hands on).
 function AdvanceAndDebitPrint() {
-    PrintReport('ViewWOBudgetReport.aspx?FileName=AdvanceDebit&Pending=' + (WCField('chkUnbilledOnly').checked ? 'True' : 'False') +
-        '&Approve=' + (WCField('chkNormalOnly').checked ? 'True' : 'False') + '&Filter=' + WCNumber('hdCriteria') +
+    PrintReport('ViewWOBudgetReport.aspx?FileName=AdvanceDebit&Pending=' + (Field('chkUnbilledOnly').checked ? 'True' : 'False') +
+        '&Approve=' + (Field('chkNormalOnly').checked ? 'True' : 'False') + '&Filter=' + WCNumber('hdCriteria') +
         '&ContractorID=' + WCNumber('hdContractor') + '&ProjId=' + WCNumber('hdProjNo') + '&WONo=' + WCNumber('hdWONo') +
-        '&Status=' + WCNumber('hdStatus') + '&dtToDate=' + encodeURIComponent(WCField('txtToDate').value) +
-        '&dtFromDate=' + encodeURIComponent(WCField('txtFromDate').value));
+        '&Status=' + WCNumber('hdStatus') + '&dtToDate=' + encodeURIComponent(Field('txtToDate').value) +
+        '&dtFromDate=' + encodeURIComponent(Field('txtFromDate').value));
     return false;
 }
 
@@ -111,8 +109,8 @@ function AdvFullPostBack(sender, args) {
 }
 
 window.addEventListener('load', function () {
-    if (WCField('hdLabourNo') && WCField('ddlLabour')) WCBrowseLists();
-    if (WCField('hdContractor') && WCField('ddlWONo')) {
+    if (Field('hdLabourNo') && Field('ddlLabour')) WCBrowseLists();
+    if (Field('hdContractor') && Field('ddlWONo')) {
         AdvLists();
         if (window.Sys && Sys.WebForms) {
             Sys.WebForms.PageRequestManager.getInstance().add_endRequest(AdvLists);

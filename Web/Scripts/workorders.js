@@ -4,9 +4,6 @@
 // UpdatePanel are filled again after each partial postback. Also RaiseWorkOrder's check of a typed quantity against the
 // task's earlier orders, and workorderbrowse's Excel, Print and remark headings.
 
-function WOEl(idEnd) { return document.querySelector('[id$="' + idEnd + '"]'); }
-function WOVal(idEnd) { var field = WOEl(idEnd); return field ? field.value : ''; }
-function WOSet(idEnd, value) { var field = WOEl(idEnd); if (field) field.value = value; }
 
 // WOList(idEnd, url, data, text, value, hiddenIdEnd, changed): the picker filled from the WebMethod's Data rows; changed
 // gets the picker and the row chosen (null for "--Select--") after the hidden field took the choice.
@@ -21,24 +18,24 @@ function WOList(idEnd, url, data, text, value, hiddenIdEnd, changed) {
 // ---- RaiseWorkOrder.aspx
 function RWOInit() {
     WOList('ddlProject', 'accountslinkages.aspx/GetProjectList', {}, 'Name', 'Id', 'hdProjNo', function (list, row) {
-        WOSet('hdLibNo', row ? row.Lib_No : 0);
-        WOSet('hdLabourCategory', 0); WOSet('hdLabourList', 0); WOSet('hdTDS', 0); WOSet('hdWCTTDS', 0);
+        SetField('hdLibNo', row ? row.Lib_No : 0);
+        SetField('hdLabourCategory', 0); SetField('hdLabourList', 0); SetField('hdTDS', 0); SetField('hdWCTTDS', 0);
         RWOProjectLists();
     });
     WOList('ddlContract', 'accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'Name', 'Id', 'hdContractor', function () {
-        WOSet('hdState', 0); WOSet('hdTaxScheme', 0);
+        SetField('hdState', 0); SetField('hdTaxScheme', 0);
         RWOContractorLists();
     });
     WOList('ddlWoType', 'RaiseWorkOrder.aspx/GetWOType', {}, 'WOType_Name', 'WOType_Id', 'hdWOTYpe', RWOWorkOrders);
-    var fresh = WOEl('chkNewWorkOrder');
-    if (fresh && fresh.checked) WOSet('hdNewWoorder', -1);
+    var fresh = Field('chkNewWorkOrder');
+    if (fresh && fresh.checked) SetField('hdNewWoorder', -1);
     RWOProjectLists();
     RWOContractorLists();
 }
 function RWOProjectLists() {
-    var proj = +WOVal('hdProjNo'), lib = +WOVal('hdLibNo');
+    var proj = +FieldValue('hdProjNo'), lib = +FieldValue('hdLibNo');
     WOList('ddlLabourCategory', 'accountslinkages.aspx/GetLabourCategoryListFromLib', { Libid: lib }, 'Category_Name', 'Category_Code', 'hdLabourCategory', function () {
-        WOSet('hdLabourList', 0);
+        SetField('hdLabourList', 0);
         RWOLabours();
     });
     RWOLabours();
@@ -47,21 +44,21 @@ function RWOProjectLists() {
     RWOWorkOrders();
 }
 function RWOLabours() {
-    WOList('ddlLabour', 'accountslinkages.aspx/GetLabourListFromLibCat', { Libid: +WOVal('hdLibNo'), catID: +WOVal('hdLabourCategory'), LabourName: '' }, 'Name', 'Id', 'hdLabourList');
+    WOList('ddlLabour', 'accountslinkages.aspx/GetLabourListFromLibCat', { Libid: +FieldValue('hdLibNo'), catID: +FieldValue('hdLabourCategory'), LabourName: '' }, 'Name', 'Id', 'hdLabourList');
 }
 function RWOContractorLists() {
-    var cont = +WOVal('hdContractor');
+    var cont = +FieldValue('hdContractor');
     WOList('ddlstateContractorwise', 'RaiseWorkOrder.aspx/GetState', { contractorid: cont }, 'State_Name', 'State_Id', 'hdState');
     WOList('ddlServiceTaxScheme', 'RaiseWorkOrder.aspx/GetTaxContractorWise', { contractorid: cont }, 'ServiceTax_Scheme', 'ServiceTax_Scheme_ID', 'hdTaxScheme');
     RWOWorkOrders();
 }
 // The contractor's orders of the project (of the type) to revise: the one picked goes to hdNewWoorder (-1: a new order).
 function RWOWorkOrders() {
-    PageCall('RaiseWorkOrder.aspx/GetWOList', { PRojNo: +WOVal('hdProjNo'), contractorid: +WOVal('hdContractor'), WoType: +WOVal('hdWOTYpe') }, function (d) {
+    PageCall('RaiseWorkOrder.aspx/GetWOList', { PRojNo: +FieldValue('hdProjNo'), contractorid: +FieldValue('hdContractor'), WoType: +FieldValue('hdWOTYpe') }, function (d) {
         var list = FillList('ddlWO', d && d.Data ? d.Data : [], 'WO_SrNo', 'WO_No');
         if (!list) return;
-        if (+WOVal('hdNewWoorder') > 0) list.value = WOVal('hdNewWoorder');
-        list.onchange = function () { WOSet('hdNewWoorder', +list.value > 0 ? list.value : -1); };
+        if (+FieldValue('hdNewWoorder') > 0) list.value = FieldValue('hdNewWoorder');
+        list.onchange = function () { SetField('hdNewWoorder', +list.value > 0 ? list.value : -1); };
     });
 }
 // A typed quantity that, with the task's earlier orders, passes its estimate is refused (CheckPreviousWO).
@@ -70,7 +67,7 @@ document.addEventListener('change', function (e) {
     if (!box.id || box.id.indexOf('gvWorkOrder') < 0 || box.id.indexOf('txtWOQty') < 0) return;
     var est = box.closest('tr').querySelector('[id*="lblEstQty"]');
     PageCall('RaiseWorkOrder.aspx/CheckPreviousWO', { Task_No: +box.getAttribute('data-task'), Labour_No: +box.getAttribute('data-labour'),
-        Est_Qty: parseFloat(est ? est.textContent : '') || 0, txt_WOQty: parseFloat(box.value) || 0, Project_Id: +WOVal('hdProjNo') }, function (d) {
+        Est_Qty: parseFloat(est ? est.textContent : '') || 0, txt_WOQty: parseFloat(box.value) || 0, Project_Id: +FieldValue('hdProjNo') }, function (d) {
         if (d) { MsgBox('error', d); box.value = ''; }
     });
 });
@@ -78,24 +75,24 @@ document.addEventListener('change', function (e) {
 // ---- WOTaxEdit.aspx
 function WOTaxEditInit() {
     WOList('ddlProject', 'accountslinkages.aspx/GetProjectList', {}, 'Name', 'Id', 'hdProjNo', function (list, row) {
-        WOSet('hdLibNo', row ? row.Lib_No : 0); WOSet('hdWONo', 0);
+        SetField('hdLibNo', row ? row.Lib_No : 0); SetField('hdWONo', 0);
         WOTaxEditOrders();
     });
     WOList('ddlContract', 'accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'Name', 'Id', 'hdContractor', function () {
-        WOSet('hdWONo', 0);
+        SetField('hdWONo', 0);
         WOTaxEditOrders();
     });
     WOTaxEditOrders();
 }
 function WOTaxEditOrders() {
-    WOList('ddlWONo', 'workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +WOVal('hdProjNo'), Cont: +WOVal('hdContractor'), labour: 0 }, 'Name', 'Id', 'hdWONo');
+    WOList('ddlWONo', 'workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +FieldValue('hdProjNo'), Cont: +FieldValue('hdContractor'), labour: 0 }, 'Name', 'Id', 'hdWONo');
 }
 
 // ---- workorderbrowse.aspx
 function WOBrowseInit() {
     WOList('ddlProject', 'accountslinkages.aspx/GetProjectList', {}, 'Name', 'Id', 'hdProjID', function (list, row) {
-        WOSet('hdLibNo', row ? row.Lib_No : 0); WOSet('hdProjName', row ? row.Name : '');
-        WOSet('hdLabourList', 0); WOSet('hdWoNo', 0); WOSet('hdWORevision', 0);
+        SetField('hdLibNo', row ? row.Lib_No : 0); SetField('hdProjName', row ? row.Name : '');
+        SetField('hdLabourList', 0); SetField('hdWoNo', 0); SetField('hdWORevision', 0);
         WOBrowseLabours();
         WOBrowseOrders();
     });
@@ -106,28 +103,28 @@ function WOBrowseInit() {
         var list = FillList('ddlStatus', d && d.Data ? d.Data : [], 'Status', 'Status_id', 'hdWOStatus');
         if (!list) return;
         list.options[0].value = '-999';
-        list.value = WOVal('hdWOStatus');
+        list.value = FieldValue('hdWOStatus');
     });
     WOBrowseLabours();
     WOBrowseOrders();
     WOBrowseRemarkHeadings();
 }
 function WOBrowseLabours() {
-    WOList('ddlLabour', 'WorkCompletionBrowse.aspx/GETLabour', { ProjNo: +WOVal('hdProjID'), Libno: +WOVal('hdLibNo') }, 'Name', 'Id', 'hdLabourList', WOBrowseOrderChanged);
+    WOList('ddlLabour', 'WorkCompletionBrowse.aspx/GETLabour', { ProjNo: +FieldValue('hdProjID'), Libno: +FieldValue('hdLibNo') }, 'Name', 'Id', 'hdLabourList', WOBrowseOrderChanged);
 }
 function WOBrowseOrderChanged() {
-    WOSet('hdWoNo', 0); WOSet('hdWORevision', 0);
+    SetField('hdWoNo', 0); SetField('hdWORevision', 0);
     WOBrowseOrders();
 }
 function WOBrowseOrders() {
-    WOList('ddlWONo', 'workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +WOVal('hdProjID'), Cont: +WOVal('hdContractor'), labour: +WOVal('hdLabourList') }, 'Name', 'Id', 'hdWoNo', function () {
-        WOSet('hdWORevision', 0);
+    WOList('ddlWONo', 'workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +FieldValue('hdProjID'), Cont: +FieldValue('hdContractor'), labour: +FieldValue('hdLabourList') }, 'Name', 'Id', 'hdWoNo', function () {
+        SetField('hdWORevision', 0);
         WOBrowseRevisions();
     });
     WOBrowseRevisions();
 }
 function WOBrowseRevisions() {
-    WOList('ddlWORevNo', 'workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: +WOVal('hdProjID'), WONO: +WOVal('hdWoNo') }, 'Revision', 'Revision', 'hdWORevision');
+    WOList('ddlWORevNo', 'workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: +FieldValue('hdProjID'), WONO: +FieldValue('hdWoNo') }, 'Revision', 'Revision', 'hdWORevision');
 }
 // The filter as ExcelSummary and the WOBrowse report take it (the boxes hold dd/mm/yyyy; the export takes yyyy-mm-dd).
 function WOBrowseIso(text) {
@@ -135,21 +132,21 @@ function WOBrowseIso(text) {
     return p.length == 3 ? p[2] + '-' + p[1] + '-' + p[0] : text;
 }
 function WOBrowseExcel() {
-    PageCall('workorderbrowse.aspx/ExcelSummary', { PrintSelectedItemWise: WOVal('ddlPrintSelectedItemWise'), ProjId: WOVal('hdProjID'), TreeID: WOVal('hdWBSTreeid'),
-        ContNo: WOVal('hdContractor'), LabourNo: WOVal('hdLabourList'), WONo: WOVal('hdWoNo'), RevisionID: WOVal('hdWORevision'),
-        dtFromDate: WOBrowseIso(WOVal('txtFromDate')), dtToDate: WOBrowseIso(WOVal('txtToDate')), Status: WOVal('hdWOStatus') }, ExportExcelCodeBehind);
+    PageCall('workorderbrowse.aspx/ExcelSummary', { PrintSelectedItemWise: FieldValue('ddlPrintSelectedItemWise'), ProjId: FieldValue('hdProjID'), TreeID: FieldValue('hdWBSTreeid'),
+        ContNo: FieldValue('hdContractor'), LabourNo: FieldValue('hdLabourList'), WONo: FieldValue('hdWoNo'), RevisionID: FieldValue('hdWORevision'),
+        dtFromDate: WOBrowseIso(FieldValue('txtFromDate')), dtToDate: WOBrowseIso(FieldValue('txtToDate')), Status: FieldValue('hdWOStatus') }, ExportExcelCodeBehind);
 }
 function WOBrowsePrint() {
-    var query = { PrintSelectedItemWise: WOVal('ddlPrintSelectedItemWise'), ProjId: WOVal('hdProjID'), TreeID: WOVal('hdWBSTreeid'), ContNo: WOVal('hdContractor'),
-        LabourNo: WOVal('hdLabourList'), WONo: WOVal('hdWoNo'), RevisionID: WOVal('hdWORevision'), Status: WOVal('hdWOStatus'),
-        dtFromDate: WOVal('txtFromDate'), dtToDate: WOVal('txtToDate') };
+    var query = { PrintSelectedItemWise: FieldValue('ddlPrintSelectedItemWise'), ProjId: FieldValue('hdProjID'), TreeID: FieldValue('hdWBSTreeid'), ContNo: FieldValue('hdContractor'),
+        LabourNo: FieldValue('hdLabourList'), WONo: FieldValue('hdWoNo'), RevisionID: FieldValue('hdWORevision'), Status: FieldValue('hdWOStatus'),
+        dtFromDate: FieldValue('txtFromDate'), dtToDate: FieldValue('txtToDate') };
     var url = 'ViewWOBudgetReport.aspx?FileName=WOBrowse';
     for (var k in query) url += '&' + k + '=' + encodeURIComponent(query[k]);
     PrintReport(url);
 }
 // Remarks: the headings (GetRemarkMaster's lines without a parent) in ddlHeaderName; one picked shows only its lines.
 function WOBrowseRemarkHeadings() {
-    if (!WOEl('ddlHeaderName')) return;
+    if (!Field('ddlHeaderName')) return;
     PageCall('workorderbrowse.aspx/GetRemarkMaster', {}, function (rows) {
         var list = FillList('ddlHeaderName', (rows || []).filter(function (r) { return r.Parent_Id == 0; }), 'Header_Name', 'Header_ID');
         list.onchange = function () {
@@ -165,16 +162,16 @@ function WOBrowseRemarkHeadings() {
 }
 document.addEventListener('click', function (e) {
     var id = e.target.id || '';
-    if (!WOEl('hdWOStatus')) return;
+    if (!Field('hdWOStatus')) return;
     if (/btnExcel$/.test(id)) { e.preventDefault(); WOBrowseExcel(); }
     if (/imgbtnPrint$/.test(id)) { e.preventDefault(); WOBrowsePrint(); }
 });
 
 // Each page's lists on load and again after each partial postback of its UpdatePanel.
 function WOInit() {
-    if (WOEl('hdNewWoorder')) RWOInit();
-    else if (WOEl('hdNewTaxScheme')) WOTaxEditInit();
-    else if (WOEl('hdWOStatus')) WOBrowseInit();
+    if (Field('hdNewWoorder')) RWOInit();
+    else if (Field('hdNewTaxScheme')) WOTaxEditInit();
+    else if (Field('hdWOStatus')) WOBrowseInit();
 }
 window.addEventListener('load', function () {
     WOInit();
