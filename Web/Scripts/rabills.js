@@ -11,16 +11,6 @@ function RAIn(element, id) {
 }
 function RAIsoDate(text) { var p = text.split(/[\/-]/); return p.length == 3 ? p[2] + '-' + p[1] + '-' + p[0] : text; }
 
-// RAList(method, data, idEnd, text, value, hidden, changed): fills a drop-down from a WebMethod's Data (FillList, the
-// choice copied into the hidden field); changed runs on each choice.
-function RAList(method, data, idEnd, text, value, hidden, changed) {
-    PageCall(method, data, function (r) {
-        var list = FillList(idEnd, r.Data || [], text, value, hidden);
-        if (!list) return;
-        list.rows = r.Data || [];
-        if (changed && !list.raChanged) { list.addEventListener('change', function () { changed(list); }); list.raChanged = true; }
-    });
-}
 function RARow(list) {
     for (var i = 0; i < (list.rows || []).length; i++) if (String(list.rows[i].Id) === list.value) return list.rows[i];
     return null;
@@ -28,7 +18,7 @@ function RARow(list) {
 
 // ---- RABillGeneration.aspx ----
 function RAGenWorkOrders() {
-    RAList('RABillGeneration.aspx/GETWONO', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Cont: parseInt(FieldValue('hdContractor'), 10) || 0 },
+    ListFrom('RABillGeneration.aspx/GETWONO', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Cont: parseInt(FieldValue('hdContractor'), 10) || 0 },
         'ddlWONo', 'Name', 'Id', 'hdWONo', RAGenWorkOrder);
 }
 // A work order chosen: its type, executing contractors, state and the percentages and accounts the bill uses.
@@ -36,7 +26,7 @@ function RAGenWorkOrder(list) {
     var wo = parseInt(list.value, 10) || 0, row = RARow(list);
     SetField('hdWOtype', row ? row.WOType_Id : 0);
     SetField('hdWOTypeId', row ? row.WOType_Id : 0);
-    RAList('RABillGeneration.aspx/GETExecutedBy', { WONO: wo }, 'ddlExecutedBy', 'Name', 'Id', 'hdExeBy');
+    ListFrom('RABillGeneration.aspx/GETExecutedBy', { WONO: wo }, 'ddlExecutedBy', 'Name', 'Id', 'hdExeBy');
     PageCall('RABillGeneration.aspx/GETWOAcctAmountPer', { WONO: wo }, function (r) {
         var a = (r.Data || [])[0];
         if (!a) return;
@@ -90,7 +80,7 @@ function RAGenTDS(list) {
     });
 }
 function RAGenTDSAccounts() {
-    RAList('RaiseWorkOrder.aspx/GetTDSAccountList', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0 }, 'ddlDeductTDS', 'account_name', 'account_no', 'hdlDeductTDS', RAGenTDS);
+    ListFrom('RaiseWorkOrder.aspx/GetTDSAccountList', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0 }, 'ddlDeductTDS', 'account_name', 'account_no', 'hdlDeductTDS', RAGenTDS);
 }
 // A line's tax scheme changed: its taxes on the line's amount (GetTaxCalculationsDetails1) into its tax table.
 function RAGenTaxScheme(list) {
@@ -112,10 +102,10 @@ function RAGenTaxScheme(list) {
 }
 function RAGenLoad() {
     if (!Field('ddlBillTypeDrCr')) return;
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function () { RAGenWorkOrders(); RAGenTDSAccounts(); });
-    RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', function (list) {
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function () { RAGenWorkOrders(); RAGenTDSAccounts(); });
+    ListFrom('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', function (list) {
         RAGenWorkOrders();
-        RAList('RaiseWorkOrder.aspx/GetState', { contractorid: parseInt(list.value, 10) || 0 }, 'ddlstateContractorwise', 'State_Name', 'State_Id', 'hdState');
+        ListFrom('RaiseWorkOrder.aspx/GetState', { contractorid: parseInt(list.value, 10) || 0 }, 'ddlstateContractorwise', 'State_Name', 'State_Id', 'hdState');
     });
     RAGenWorkOrders();
     RAGenTDSAccounts();
@@ -133,7 +123,7 @@ function RAGenLoad() {
             FillList('ddlstateContractorwise', r.Data || [], 'State_Name', 'State_Id', 'hdState');
         });
     }
-    RAList('RABillGeneration.aspx/GetRABillType', { cat_id: 0 }, 'ddlBillType', 'RABillType_Name', 'RABillType_Id', 'hdbilltype');
+    ListFrom('RABillGeneration.aspx/GetRABillType', { cat_id: 0 }, 'ddlBillType', 'RABillType_Name', 'RABillType_Id', 'hdbilltype');
     RAGenTotals();
     var grid = Field('grdConf'), lines = Field('gvWorkOrder');
     if (grid && !grid.raTotals) { grid.addEventListener('input', RAGenTotals); grid.raTotals = true; }
@@ -142,16 +132,16 @@ function RAGenLoad() {
 
 // ---- RABillApprove.aspx ----
 function RAApproveBills() {
-    RAList('RABillApprove.aspx/GetWONOANDRABillNo', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0, WONo: parseInt(FieldValue('hdWONO'), 10) || 0,
+    ListFrom('RABillApprove.aspx/GetWONOANDRABillNo', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0, WONo: parseInt(FieldValue('hdWONO'), 10) || 0,
         Checked: Field('chkPending') && Field('chkPending').checked ? 1 : 0 }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdWONORABillNo');
 }
 function RAApproveWorkOrders() {
-    RAList('RABillApprove.aspx/GetWONO', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0 }, 'ddlWONo', 'Name', 'Id', 'hdWONO', RAApproveBills);
+    ListFrom('RABillApprove.aspx/GetWONO', { projNo: parseInt(FieldValue('hdProjNo'), 10) || 0 }, 'ddlWONo', 'Name', 'Id', 'hdWONO', RAApproveBills);
     RAApproveBills();
 }
 function RAApproveLoad() {
     if (!Field('hdWONORABillNo')) return;
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RAApproveWorkOrders);
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RAApproveWorkOrders);
     RAApproveWorkOrders();
     var pending = Field('chkPending');
     if (pending && !pending.raChanged) { pending.addEventListener('change', RAApproveBills); pending.raChanged = true; }
@@ -160,14 +150,14 @@ function RAApproveLoad() {
 // ---- RABillBrowse.aspx ----
 function RABrowseWorkOrders() {
     var proj = parseInt(FieldValue('hdProjNo'), 10) || 0;
-    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: proj, Cont: parseInt(FieldValue('hdContractor'), 10) || 0, labour: parseInt(FieldValue('hdLabourList'), 10) || 0 },
+    ListFrom('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: proj, Cont: parseInt(FieldValue('hdContractor'), 10) || 0, labour: parseInt(FieldValue('hdLabourList'), 10) || 0 },
         'ddlWONo', 'Name', 'Id', 'hdWONo', RABrowseBills);
     RABrowseBills();
 }
 function RABrowseBills() {
     var wo = parseInt(FieldValue('hdWONo'), 10) || 0;
-    RAList('RABillBrowse.aspx/GETRAbillNo', { WONO: wo }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdRabillNo');
-    RAList('workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
+    ListFrom('RABillBrowse.aspx/GETRAbillNo', { WONO: wo }, 'ddlRABillNo', 'RABill_SrNo', 'RA_BillNo', 'hdRabillNo');
+    ListFrom('workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
 }
 function RABrowseProject(list) {
     var row = RARow(list);
@@ -177,7 +167,7 @@ function RABrowseProject(list) {
     RABrowseWorkOrders();
 }
 function RABrowseLabour() {
-    RAList('WorkCompletionBrowse.aspx/GETLabour', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Libno: parseInt(FieldValue('hdLibNo'), 10) || 0 },
+    ListFrom('WorkCompletionBrowse.aspx/GETLabour', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Libno: parseInt(FieldValue('hdLibNo'), 10) || 0 },
         'ddlLabour', 'Name', 'Id', 'hdLabourList', RABrowseWorkOrders);
 }
 // The bill the report is of: the one clicked in the list, else the one of the filter.
@@ -198,10 +188,10 @@ function RABrowseExcel() {
 }
 function RABrowseLoad() {
     if (!Field('rdbtnApprovedlst')) return;
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RABrowseProject);
-    RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', RABrowseWorkOrders);
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', RABrowseProject);
+    ListFrom('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', RABrowseWorkOrders);
     // Executed by: a contractor of the organisation, as on WorkCompletionBrowse.
-    RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlExeBy', 'Name', 'Id', 'hdExeBy');
+    ListFrom('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlExeBy', 'Name', 'Id', 'hdExeBy');
     RABrowseLabour();
     RABrowseWorkOrders();
     var status = Field('rdbtnApprovedlst');
@@ -245,16 +235,16 @@ function RAChosen(idEnd, sep) {
     return list ? [].filter.call(list.options, function (o) { return o.selected && o.value != '0'; }).map(function (o) { return o.value; }).join(sep) : '';
 }
 function RAReportWorkOrders() {
-    RAList('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Cont: 0, labour: 0 }, 'ddlWO', 'Name', 'Id', 'hdWONo', RAReportWorkOrder);
+    ListFrom('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: parseInt(FieldValue('hdProjNo'), 10) || 0, Cont: 0, labour: 0 }, 'ddlWO', 'Name', 'Id', 'hdWONo', RAReportWorkOrder);
 }
 // A work order chosen: its revisions, its bills (approved ones for the payment certificate) and its MWC bills.
 function RAReportWorkOrder() {
     var proj = parseInt(FieldValue('hdProjNo'), 10) || 0, wo = parseInt(FieldValue('hdWONo'), 10) || 0;
     var enable = function (list) { list.disabled = false; };
-    RAList('ReportsbyCategory.aspx/GETWoRevision', { ProjNO: proj, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
-    if (FieldValue('hrdPrint') == 'WPCRpt') RAList('ReportsbyCategory.aspx/GETApprovedRAbillNo', { ProjNo: proj, WONO: wo, ExecuteBy: parseInt(FieldValue('hdExeBy'), 10) || 0 }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
-    else RAList('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
-    RAList('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlMWCBill', 'raBill_Srno', 'ra_Billno', 'hdMVCBillNo');
+    ListFrom('ReportsbyCategory.aspx/GETWoRevision', { ProjNO: proj, WONO: wo }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
+    if (FieldValue('hrdPrint') == 'WPCRpt') ListFrom('ReportsbyCategory.aspx/GETApprovedRAbillNo', { ProjNo: proj, WONO: wo, ExecuteBy: parseInt(FieldValue('hdExeBy'), 10) || 0 }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
+    else ListFrom('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlRABillNo', 'raBill_Srno', 'ra_Billno', 'hdRabillNo');
+    ListFrom('ReportsbyCategory.aspx/GetMWCBillNo', { WONO: wo }, 'ddlMWCBill', 'raBill_Srno', 'ra_Billno', 'hdMVCBillNo');
     ['ddlWORevNo', 'ddlRABillNo', 'ddlMWCBill'].forEach(function (id) { var list = Field(id); if (list) enable(list); });
 }
 function RAReportProjects() { return FieldValue('hrdPrint') in { DateTracking: 1, PaymentSummery: 1, PaymentDetail: 1, AgingDetails: 1, AgingSummery: 1 } ? FieldValue('hdMultiProj') : FieldValue('hdProjNo'); }
@@ -311,13 +301,13 @@ function RAReportLoad() {
     if (!Field('hrdPrint')) return;
     [].forEach.call(document.querySelectorAll('a.report-link'), function (link) { link.onclick = function () { return RAReportPick(link); }; });
     RAReportShow();
-    RAList('ReportsbyCategory.aspx/GetLibraryList', {}, 'ddlLibrary', 'Lib_Name', 'Lib_No', 'hdLibid', function (list) {
-        RAList('ReportsbyCategory.aspx/GetContCat', { LibNo: parseInt(list.value, 10) || 0 }, 'ddlCategoryid', 'Category_Name', 'Category_Code');
+    ListFrom('ReportsbyCategory.aspx/GetLibraryList', {}, 'ddlLibrary', 'Lib_Name', 'Lib_No', 'hdLibid', function (list) {
+        ListFrom('ReportsbyCategory.aspx/GetContCat', { LibNo: parseInt(list.value, 10) || 0 }, 'ddlCategoryid', 'Category_Name', 'Category_Code');
     });
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function (list) { SetField('hdProjName', list.options[list.selectedIndex].text); RAReportWorkOrders(); });
-    RAList('accountslinkages.aspx/GetProjectList', {}, 'ProjectCheckList', 'Name', 'Id', null, function () { SetField('hdMultiProj', RAChosen('ProjectCheckList', ',')); });
-    RAList('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlCont', 'Name', 'Id', 'hdContractor');
-    RAList('ReportsbyCategory.aspx/GetSupplier', {}, 'ddlSupplier', 'suppnm', 'suppno');
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function (list) { SetField('hdProjName', list.options[list.selectedIndex].text); RAReportWorkOrders(); });
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ProjectCheckList', 'Name', 'Id', null, function () { SetField('hdMultiProj', RAChosen('ProjectCheckList', ',')); });
+    ListFrom('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlCont', 'Name', 'Id', 'hdContractor');
+    ListFrom('ReportsbyCategory.aspx/GetSupplier', {}, 'ddlSupplier', 'suppnm', 'suppno');
     RAReportWorkOrders();
     RAReportWorkOrder();
     var buttons = { btnExcel: RAReportExcel, btnExcelAll: RAReportExcelAll, btnPrint: RAReportPrint, btnPrintAll: RAReportPrintAll, btnReset: RAReportReset };

@@ -138,6 +138,17 @@ function CopyTo(idEnd, value) {
     if (field) field.value = value;
 }
 
+// ListFrom(url, data, idEnd, text, value, hiddenIdEnd, changed): FillList from a WebMethod's Data rows, kept as the list's
+// rows; changed gets the list and the row chosen (null for "--Select--") after the hidden field took the choice.
+function ListFrom(url, data, idEnd, text, value, hiddenIdEnd, changed) {
+    PageCall(url, data, function (d) {
+        var list = FillList(idEnd, d && d.Data ? d.Data : [], text, value, hiddenIdEnd);
+        if (!list) return;
+        list.rows = d && d.Data ? d.Data : [];
+        if (changed) list.onchange = function () { changed(list, list.selectedIndex > 0 ? list.rows[list.selectedIndex - 1] : null); };
+    });
+}
+
 // PrintReport(url): the report in a new window.
 function PrintReport(url) {
     window.open(url, '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');

@@ -4,29 +4,18 @@
 // UpdatePanel are filled again after each partial postback. Also RaiseWorkOrder's check of a typed quantity against the
 // task's earlier orders, and workorderbrowse's Excel, Print and remark headings.
 
-
-// WOList(idEnd, url, data, text, value, hiddenIdEnd, changed): the picker filled from the WebMethod's Data rows; changed
-// gets the picker and the row chosen (null for "--Select--") after the hidden field took the choice.
-function WOList(idEnd, url, data, text, value, hiddenIdEnd, changed) {
-    PageCall(url, data, function (d) {
-        var rows = d && d.Data ? d.Data : [];
-        var list = FillList(idEnd, rows, text, value, hiddenIdEnd);
-        if (list && changed) list.onchange = function () { changed(list, list.selectedIndex > 0 ? rows[list.selectedIndex - 1] : null); };
-    });
-}
-
 // ---- RaiseWorkOrder.aspx
 function RWOInit() {
-    WOList('ddlProject', 'accountslinkages.aspx/GetProjectList', {}, 'Name', 'Id', 'hdProjNo', function (list, row) {
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function (list, row) {
         SetField('hdLibNo', row ? row.Lib_No : 0);
         SetField('hdLabourCategory', 0); SetField('hdLabourList', 0); SetField('hdTDS', 0); SetField('hdWCTTDS', 0);
         RWOProjectLists();
     });
-    WOList('ddlContract', 'accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'Name', 'Id', 'hdContractor', function () {
+    ListFrom('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', function () {
         SetField('hdState', 0); SetField('hdTaxScheme', 0);
         RWOContractorLists();
     });
-    WOList('ddlWoType', 'RaiseWorkOrder.aspx/GetWOType', {}, 'WOType_Name', 'WOType_Id', 'hdWOTYpe', RWOWorkOrders);
+    ListFrom('RaiseWorkOrder.aspx/GetWOType', {}, 'ddlWoType', 'WOType_Name', 'WOType_Id', 'hdWOTYpe', RWOWorkOrders);
     var fresh = Field('chkNewWorkOrder');
     if (fresh && fresh.checked) SetField('hdNewWoorder', -1);
     RWOProjectLists();
@@ -34,22 +23,22 @@ function RWOInit() {
 }
 function RWOProjectLists() {
     var proj = +FieldValue('hdProjNo'), lib = +FieldValue('hdLibNo');
-    WOList('ddlLabourCategory', 'accountslinkages.aspx/GetLabourCategoryListFromLib', { Libid: lib }, 'Category_Name', 'Category_Code', 'hdLabourCategory', function () {
+    ListFrom('accountslinkages.aspx/GetLabourCategoryListFromLib', { Libid: lib }, 'ddlLabourCategory', 'Category_Name', 'Category_Code', 'hdLabourCategory', function () {
         SetField('hdLabourList', 0);
         RWOLabours();
     });
     RWOLabours();
-    WOList('ddlDeductTDS', 'RaiseWorkOrder.aspx/GetTDSAccountList', { projNo: proj }, 'account_name', 'account_no', 'hdTDS');
-    WOList('ddlWCTTDSAccount', 'RaiseWorkOrder.aspx/GetWCTTDSAccountList', { projNo: proj }, 'account_name', 'account_no', 'hdWCTTDS');
+    ListFrom('RaiseWorkOrder.aspx/GetTDSAccountList', { projNo: proj }, 'ddlDeductTDS', 'account_name', 'account_no', 'hdTDS');
+    ListFrom('RaiseWorkOrder.aspx/GetWCTTDSAccountList', { projNo: proj }, 'ddlWCTTDSAccount', 'account_name', 'account_no', 'hdWCTTDS');
     RWOWorkOrders();
 }
 function RWOLabours() {
-    WOList('ddlLabour', 'accountslinkages.aspx/GetLabourListFromLibCat', { Libid: +FieldValue('hdLibNo'), catID: +FieldValue('hdLabourCategory'), LabourName: '' }, 'Name', 'Id', 'hdLabourList');
+    ListFrom('accountslinkages.aspx/GetLabourListFromLibCat', { Libid: +FieldValue('hdLibNo'), catID: +FieldValue('hdLabourCategory'), LabourName: '' }, 'ddlLabour', 'Name', 'Id', 'hdLabourList');
 }
 function RWOContractorLists() {
     var cont = +FieldValue('hdContractor');
-    WOList('ddlstateContractorwise', 'RaiseWorkOrder.aspx/GetState', { contractorid: cont }, 'State_Name', 'State_Id', 'hdState');
-    WOList('ddlServiceTaxScheme', 'RaiseWorkOrder.aspx/GetTaxContractorWise', { contractorid: cont }, 'ServiceTax_Scheme', 'ServiceTax_Scheme_ID', 'hdTaxScheme');
+    ListFrom('RaiseWorkOrder.aspx/GetState', { contractorid: cont }, 'ddlstateContractorwise', 'State_Name', 'State_Id', 'hdState');
+    ListFrom('RaiseWorkOrder.aspx/GetTaxContractorWise', { contractorid: cont }, 'ddlServiceTaxScheme', 'ServiceTax_Scheme', 'ServiceTax_Scheme_ID', 'hdTaxScheme');
     RWOWorkOrders();
 }
 // The contractor's orders of the project (of the type) to revise: the one picked goes to hdNewWoorder (-1: a new order).
@@ -74,30 +63,30 @@ document.addEventListener('change', function (e) {
 
 // ---- WOTaxEdit.aspx
 function WOTaxEditInit() {
-    WOList('ddlProject', 'accountslinkages.aspx/GetProjectList', {}, 'Name', 'Id', 'hdProjNo', function (list, row) {
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjNo', function (list, row) {
         SetField('hdLibNo', row ? row.Lib_No : 0); SetField('hdWONo', 0);
         WOTaxEditOrders();
     });
-    WOList('ddlContract', 'accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'Name', 'Id', 'hdContractor', function () {
+    ListFrom('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', function () {
         SetField('hdWONo', 0);
         WOTaxEditOrders();
     });
     WOTaxEditOrders();
 }
 function WOTaxEditOrders() {
-    WOList('ddlWONo', 'workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +FieldValue('hdProjNo'), Cont: +FieldValue('hdContractor'), labour: 0 }, 'Name', 'Id', 'hdWONo');
+    ListFrom('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +FieldValue('hdProjNo'), Cont: +FieldValue('hdContractor'), labour: 0 }, 'ddlWONo', 'Name', 'Id', 'hdWONo');
 }
 
 // ---- workorderbrowse.aspx
 function WOBrowseInit() {
-    WOList('ddlProject', 'accountslinkages.aspx/GetProjectList', {}, 'Name', 'Id', 'hdProjID', function (list, row) {
+    ListFrom('accountslinkages.aspx/GetProjectList', {}, 'ddlProject', 'Name', 'Id', 'hdProjID', function (list, row) {
         SetField('hdLibNo', row ? row.Lib_No : 0); SetField('hdProjName', row ? row.Name : '');
         SetField('hdLabourList', 0); SetField('hdWoNo', 0); SetField('hdWORevision', 0);
         WOBrowseLabours();
         WOBrowseOrders();
     });
-    WOList('ddlContract', 'accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'Name', 'Id', 'hdContractor', WOBrowseOrderChanged);
-    WOList('ddlWOType', 'workorderbrowse.aspx/GETWOType', {}, 'WOType_Name', 'WOType_Id', 'hdWOType');
+    ListFrom('accountslinkages.aspx/GetContractorListGUIDWISE', {}, 'ddlContract', 'Name', 'Id', 'hdContractor', WOBrowseOrderChanged);
+    ListFrom('workorderbrowse.aspx/GETWOType', {}, 'ddlWOType', 'WOType_Name', 'WOType_Id', 'hdWOType');
     // Status 0 is "Approved": "--Select--" (every status) is -999 here.
     PageCall('workorderbrowse.aspx/GETWOStatus', {}, function (d) {
         var list = FillList('ddlStatus', d && d.Data ? d.Data : [], 'Status', 'Status_id', 'hdWOStatus');
@@ -110,21 +99,21 @@ function WOBrowseInit() {
     WOBrowseRemarkHeadings();
 }
 function WOBrowseLabours() {
-    WOList('ddlLabour', 'WorkCompletionBrowse.aspx/GETLabour', { ProjNo: +FieldValue('hdProjID'), Libno: +FieldValue('hdLibNo') }, 'Name', 'Id', 'hdLabourList', WOBrowseOrderChanged);
+    ListFrom('WorkCompletionBrowse.aspx/GETLabour', { ProjNo: +FieldValue('hdProjID'), Libno: +FieldValue('hdLibNo') }, 'ddlLabour', 'Name', 'Id', 'hdLabourList', WOBrowseOrderChanged);
 }
 function WOBrowseOrderChanged() {
     SetField('hdWoNo', 0); SetField('hdWORevision', 0);
     WOBrowseOrders();
 }
 function WOBrowseOrders() {
-    WOList('ddlWONo', 'workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +FieldValue('hdProjID'), Cont: +FieldValue('hdContractor'), labour: +FieldValue('hdLabourList') }, 'Name', 'Id', 'hdWoNo', function () {
+    ListFrom('workorderbrowse.aspx/GetWorkOrderListFromWODetailUC', { ProjNo: +FieldValue('hdProjID'), Cont: +FieldValue('hdContractor'), labour: +FieldValue('hdLabourList') }, 'ddlWONo', 'Name', 'Id', 'hdWoNo', function () {
         SetField('hdWORevision', 0);
         WOBrowseRevisions();
     });
     WOBrowseRevisions();
 }
 function WOBrowseRevisions() {
-    WOList('ddlWORevNo', 'workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: +FieldValue('hdProjID'), WONO: +FieldValue('hdWoNo') }, 'Revision', 'Revision', 'hdWORevision');
+    ListFrom('workorderbrowse.aspx/GetWORevisionNumber', { ProjNo: +FieldValue('hdProjID'), WONO: +FieldValue('hdWoNo') }, 'ddlWORevNo', 'Revision', 'Revision', 'hdWORevision');
 }
 // The filter as ExcelSummary and the WOBrowse report take it (the boxes hold dd/mm/yyyy; the export takes yyyy-mm-dd).
 function WOBrowseIso(text) {
