@@ -52,6 +52,42 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub HandOverLeavesOtherUsersOnTheModuleDatabase()
+        Dim user As New TestUser(), other As New TestUser()
+        Scalar("INSERT INTO HighriseContracting..Contractor (GUID, contnm, PANNo, Organization_Type_ID, Group_Id) VALUES (@G, 'Delta Civil', 'DEL1', 2, 0)", "@G", user.GUID)
+        Dim site = user.SignedIn()
+        ' A hand-over that fails after its PC-user lookup (a user name longer than PC_UserNm) ends before Default.aspx
+        ' sets the module's connection again.
+        other.OpenLogin()
+        Dim handOver As New SiteClient()
+        handOver.GetPage("Default.aspx?" & TestUser.Encrypt("username=" & New String("u"c, 300) & "&RoleId=" & other.RoleId & "&RoleName=" & other.RoleName &
+                         "&GUID=" & other.GUID & "&UserId=" & other.UserId & "&LogID=" & other.LogID & "&Modules=106&LicenseKey=" & other.LicenseKey))
+        Assert.EndsWith("/DordezoSupportDesk.aspx", handOver.LastUrl.AbsolutePath)
+        Assert.Contains("Delta Civil", site.PostJson("Contractor.aspx/BindContractor", "{}"))
+    End Sub
+
+    <Fact>
+    Public Sub PageWithoutRightShowsAccessDenied()
+        Dim user As New TestUser()
+        Scalar("INSERT INTO AdminTool..Menus (Menu_Id, Module_Id, Parent_Id, Menu_Name, Menu_Url, Menu_Type) VALUES (@Id, 106, 0, 'Tax schemes', 'taxschemes.aspx', 1);" &
+               "INSERT INTO AdminTool..User_Rights (RoleId, RightType, RefId, RightId, RightValue) VALUES (@RoleId, 106, 0, @Id, 0)",
+               "@Id", user.GUID, "@RoleId", user.RoleId)
+        Dim site = user.SignedIn()
+        Assert.Contains("Access denied", site.GetPage("taxschemes.aspx"))
+        Assert.Equal("/AccessDenied.aspx", site.LastUrl.AbsolutePath)
+        Assert.Equal(200, site.LastStatus)
+    End Sub
+
+    <Fact>
+    Public Sub LoginErrorLandsOnTheSupportDesk()
+        Dim site As New SiteClient()
+        Dim page = LogIn(site, New String("O"c, 300), "nobody", "x")
+        Assert.Equal("/Highrise/DordezoSupportDesk.aspx", site.LastUrl.AbsolutePath)
+        Assert.Equal(200, site.LastStatus)
+        Assert.Contains("Data too long", page)
+    End Sub
+
+    <Fact>
     Public Sub ResetPasswordSetsTheDefaultPassword()
         Dim user As New TestUser()
         Dim site As New SiteClient()
@@ -116,6 +152,13 @@ Public Class StartTests
         For Each image In images
             site.GetPage(image)
             Assert.True(200 = site.LastStatus, image)
+        Next
+        ' The image-only buttons (search, rate lists, WBS filter) show an image a mouse can hit (PNG width and height).
+        Dim buttons = Regex.Matches(page & site.GetPage("RABillBrowse.aspx"), "<input type=""image""[^>]*src=""([^""]+)""")
+        Assert.True(buttons.Count >= 2)
+        For Each button As Match In buttons
+            Dim png = File.ReadAllBytes(Path.Combine(TestBin, "..", "..", "Web", button.Groups(1).Value))
+            Assert.True(png(19) >= 16 AndAlso png(23) >= 16, button.Value)
         Next
     End Sub
 

@@ -27,7 +27,7 @@
                 Enquiry no <asp:DropDownList ID="ddlEnquiryNo" runat="server" />
                 <div id="divWbsFilter" runat="server">
                     WBS <asp:Label ID="lblWBSFilterInfo" runat="server" />
-                    <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS filter" CausesValidation="false" />
+                    <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS filter" ImageUrl="~/Images/search.png" CausesValidation="false" />
                 </div>
                 <uc:WBSTreePopup ID="WBSTreePopUp" runat="server" />
                 From <asp:TextBox ID="txtFromDate" runat="server" />

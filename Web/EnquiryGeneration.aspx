@@ -13,7 +13,7 @@
                 Labour category <asp:DropDownList ID="ddlLabourCategory" runat="server" />
                 <div id="divWbsFilter" runat="server">
                     WBS <asp:Label ID="lblWBSFilterInfo" runat="server" />
-                    <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS filter" CausesValidation="false" />
+                    <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS filter" ImageUrl="~/Images/search.png" CausesValidation="false" />
                 </div>
                 <uc:WBSTreePopup ID="WBSTreePopUp" runat="server" />
                 Requisition from <asp:TextBox ID="txtFromDateRequisition" runat="server" />

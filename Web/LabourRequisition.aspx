@@ -16,7 +16,7 @@
                 Labour <asp:DropDownList ID="ddlLabour" runat="server" onchange="CopyTo('hdLabourList', this.value)" />
                 <div id="divWbsFilter" runat="server">
                     WBS <asp:Label ID="lblWBSFilterInfo" runat="server" />
-                    <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS filter" CausesValidation="false" />
+                    <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS filter" ImageUrl="~/Images/search.png" CausesValidation="false" />
                 </div>
                 <uc:SearchModalPopup ID="SearchModalPop1" runat="server" />
                 <uc:WBSTreePopup ID="WBSTreePopUp" runat="server" />

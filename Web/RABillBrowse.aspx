@@ -32,7 +32,7 @@
         Project <asp:DropDownList ID="ddlProject" runat="server" />
         <div id="divWbsFilter" runat="server">
             WBS <asp:Label ID="lblWBSFilterInfo" runat="server" />
-            <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS" />
+            <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS" ImageUrl="~/Images/search.png" />
             <asp:UpdatePanel ID="UpdatePanel111" runat="server"><ContentTemplate>
                 <uc:WBSTreePopup ID="WBSTreePopUp" runat="server" />
             </ContentTemplate></asp:UpdatePanel>

@@ -58,7 +58,7 @@
         <span id="liExecutedBy" runat="server">Executed by <asp:DropDownList ID="ddlExecutedBy" runat="server" /></span>
         <div id="divWbsFilter" runat="server">
             WBS <asp:Label ID="lblWBSFilterInfo" runat="server" />
-            <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS" />
+            <asp:ImageButton ID="imgbtnWBSFilter" runat="server" AlternateText="WBS" ImageUrl="~/Images/search.png" />
             <asp:UpdatePanel ID="UpdatePanel111" runat="server"><ContentTemplate>
                 <uc:WBSTreePopup ID="WBSTreePopUp" runat="server" />
             </ContentTemplate></asp:UpdatePanel>

@@ -2,7 +2,8 @@
 # The program's start: MariaDB (data in .db/, schema from Database/ on a fresh folder), the SQL Server stand-in,
 # fastcgi-mono-server4 serving two applications and nginx on 127.0.0.1:
 #   /           Contracting (module 106): Web/ (also under /HighriseContracting/)
-#   /Highrise/  the admin module (101): login (Web/Login.aspx) and the stand-ins of its own pages (stubs/AdminModule),
+#   /Highrise/  the admin module (101): login (Web/Login.aspx, with its error page Web/DordezoSupportDesk.aspx) and the
+#               stand-ins of its own pages (stubs/AdminModule),
 #               from .run/Highrise; /Login.aspx redirects there. Each application has its own data-layer connection.
 #   bash scripts/start.sh        start all, print the URL, stop all on Ctrl-C
 #   bash scripts/start.sh up     start all in the background (the tests use this)
@@ -71,9 +72,9 @@ start_site() {
 <configuration><dllmap dll="fpm_helper" target="libfpm_helper.so"/>
 <runtime><legacyUnhandledExceptionPolicy enabled="1"/></runtime></configuration>
 CONF
-  # The admin module's folder: login and what it links from Web/, the admin module's stand-in pages from stubs/.
+  # The admin module's folder: login, its error page and what they link from Web/, the admin module's stand-in pages from stubs/.
   rm -rf "$RUN/Highrise"; mkdir -p "$RUN/Highrise"
-  for f in bin Web.config Login.aspx Scripts Resources Images; do ln -s "$ROOT/Web/$f" "$RUN/Highrise/$f"; done
+  for f in bin Web.config Login.aspx DordezoSupportDesk.aspx Scripts Resources Images; do ln -s "$ROOT/Web/$f" "$RUN/Highrise/$f"; done
   ln -s "$ROOT"/stubs/AdminModule/* "$RUN/Highrise/"
   (cd "$ROOT/Web" && exec env PATH="$ROOT/scripts/tools:$PATH" MONO_IOMAP=all mono "$RUN/fastcgi/fastcgi-mono-server4.exe" \
     --applications=/Highrise:"$RUN/Highrise",/:"$ROOT/Web" --socket=tcp:127.0.0.1:$FCGI_PORT --loglevels=Standard) > "$RUN/fcgi.log" 2>&1 &

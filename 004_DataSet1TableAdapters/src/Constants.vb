@@ -732,6 +732,7 @@ Public Class PageBase
                 Response.Redirect("../Highrise/Login.aspx?")
             End If
 
+        Catch threadEx As Threading.ThreadAbortException
         Catch ex As Exception
             oLogger.WriteToFile("PageBase : Secure - Exception../Highrise/Login.aspx?")
             Response.Redirect("../Highrise/Login.aspx?")

@@ -1,13 +1,13 @@
 Imports DataAccessLayer
 
 ''' <summary>
-''' Login checks against the ApplicationServices database. The connection string given to New is
-''' the one the data layer uses from then on, as DBConnectionBL.SetConnectionString sets it.
+''' Login checks against the ApplicationServices database. The procedures name their database
+''' (H2kAdmin..), so they run on the connection the application has set: the connection string
+''' given to New is not made the data layer's, whose one shared string every other user's calls use.
 ''' </summary>
 Public Class LoginBL
 
     Public Sub New(ByVal constr As String)
-        DBConnectionDL.SetConnectionString = constr
     End Sub
 
     Public Function CheckLoginControl(ByVal GUID As Integer) As String
