@@ -183,10 +183,13 @@ Public Class ContractorTests
         Assert.Contains(">Maharashtra", gst.Replace(" ", "").Replace(vbLf, "").Replace(vbCr, "").Replace(vbTab, ""))
         Dim rowName = Regex.Match(gst, "name=""([^""]*gvGstRegister\$ctl\d+\$)cb""").Groups(1).Value
         Dim stateId = CInt(Regex.Match(gst, "name=""" & Regex.Escape(rowName) & "hdfState_Id""[^>]*value=""(\d+)""").Groups(1).Value)
+        ' Saved as the browser posts it, through the control's update panel, with the Registered box the page's script
+        ' enabled for the state the control holds as new.
         Dim saved = o.Post(gst, New Dictionary(Of String, String) From {{C & "GSTRegistration1$ddlSearchDropDown", CStr(no)}, {rowName & "cb", "on"},
-                                                                       {rowName & "txtRemark", "Head office"}, {C & "GSTRegistration1$imgSave", "Save GST"}})
-        Assert.Contains(Alert("GST Registration Save Successfully"), saved)
-        Assert.Equal("Head office", CStr(Scalar("SELECT Remark FROM HighrisePurchase..Statewise_RegNos WHERE Ref_Id = @N AND Ref_Type = 2 AND State_Id = @S", "@N", no, "@S", stateId)))
+                                                                       {rowName & "cbRegistered", "on"}, {rowName & "txtRemark", "Head office"}, {C & "GSTRegistration1$imgSave", "Save GST"},
+                                                                       {"ctl00$ScriptManager1", C & "GSTRegistration1$upgst|" & C & "GSTRegistration1$imgSave"}, {"__ASYNCPOST", "true"}})
+        Assert.Contains("scriptStartupBlock|ScriptContentWithTags|{""language"":""javascript"",""text"":""swal({title:\u0027\u0027, text:\u0027GST Registration Save Successfully\u0027", saved)
+        Assert.Equal("Head office 1", CStr(Scalar("SELECT CONCAT_WS(' ', Remark, Registered) FROM HighrisePurchase..Statewise_RegNos WHERE Ref_Id = @N AND Ref_Type = 2 AND State_Id = @S", "@N", no, "@S", stateId)))
     End Sub
 
     <Fact>
@@ -290,10 +293,11 @@ Public Class ContractorTests
         Assert.Equal("plan one", System.IO.File.ReadAllText(folder & no & "_Contractor_plan.txt"))
         Assert.Equal("site plan", CStr(Scalar("SELECT Remark FROM TELDAREXAdmin..Documents WHERE GUID = @G AND Location = @L", "@G", o.User.GUID, "@L", no & "_Contractor_plan.txt")))
         Assert.Equal("plan one", o.Post(page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "ctl02$imgbtnDownload")))
-        Dim left = o.Post(page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "ctl02$lnkDelete"))
-        Assert.DoesNotContain("_Contractor_plan.txt<", left)
-        Assert.Contains("_Contractor_road.txt<", left)
-        Assert.False(System.IO.File.Exists(folder & no & "_Contractor_plan.txt"))
+        ' The last document listed (the grid it is read from is shorter once it is gone).
+        Dim left = o.Post(page, New Dictionary(Of String, String), SiteClient.PostBackTarget(page, "ctl03$lnkDelete"))
+        Assert.DoesNotContain("_Contractor_road.txt<", left)
+        Assert.Contains("_Contractor_plan.txt<", left)
+        Assert.False(System.IO.File.Exists(folder & no & "_Contractor_road.txt"))
     End Sub
 
 End Class

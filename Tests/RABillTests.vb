@@ -385,7 +385,9 @@ Public Class RABillTests
         Dim o As New Org()
         Scalar("UPDATE HighriseContracting..Work_Completion SET RABill_Id = 0 WHERE WC_Id = @W", "@W", o.Wc2)
         Dim loadedPage = Loaded(o)
-        Dim page = o.Post("RABillGeneration.aspx", loadedPage, New Dictionary(Of String, String), SiteClient.PostBackTarget(loadedPage, "lnkViewAttachments"))
+        Dim link = SiteClient.PostBackTarget(loadedPage, "lnkViewAttachments")
+        Assert.True(SiteClient.PostsInFull(loadedPage, link))
+        Dim page = o.Post("RABillGeneration.aspx", loadedPage, New Dictionary(Of String, String), link)
         Assert.Contains("alert('No uploads found!')", page)
     End Sub
 
@@ -485,6 +487,9 @@ Public Class RABillTests
                           InPanel("UpPaymentSchedule", "imgbtnRefresh", "Show", "hdProjNo", CStr(o.ProjNo), "hdWONO", CStr(o.Wo), "hdWONORABillNo", CStr(o.Bill)))
         Assert.Contains("|updatePanel|ctl00_contentMain_UpPaymentSchedule|", part)
         Assert.Contains("name=""" & C & "hdRef"" value=""" & o.ContNo & """", part)
+        ' The filter Show collapsed opens again from its heading, for the next bill.
+        Assert.Matches("id=""ctl00_contentMain_pnlFilter"" style=""display:none;""", part)
+        Assert.Matches("id=""ctl00_contentMain_pnlFilterHead"" onclick=""var p=document.getElementById\(&#39;ctl00_contentMain_pnlFilter&#39;\)", part)
     End Sub
 
     <Fact>

@@ -58,6 +58,13 @@ Public Class SiteClient
         Return Regex.Matches(WebUtility.HtmlDecode(page), "__doPostBack\('([^']*)'").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).First(Function(t) t.Contains(part))
     End Function
 
+    ''' <summary>Whether page tells the browser that the control (its UniqueID) posts back the whole page, not just its
+    ''' UpdatePanel: the control or one of its containers is among the page's full-postback controls (PostBackTriggers).</summary>
+    Public Shared Function PostsInFull(page As String, uniqueId As String) As Boolean
+        Dim full = Regex.Match(page, "_updateControls\(\[[^\]]*\], \[[^\]]*\], \[([^\]]*)\]").Groups(1).Value
+        Return Regex.Matches(full, "'([^']+)'").Cast(Of Match)().Any(Function(m) uniqueId = m.Groups(1).Value OrElse uniqueId.StartsWith(m.Groups(1).Value & "$"))
+    End Function
+
     ''' <summary>POSTs JSON to a WebMethod; returns the response body.</summary>
     Public Function PostJson(path As String, json As String) As String
         Return Send("POST", path, "application/json; charset=utf-8", json)

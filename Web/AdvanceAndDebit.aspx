@@ -118,5 +118,6 @@
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtenderResult" runat="server" TargetControlID="pnlSearch" ExpandControlID="pnlSearchHead" CollapseControlID="pnlSearchHead" />
     <uc:SearchModalPopup ID="SearchModalPopup1" runat="server" />
 </ContentTemplate>
+<Triggers><asp:PostBackTrigger ControlID="btnUpdateStatus" /><asp:PostBackTrigger ControlID="btnDelete" /></Triggers>
 </asp:UpdatePanel>
 </asp:Content>

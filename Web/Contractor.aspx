@@ -153,7 +153,7 @@
         <asp:Button ID="btnCancel" runat="server" Text="Cancel" />
         <asp:Button ID="imgbtnCreateAccount" runat="server" Text="Create Account" Visible="false" />
         <asp:Button ID="imgbtnGst" runat="server" Text="GST" Visible="false" />
-        <uc:GSTRegistration ID="GSTRegistration1" runat="server" />
+        <asp:UpdatePanel ID="UpGst" runat="server"><ContentTemplate><uc:GSTRegistration ID="GSTRegistration1" runat="server" /></ContentTemplate></asp:UpdatePanel>
         <input type="button" id="btnGstNumbers" value="Save GST numbers" onclick="return ContGstSave();" style="display: none" />
 
         <asp:Panel ID="pnlCont" runat="server"><asp:Image ID="imgArrows51" runat="server" /> Accounts</asp:Panel>

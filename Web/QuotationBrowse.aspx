@@ -74,5 +74,6 @@
             <asp:HiddenField ID="hdFilterContId" runat="server" Value="0" />
             <asp:HiddenField ID="hdLabourid" runat="server" />
         </ContentTemplate>
+        <Triggers><asp:PostBackTrigger ControlID="imgbtnExportToExcel" /></Triggers>
     </asp:UpdatePanel>
 </asp:Content>

@@ -23,7 +23,7 @@
         <asp:Button ID="imgbtnRefresh" runat="server" Text="Show" />
         <asp:Button ID="imgbtnReset" runat="server" Text="Reset" />
     </asp:Panel>
-    <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtenderFilter" runat="server" TargetControlID="pnlFilter" />
+    <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtenderFilter" runat="server" TargetControlID="pnlFilter" ExpandControlID="pnlFilterHead" CollapseControlID="pnlFilterHead" ImageControlID="imgArrow" />
 
     <asp:Panel ID="pnlSearchHead" runat="server"><asp:Image ID="imgArrow1" runat="server" AlternateText="" /> Work completions</asp:Panel>
     <asp:Panel ID="pnlSearch" runat="server">

@@ -172,5 +172,7 @@
         <uc:AppImageGallery ID="AppImageGallery1" runat="server" />
     </asp:Panel>
     <ajaxToolkit:ModalPopupExtender ID="mdlPop" runat="server" TargetControlID="lnkfake" PopupControlID="pnlPop" />
-    </ContentTemplate></asp:UpdatePanel>
+    </ContentTemplate>
+    <Triggers><asp:PostBackTrigger ControlID="gvWorkOrder" /></Triggers>
+    </asp:UpdatePanel>
 </asp:Content>

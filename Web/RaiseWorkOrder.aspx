@@ -230,7 +230,7 @@
             <asp:Button ID="btnSave" runat="server" Text="Save" />
             <asp:Button ID="btnAddNew" runat="server" Text="New" />
         </div>
-        <uc:GSTRegistration ID="GSTRegistration1" runat="server" />
+        <asp:UpdatePanel ID="UpGst" runat="server"><ContentTemplate><uc:GSTRegistration ID="GSTRegistration1" runat="server" /></ContentTemplate></asp:UpdatePanel>
     </asp:Panel>
     <ajaxToolkit:CollapsiblePanelExtender ID="CollapsiblePanelExtender3" runat="server" TargetControlID="pnlAdd" ExpandControlID="pnlAddHead" CollapseControlID="pnlAddHead" />
 </asp:Content>

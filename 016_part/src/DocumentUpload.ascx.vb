@@ -355,8 +355,6 @@ Public Partial Class DocumentUpload
 
                 End If
 
-                FillGrid()
-
             End If
             If e.CommandName = "Select" Then
                 iRowIndex = Convert.ToInt32(e.CommandArgument)
@@ -496,8 +494,12 @@ Public Partial Class DocumentUpload
 
     End Sub
 
+    ''' <summary>
+    ''' The "Delete" command is carried out in gvDocument_RowCommand. The grid is rebound here, after it has read
+    ''' the row of the command (Mono's GridView reads Rows(index) after RowCommand), so the document disappears.
+    ''' </summary>
     Protected Sub gvDocument_RowDeleting(ByVal sender As Object, ByVal e As GridViewDeleteEventArgs) Handles gvDocument.RowDeleting
-
+        FillGrid()
     End Sub
 
     Protected Sub btnAttachDoc_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAttachDoc.Click

@@ -313,7 +313,8 @@ Public Class labour_master
             txtPermanentAddress.Text = String.Empty
             txtDOB.Text = "01/01/1901"
 
-            gvLabourList.HeaderRow.TableSection = TableRowSection.TableHeader
+            ' An empty list (bound to Nothing) has no header row.
+            If gvLabourList.HeaderRow IsNot Nothing Then gvLabourList.HeaderRow.TableSection = TableRowSection.TableHeader
         Catch ex As Exception
             Dim strBuilder As System.Text.StringBuilder = New System.Text.StringBuilder()
             strBuilder.Append("User=" & Session("username"))

@@ -20,8 +20,8 @@
                                 <asp:HiddenField ID="hdfComposit" runat="server" Value='<%# Eval("Composit") %>' />
                             </ItemTemplate>
                         </asp:TemplateField>
-                        <asp:TemplateField HeaderText="Registered"><ItemTemplate><asp:CheckBox ID="cbRegistered" runat="server" /></ItemTemplate></asp:TemplateField>
-                        <asp:TemplateField HeaderText="Composite"><ItemTemplate><asp:CheckBox ID="cbComposite" runat="server" /></ItemTemplate></asp:TemplateField>
+                        <asp:TemplateField HeaderText="Registered"><ItemTemplate><asp:CheckBox ID="cbRegistered" runat="server" EnableViewState="false" /></ItemTemplate></asp:TemplateField>
+                        <asp:TemplateField HeaderText="Composite"><ItemTemplate><asp:CheckBox ID="cbComposite" runat="server" EnableViewState="false" /></ItemTemplate></asp:TemplateField>
                         <asp:TemplateField HeaderText="GST No"><ItemTemplate><asp:TextBox ID="txtRegisterNo" runat="server" Text='<%# Eval("Reg_No") %>' /></ItemTemplate></asp:TemplateField>
                         <asp:TemplateField HeaderText="Date">
                             <ItemTemplate>
