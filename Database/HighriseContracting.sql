@@ -3574,17 +3574,18 @@ DELIMITER //
 
 -- sp_web_GetRABills (GETRAbillNo): issue17's file.
 
--- RA bills of the browse filter into temporary table rab_sel: dates on the bill date, then bill, contractor, project,
+-- RA bills of the browse filter into temporary table rab_sel: dates on the bill date (NULL or '', a date box left empty:
+-- no limit), then bill, contractor, project,
 -- labour item (a completion of the bill on it), work order, WBS node (a completion on a task under it), status
 -- (1 approved, 2 unapproved, else all), work order revision (a completion on a line of that revision), executed by.
 DROP PROCEDURE IF EXISTS HighriseContracting.RABill_Select //
-CREATE PROCEDURE HighriseContracting.RABill_Select(IN FromDate DATETIME, IN ToDate DATETIME, IN RABill_No INT, IN Cont_No INT,
+CREATE PROCEDURE HighriseContracting.RABill_Select(IN FromDate VARCHAR(30), IN ToDate VARCHAR(30), IN RABill_No INT, IN Cont_No INT,
   IN Proj_No INT, IN labour_no INT, IN WO_No INT, IN TreeId VARCHAR(100), IN Is_Approved INT, IN Revision INT, IN ExecBy INT, IN User_Name VARCHAR(100))
 BEGIN
   DROP TEMPORARY TABLE IF EXISTS rab_sel;
   CREATE TEMPORARY TABLE rab_sel AS
   SELECT b.RA_BillNo FROM HighriseContracting.RABills b
-   WHERE (FromDate IS NULL OR b.`Date` >= DATE(FromDate)) AND (ToDate IS NULL OR b.`Date` < DATE(ToDate) + INTERVAL 1 DAY)
+   WHERE (IFNULL(FromDate, '') = '' OR b.`Date` >= DATE(FromDate)) AND (IFNULL(ToDate, '') = '' OR b.`Date` < DATE(ToDate) + INTERVAL 1 DAY)
      AND (IFNULL(RABill_No, 0) = 0 OR b.RA_BillNo = RABill_No) AND (IFNULL(Cont_No, 0) = 0 OR b.Cont_No = Cont_No)
      AND (IFNULL(Proj_No, 0) = 0 OR b.Proj_No = Proj_No) AND (IFNULL(WO_No, 0) = 0 OR b.WO_No = WO_No)
      AND (IFNULL(Is_Approved, 0) NOT IN (1, 2) OR b.Is_Approved = IF(Is_Approved = 1, 1, 0))
@@ -3599,7 +3600,7 @@ END //
 
 -- Browse of RA bill headers, paged (PageIndex from 0): the page's rows, the count, the totals per status.
 DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_GetRABill_Header //
-CREATE PROCEDURE HighriseContracting.SP_Web_GetRABill_Header(IN FromDate DATETIME, IN ToDate DATETIME, IN RABill_No INT, IN Cont_No INT,
+CREATE PROCEDURE HighriseContracting.SP_Web_GetRABill_Header(IN FromDate VARCHAR(30), IN ToDate VARCHAR(30), IN RABill_No INT, IN Cont_No INT,
   IN Proj_No INT, IN labour_no INT, IN WO_No INT, IN TreeId VARCHAR(100), IN Is_Approved INT, IN Revision INT, IN ExecBy INT,
   IN User_Name VARCHAR(100), IN PageIndex INT, IN PageSize INT)
 BEGIN
@@ -3625,7 +3626,7 @@ END //
 
 -- Totals of the browse filter: ST = bill amount, totalRetension = retention.
 DROP PROCEDURE IF EXISTS HighriseContracting.sp_web_RABillBrowseSum //
-CREATE PROCEDURE HighriseContracting.sp_web_RABillBrowseSum(IN FromDate DATETIME, IN ToDate DATETIME, IN rabill_id INT, IN Contno INT,
+CREATE PROCEDURE HighriseContracting.sp_web_RABillBrowseSum(IN FromDate VARCHAR(30), IN ToDate VARCHAR(30), IN rabill_id INT, IN Contno INT,
   IN project_id INT, IN labour_no INT, IN WO_No INT, IN treeId VARCHAR(100), IN Is_Approved INT, IN Revision INT, IN Executed_by INT, IN GUID INT)
 BEGIN
   CALL HighriseContracting.RABill_Select(FromDate, ToDate, rabill_id, Contno, project_id, labour_no, WO_No, treeId, Is_Approved, Revision, Executed_by, '');
@@ -3636,7 +3637,7 @@ END //
 
 -- The work completions of the filtered RA bills (all rows; the page pages them) with their tax heads and amounts.
 DROP PROCEDURE IF EXISTS HighriseContracting.sp_web_GetRABill_Details //
-CREATE PROCEDURE HighriseContracting.sp_web_GetRABill_Details(IN FromDate DATETIME, IN ToDate DATETIME, IN RABill_No INT, IN Cont_No INT,
+CREATE PROCEDURE HighriseContracting.sp_web_GetRABill_Details(IN FromDate VARCHAR(30), IN ToDate VARCHAR(30), IN RABill_No INT, IN Cont_No INT,
   IN Proj_No INT, IN Labour_No INT, IN WO_No INT, IN TreeId VARCHAR(100), IN Revision INT, IN ExecBy INT)
 BEGIN
   CALL HighriseContracting.RABill_Select(FromDate, ToDate, RABill_No, Cont_No, Proj_No, Labour_No, WO_No, TreeId, 0, Revision, ExecBy, '');

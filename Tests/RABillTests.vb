@@ -153,6 +153,18 @@ Public Class RABillTests
     End Sub
 
     <Fact>
+    Public Sub Browse_WithBothDatesEmptied_ListsTheBillsOfAnyDateAndTheirCompletions()
+        Dim o As New Org()
+        o.SecondBill()
+        Dim list = o.Post("RABillBrowse.aspx", o.Site.GetPage("RABillBrowse.aspx"), New Dictionary(Of String, String) From {
+                          {C & "hdProjNo", CStr(o.ProjNo)}, {C & "txtFromDate", ""}, {C & "txtToDate", ""}, {C & "imgbtnRefresh", "Show"}})
+        Assert.Matches("lblRABillSummaryHeading""[^>]*>2<", list)
+        Assert.Matches("lblAmount""[^>]*>1950.00<", list)
+        Dim details = o.Post("RABillBrowse.aspx", list, New Dictionary(Of String, String), SiteClient.PostBackTarget(list, o.RowOf(list, o.Bill) & "lnkRABillNo"))
+        Assert.Contains(">Mason<", details)
+    End Sub
+
+    <Fact>
     Public Sub Browse_ApprovedOnly_ListsOneBill()
         Dim o As New Org()
         o.SecondBill()

@@ -246,7 +246,8 @@ Public Class ReportTests
         Scalar("UPDATE HighriseContracting..RABills SET `Date` = '2026-11-20', Tot_Amt = 1000 WHERE WO_No = @W;" &
                "INSERT INTO HighriseContracting..Cont_Voucher (CVoucher_Type, CVoucher_Date, Cont_No, Amount, Is_Approved, RABill_Id, Proj_no, WO_No) VALUES (7, '2026-11-25', @C, 400, 1, @B, @P, @W)",
                "@W", o.WoNo, "@C", o.ContNo, "@B", o.Bill1, "@P", o.ProjNo)
-        Dim args = Function(name As String, proj As Integer) "{""ReportName"":""" & name & """,""Category_Code"":"""",""ProjectName"":""Tower A"",""WO_No"":""" & o.WoNo & """,""ProjNo"":""" & proj & """,""Revision"":"""",""RA_billNo"":"""",""FromDate"":""01/11/2026"",""ToDate"":""31/12/2026"",""contno"":""0""}"
+        ' These reports show no work-order list: the page sends work order 0.
+        Dim args = Function(name As String, proj As Integer) "{""ReportName"":""" & name & """,""Category_Code"":"""",""ProjectName"":""Tower A"",""WO_No"":""0"",""ProjNo"":""" & proj & """,""Revision"":"""",""RA_billNo"":"""",""FromDate"":""01/11/2026"",""ToDate"":""31/12/2026"",""contno"":""0""}"
         For Each report In {"PaymentSummery", "PaymentDetail", "DateTracking", "AgingDetails", "AgingSummery"}
             Dim answer = o.Site.PostJson(Page & "excel", args(report, o.ProjNo))
             Assert.Contains("\""IsSuccess\"":true", answer)

@@ -262,7 +262,10 @@ Public Class WorkOrderTests
         Assert.Contains("27ABCDE", o.Site.PostJson(Page & "/GetState", "{""contractorid"":" & o.ContNo & "}"))
         Assert.Contains("Partnership 50/50", o.Site.PostJson(Page & "/GetTaxContractorWise", "{""contractorid"":" & o.ContNo & "}"))
         Assert.Contains("WO/" & o.ProjNo & "/1", o.Site.PostJson(Page & "/GetWOList", "{""PRojNo"":" & o.ProjNo & ",""contractorid"":" & o.ContNo & ",""WoType"":1}"))
-        Assert.Contains("\""Contractor_Id\"":" & o.ContNo, o.Site.PostJson(Page & "/GetWOListDetails", "{""Wo"":" & wo & "}"))
+        ' The order picked to revise: its header, shown in the page's fields (dates as the page's boxes take them).
+        Dim header = o.Site.PostJson(Page & "/GetWOListDetails", "{""Wo"":" & wo & "}")
+        Assert.Contains("\""Contractor_Id\"":" & o.ContNo, header)
+        Assert.Matches("\\""WO_SrNo\\"":\\""WO/" & o.ProjNo & "/1\\"".*\\""Wo_Date\\"":\\""\d\d/\d\d/\d{4}\\""", header)
     End Sub
 
     <Fact>

@@ -248,9 +248,11 @@ function RAReportWorkOrder() {
     ['ddlWORevNo', 'ddlRABillNo', 'ddlMWCBill'].forEach(function (id) { var list = Field(id); if (list) enable(list); });
 }
 function RAReportProjects() { return FieldValue('hrdPrint') in { DateTracking: 1, PaymentSummery: 1, PaymentDetail: 1, AgingDetails: 1, AgingSummery: 1 } ? FieldValue('hdMultiProj') : FieldValue('hdProjNo'); }
+// Excel and Print run the page's validators first (the dates), as a button's click would.
 function RAReportExcel() {
+    if (!Page_ClientValidate()) return false;
     if (!FieldValue('hrdPrint')) { MsgBox('error', 'Select a report'); return false; }
-    PageMethods.excel(FieldValue('hrdPrint'), RAChosen('ddlCategoryid', ','), FieldValue('hdProjName'), FieldValue('hdWONo'), RAReportProjects(), FieldValue('hdWORevision'),
+    PageMethods.excel(FieldValue('hrdPrint'), RAChosen('ddlCategoryid', ','), FieldValue('hdProjName'), FieldValue('hdWONo') || '0', RAReportProjects(), FieldValue('hdWORevision'),
         FieldValue('hdRabillNo'), FieldValue('txtFromDate'), FieldValue('txtToDate'), FieldValue('hdContractor'), function (r) { ExportExcelCodeBehind(JSON.parse(r)); });
     return false;
 }
@@ -266,6 +268,7 @@ function RAReportOpen(query) {
     });
 }
 function RAReportPrint() {
+    if (!Page_ClientValidate()) return false;
     var name = FieldValue('hrdPrint'), q = encodeURIComponent, proj = FieldValue('hdProjNo'), wo = FieldValue('hdWONo'), bill = FieldValue('hdRabillNo');
     var dates = '&FromDate=' + RAIsoDate(FieldValue('txtFromDate')) + '&ToDate=' + RAIsoDate(FieldValue('txtToDate'));
     var projects = FieldValue('hdMultiProj'), cont = parseInt(FieldValue('hdContractor'), 10) || 0;

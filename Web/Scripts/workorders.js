@@ -41,13 +41,30 @@ function RWOContractorLists() {
     ListFrom('RaiseWorkOrder.aspx/GetTaxContractorWise', { contractorid: cont }, 'ddlServiceTaxScheme', 'ServiceTax_Scheme', 'ServiceTax_Scheme_ID', 'hdTaxScheme');
     RWOWorkOrders();
 }
-// The contractor's orders of the project (of the type) to revise: the one picked goes to hdNewWoorder (-1: a new order).
+// The contractor's orders of the project (of the type) to revise: the one picked goes to hdNewWoorder (-1: a new order),
+// and its header (GetWOListDetails) into the page's fields for it.
 function RWOWorkOrders() {
     PageCall('RaiseWorkOrder.aspx/GetWOList', { PRojNo: +FieldValue('hdProjNo'), contractorid: +FieldValue('hdContractor'), WoType: +FieldValue('hdWOTYpe') }, function (d) {
         var list = FillList('ddlWO', d && d.Data ? d.Data : [], 'WO_SrNo', 'WO_No');
         if (!list) return;
         if (+FieldValue('hdNewWoorder') > 0) list.value = FieldValue('hdNewWoorder');
-        list.onchange = function () { SetField('hdNewWoorder', +list.value > 0 ? list.value : -1); };
+        list.onchange = function () {
+            SetField('hdNewWoorder', +list.value > 0 ? list.value : -1);
+            if (+list.value > 0) RWOShowOrder(+list.value);
+        };
+    });
+}
+function RWOShowOrder(wo) {
+    PageCall('RaiseWorkOrder.aspx/GetWOListDetails', { Wo: wo }, function (d) {
+        var h = d && d.Data && d.Data[0];
+        if (!h) return;
+        Field('lblWoNo').textContent = h.WO_SrNo;
+        SetField('txtWoDate', h.Wo_Date); SetField('txtValidTill', h.ValidTill_Date); SetField('txtWorkOrderTitle', h.WO_Title);
+        SetField('txtWCTTDSOnPer', h.WCT_On_Per);
+        [['ddlWoType', 'hdWOTYpe', h.wotype_id], ['ddlstateContractorwise', 'hdState', h.State_Id], ['ddlServiceTaxScheme', 'hdTaxScheme', h.ServiceTax_Scheme_ID],
+            ['ddlDeductTDS', 'hdTDS', h.TDS_Account], ['ddlWCTTDSAccount', 'hdWCTTDS', h.WCT_AC_No]].forEach(function (f) {
+            SetField(f[0], f[2] == null ? 0 : f[2]); SetField(f[1], f[2] == null ? 0 : f[2]);
+        });
     });
 }
 // A typed quantity that, with the task's earlier orders, passes its estimate is refused (CheckPreviousWO).
