@@ -63,7 +63,8 @@ function RWOShowOrder(wo) {
         SetField('txtWCTTDSOnPer', h.WCT_On_Per);
         [['ddlWoType', 'hdWOTYpe', h.wotype_id], ['ddlstateContractorwise', 'hdState', h.State_Id], ['ddlServiceTaxScheme', 'hdTaxScheme', h.ServiceTax_Scheme_ID],
             ['ddlDeductTDS', 'hdTDS', h.TDS_Account], ['ddlWCTTDSAccount', 'hdWCTTDS', h.WCT_AC_No]].forEach(function (f) {
-            SetField(f[0], f[2] == null ? 0 : f[2]); SetField(f[1], f[2] == null ? 0 : f[2]);
+            var value = f[2] == null ? 0 : f[2];
+            SetField(f[0], value); SetField(f[1], value);
         });
     });
 }
