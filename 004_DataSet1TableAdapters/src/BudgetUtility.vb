@@ -109,7 +109,7 @@ Public Class BudgetUtility
             Throw New Exception(dsResponse.ClientMessage)
         End If
 
-        Return dsResponse.IsSuccess
+        Return response
     End Function
 
     Private Shared Function ConverterBudgetConsume(EF_BudConsume As EF.BudgetConsumeRecovery) As BudgetService.BudgetConsumeRecovery
