@@ -47,8 +47,9 @@ Public Class Logger
                 strContent = HttpContext.Current.Session("username") & " : " & strContent
             End If
 
-            Dim TextLine As String = String.Format("{0:yyyy-MM-dd hh:mm:ss} __ {1}", Date.Now, strContent)
+            Dim TextLine As String = String.Format("{0:yyyy-MM-dd HH:mm:ss} __ {1}", Date.Now, strContent)
 
+            SyncLock (padlock)
             If Not (IO.File.Exists(strLogfilePath)) Then
                 Using sw As IO.StreamWriter = IO.File.CreateText(strLogfilePath)
                     sw.WriteLine(TextLine)
@@ -58,6 +59,7 @@ Public Class Logger
                     sw.WriteLine(TextLine)
                 End Using
             End If
+            End SyncLock
 
         End If
 
