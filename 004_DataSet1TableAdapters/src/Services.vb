@@ -40,9 +40,23 @@ End Class
 Public Class Services
 
     ''' <summary>
-    ''' Shared, so there is one value for the whole application domain, not one per user or request.
+    ''' Held in the current request's HttpContext.Items, so each request has its own value.
     ''' </summary>
-    Public Shared IsSessionExpire As Boolean
+    Public Shared Property IsSessionExpire As Boolean
+        Get
+            Dim ctx As HttpContext = HttpContext.Current
+            If ctx Is Nothing OrElse ctx.Items("Services.IsSessionExpire") Is Nothing Then
+                Return False
+            End If
+            Return CBool(ctx.Items("Services.IsSessionExpire"))
+        End Get
+        Set(ByVal value As Boolean)
+            Dim ctx As HttpContext = HttpContext.Current
+            If ctx IsNot Nothing Then
+                ctx.Items("Services.IsSessionExpire") = value
+            End If
+        End Set
+    End Property
 
     ''' <summary>
     ''' EventList is trimmed only as a whole before splitting. Entries are compared exactly and
