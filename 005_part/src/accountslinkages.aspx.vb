@@ -67,7 +67,7 @@ Partial Public Class AccountsLinkages
 
     Protected Sub ShowMessage(ByVal [Message] As String, ByVal MessageType As String)
         Dim ModuleName As String = System.Configuration.ConfigurationManager.AppSettings("ModuleName")
-        [Message] = [Message].Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        [Message] = [Message].Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim strScript As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, [Message], MessageType)
         Dim script As New StringBuilder()
         script.Append("<script language='javascript'>")

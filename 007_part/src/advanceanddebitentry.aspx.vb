@@ -140,7 +140,7 @@ Partial Public Class AdvanceandDebitEntry
 
     Protected Sub ShowMessage(Message As String, MessageType As String)
         Dim ModuleName As String = ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(vbNewLine, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbNewLine, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim alert As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim msgScript As New System.Text.StringBuilder
         msgScript.Append("<script language='javascript'>")

@@ -111,7 +111,7 @@ Partial Public Class Contractor
         ' Line breaks and single quotes are removed because the message is placed inside a
         ' single-quoted JavaScript string. A quote or newline left in would end that string early
         ' and break the alert script.
-        Message = Message.Replace(vbNewLine, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbNewLine, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         ' Doubled braces produce literal braces in String.Format. For example, ModuleName "X",
         ' message "Saved" and type "success" give swal({title:'X', text:'Saved', icon:'success'});
         Dim query As String = String.Format("swal({{title:'{0}', text:'{1}', icon:'{2}'}});", ModuleName, Message, MessageType)

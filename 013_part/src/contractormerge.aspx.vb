@@ -100,7 +100,7 @@ Public Class ContractorMerge
     Protected Sub ShowMessage(Message As String, MessageType As String)
         Dim strModuleName As String
         strModuleName = ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim alertMsg As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", strModuleName, Message, MessageType)
         Dim script As New StringBuilder()
         script.Append("<script language='javascript'>")

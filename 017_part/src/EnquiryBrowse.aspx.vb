@@ -70,7 +70,7 @@ Partial Class EnquiryBrowse
         Dim _ModuleName As String = System.Configuration.ConfigurationManager.AppSettings("ModuleName")
         ' Line breaks and single quotes are removed because the message is placed inside
         ' single-quoted JavaScript strings in the swal call.
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         ' Doubled braces are escapes for String.Format and come out as single braces in the
         ' script.
         Dim msghead As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", _ModuleName, Message, MessageType)

@@ -74,7 +74,7 @@ Partial Class EnquiryGeneration
         Dim ModuleName As String = ConfigurationManager.AppSettings("ModuleName")
         ' The message goes inside a single-quoted script string, so quotes and line breaks are
         ' removed to keep the literal intact.
-        Message = Message.Replace(System.Environment.NewLine, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(System.Environment.NewLine, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         ' Doubled braces are String.Format escapes for literal braces.
         Dim message1 As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim strScript As New System.Text.StringBuilder

@@ -323,7 +323,7 @@ Partial Class UserControls_GSTRegistration
     Protected Sub ShowMessage(strTitle As String, strMessagetype As String)
         ' The title goes inside a single-quoted JavaScript string, so single quotes and line
         ' breaks are removed to keep the literal closed.
-        strTitle = strTitle.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        strTitle = strTitle.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim strAlert = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", "", strTitle, strMessagetype)
         Dim Msgbuilder As New StringBuilder()
 

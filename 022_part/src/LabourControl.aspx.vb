@@ -82,7 +82,7 @@ Partial Public Class LabourControl
         Dim ModuleName As String = System.Configuration.ConfigurationManager.AppSettings("ModuleName")
         ' The message goes into a single-quoted JavaScript string, so quotes and line breaks are
         ' removed. "Can't save" is shown as "Cant save".
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
 
         Dim Script As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim sb As New System.Text.StringBuilder

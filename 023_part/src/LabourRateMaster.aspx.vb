@@ -246,7 +246,7 @@ Public Class LabourRateMaster
         Dim modulename As String = ConfigurationManager.AppSettings("ModuleName")
         ' The message is placed inside a single-quoted JavaScript string, so line breaks and
         ' single quotes are removed to keep the literal intact: "Can't save" becomes "Cant save".
-        Message = Message.Replace(vbNewLine, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbNewLine, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         ' Doubled braces are literal braces in String.Format; only {0} to {2} are placeholders.
         ' MessageType becomes the alert type, which is "error" or "success" on this page.
         Dim script As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", modulename, Message, MessageType)

@@ -124,7 +124,7 @@ Public Class LabourRequisitionBrowse
 
     Protected Sub ShowMessage(ByVal Message As String, ByVal MessageType As String)
         Dim ModuleName As String = System.Configuration.ConfigurationManager.AppSettings.Get("ModuleName")
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim script As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim sb As StringBuilder = New StringBuilder()
         sb.Append("<script language='javascript'>")

@@ -125,7 +125,7 @@ Partial Public Class PaymentScheduleTemplate
         Dim ModuleName As String = System.Configuration.ConfigurationManager.AppSettings("ModuleName")
         ' Line breaks and single quotes are removed because the message goes inside single-quoted
         ' script literals, and either would end the literal.
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim js As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim sb As New StringBuilder()
         sb.Append("<script language='javascript'>")

@@ -124,7 +124,7 @@ Public Class QuotationBrowse
         Dim ModuleName As String = ConfigurationManager.AppSettings("ModuleName")
         ' Line breaks and single quotes are stripped because the message is placed inside
         ' single-quoted JavaScript strings, where either would end the literal.
-        Message = Message.Replace(ControlChars.CrLf, String.Empty).Replace(ControlChars.Cr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(ControlChars.CrLf, String.Empty).Replace(ControlChars.Cr, String.Empty).Replace(ControlChars.Lf, String.Empty).Replace("'", String.Empty)
         Dim msg As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim msgString As New StringBuilder()
         msgString.Append("<script language='javascript'>")

@@ -124,7 +124,7 @@ Partial Public Class QuotationComparison
         Dim myPageTitle As String = System.Configuration.ConfigurationManager.AppSettings("ModuleName")
         ' Line breaks and single quotes are removed because the message is placed inside
         ' single-quoted JavaScript string literals.
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim text As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", myPageTitle, Message, MessageType)
         Dim sb As StringBuilder = New StringBuilder()
         sb.Append("<script language='javascript'>")

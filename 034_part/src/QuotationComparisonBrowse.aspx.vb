@@ -138,7 +138,7 @@ Public Class QuotationComparisonBrowse
         Dim modulename As String = ConfigurationManager.AppSettings("ModuleName")
         ' The message goes inside a single-quoted JavaScript string, so line breaks and single
         ' quotes are removed to keep the literal intact.
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim sweetAlertFunction As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", modulename, Message, MessageType)
         Dim cstext1 As New System.Text.StringBuilder
         cstext1.Append("<script language='javascript'>")

@@ -74,7 +74,7 @@ Partial Public Class RABillApprove
 #Region "Show Message"
     Protected Sub ShowMessage(ByVal Message As String, ByVal MessageType As String)
         Dim strModuleName As String = ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim strScript As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", strModuleName, Message, MessageType)
         Dim strScriptBuilder As StringBuilder = New StringBuilder
         strScriptBuilder.Append("<script language='javascript'>")

@@ -196,7 +196,7 @@ Partial Class RABillBrowse
     Protected Sub ShowMessage(ByVal Message As String, ByVal MessageType As String)
 
         Dim ModuleName As String = ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(ControlChars.NewLine, String.Empty).Replace(ControlChars.Cr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(ControlChars.NewLine, String.Empty).Replace(ControlChars.Cr, String.Empty).Replace(ControlChars.Lf, String.Empty).Replace("'", String.Empty)
 
         Dim strScript As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim objStringBuilder As New StringBuilder()

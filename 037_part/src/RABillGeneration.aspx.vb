@@ -108,7 +108,7 @@ Partial Class RABillGeneration
     ''' <remarks></remarks>
     Protected Sub ShowMessage(ByVal Message As String, ByVal MessageType As String)
         Dim strModuleName As String = System.Configuration.ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim msg As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", strModuleName, Message, MessageType)
 
         Dim strScript As New StringBuilder()

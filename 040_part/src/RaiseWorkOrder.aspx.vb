@@ -288,7 +288,7 @@ Public Class RaiseWorkOrder
     End Function
     Protected Sub ShowMessage(ByVal strTitle As String, ByVal strMessagetype As String)
         Dim ModuleName As String = ConfigurationManager.AppSettings.Item("ModuleName")
-        strTitle = strTitle.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        strTitle = strTitle.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
 
         Dim strCmdText As String
         strCmdText = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, strTitle, strMessagetype)

@@ -940,7 +940,7 @@ Partial Class ReportsbyCategory
 #Region "page Method"
     Protected Sub ShowMessage(ByVal Message As String, ByVal MessageType As String)
         Dim moduleName As String = ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
 
 
         Dim appAlertMsg As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", moduleName, Message, MessageType)

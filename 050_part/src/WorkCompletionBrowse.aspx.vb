@@ -374,7 +374,7 @@ Public Class WorkCompletionBrowse
     End Class
     Protected Sub ShowMessage(ByVal Message As String, ByVal MessageType As String)
         Dim ModuleName = ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(Chr(13) + Chr(10), String.Empty).Replace(Chr(13), String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(Chr(13) + Chr(10), String.Empty).Replace(Chr(13), String.Empty).Replace(Chr(10), String.Empty).Replace("'", String.Empty)
         Dim strAlert = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, Message, MessageType)
         Dim cleanupScript As StringBuilder = New StringBuilder()
         cleanupScript.Append("<script language='javascript'>")

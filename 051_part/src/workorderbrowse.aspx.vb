@@ -540,7 +540,7 @@ Partial Class WorkOrderBrowse
     End Sub
     Protected Sub ShowMessage(ByVal [Message] As String, ByVal MessageType As String)
         Dim ModuleName As String = ConfigurationManager.AppSettings("ModuleName")
-        [Message] = [Message].Replace(vbCrLf, [String].Empty).Replace(vbCr, [String].Empty).Replace("'", [String].Empty)
+        [Message] = [Message].Replace("\", "\\").Replace(vbCrLf, [String].Empty).Replace(vbCr, [String].Empty).Replace(vbLf, [String].Empty).Replace("'", [String].Empty)
         Dim cstext As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", ModuleName, [Message], MessageType)
         Dim sb As New StringBuilder()
         sb.Append("<script language='javascript'>")

@@ -55,7 +55,7 @@ Partial Public Class WOTaxEdit
     ''' <param name="MessageType">Type of message.[success/error]</param>
     Protected Sub ShowMessage(ByVal Message As String, ByVal MessageType As String)
         Dim strModuleName = System.Configuration.ConfigurationManager.AppSettings("ModuleName")
-        Message = Message.Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace("'", String.Empty)
+        Message = Message.Replace("\", "\\").Replace(vbCrLf, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace("'", String.Empty)
         Dim msg As String = String.Format("swal({{title:'{0}', text:'{1}', type:'{2}'}});", strModuleName, Message, MessageType)
         Dim sb As New System.Text.StringBuilder()
         sb.Append("<script language='javascript'>")
