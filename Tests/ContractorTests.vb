@@ -117,6 +117,7 @@ Public Class ContractorTests
         Assert.Contains(Alert("Contracter Saved Successfully!!!"), o.Post(form, fields))
         Assert.Equal("Neat work", CStr(Scalar("SELECT Description FROM HighriseContracting..Remark_Detail WHERE Ref_ID = @N AND Type = 7", "@N", no)))
         Assert.Contains(Alert("Record could not save.Change Organization Type"), o.Post(form, ContractorForm("Alpha Builders", orgType:="3")))
+        Assert.Equal(2, CInt(Scalar("SELECT Organization_Type_ID FROM HighriseContracting..Contractor WHERE contno = @N", "@N", no)))
     End Sub
 
     <Fact>

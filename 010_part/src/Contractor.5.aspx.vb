@@ -102,6 +102,10 @@ Partial Public Class Contractor
             objContractorBO.BOCW = txtBOCWRegNo.Text
             objContractorBO.Web = 1
             objContractorBO.Status_Remarks = txtStatusRemark.Text.Trim()
+            If ddlOrgType.SelectedValue > 0 And hdisConfirm.Value = False Then
+                ShowMessage("Record could not save.Change Organization Type", "error")
+                Exit Sub
+            End If
             ' The returned number goes into hdContractorNo, and every later step keys off it. A
             ' value of 0 or less skips the group link, the service tax update and the success
             ' refresh.
@@ -109,9 +113,6 @@ Partial Public Class Contractor
             If ddlOrgType.SelectedValue > 0 And hdContractorNo.Value > 0 Then
                 Dim intgetGroupid As Integer = 0
                 intgetGroupid = objContractorDL.InsertUpdateGroup(hdContractorNo.Value, ddlGroupName.SelectedValue, Session("username"))
-                ' The contractor row and its group link are already written by this point. Leaving
-                ' here skips the service tax update, category and remark saving, and the screen
-                ' refresh.
                 If hdisConfirm.Value = False Then
                     ShowMessage("Record could not save.Change Organization Type", "error")
                     Exit Sub
