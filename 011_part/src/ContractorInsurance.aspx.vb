@@ -299,10 +299,10 @@ Partial Class ContractorInsurance
                     If ddlPringPolicystatus.SelectedValue = -1 Then
                     Else
                         If ddlPringPolicystatus.SelectedValue = 0 Then
-                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False " & " " & "And" & " " & "{Insurance_Details.Policy_End}  LES  date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
+                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False " & " " & "And" & " " & "{Insurance_Details.Policy_End}  GS  date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
                         End If
                         If ddlPringPolicystatus.SelectedValue = 1 Then
-                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False" & " " & "And {Insurance_Details.Policy_End} GS date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
+                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False" & " " & "And {Insurance_Details.Policy_End} LES date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
                         End If
                         If ddlPringPolicystatus.SelectedValue = 2 Then
                             sqlQueryStringVal = sqlQueryStringVal & " And IsNull({Insurance_Details.Policy_End})  EQ  True"
@@ -363,10 +363,10 @@ Partial Class ContractorInsurance
                     If ddlPringPolicystatus.SelectedValue = -1 Then
                     Else
                         If ddlPringPolicystatus.SelectedValue = 0 Then
-                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False " & " " & "And" & " " & "{Insurance_Details.Policy_End} LES  date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
+                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False " & " " & "And" & " " & "{Insurance_Details.Policy_End} GS  date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
                         End If
                         If ddlPringPolicystatus.SelectedValue = 1 Then
-                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False" & " " & "And {Insurance_Details.Policy_End}  GS date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
+                            sqlQueryStringVal = sqlQueryStringVal & "And IsNull({Insurance_Details.Policy_End})  EQ  False" & " " & "And {Insurance_Details.Policy_End}  LES date(" & Now.Date.Year & "," & Now.Date.Month & "," & Now.Date.Day & ")"
                         End If
                         If ddlPringPolicystatus.SelectedValue = 2 Then
                             sqlQueryStringVal = sqlQueryStringVal & " And IsNull({Insurance_Details.Policy_End})  EQ  True"
