@@ -49,9 +49,11 @@ Partial Public Class ContractorListReport
             dr.Value = 0
             dr.Text = "Select Library"
             ddlLibrary.Items.Insert(0, dr)
-            ' SelectedValue throws ArgumentOutOfRangeException if no item has this value. The
-            ' Catch below then reports it.
-            ddlLibrary.SelectedValue = 64
+            ' SelectedValue throws ArgumentOutOfRangeException if no item has this value, so it
+            ' is set only when library 64 is in the list.
+            If ddlLibrary.Items.FindByValue("64") IsNot Nothing Then
+                ddlLibrary.SelectedValue = 64
+            End If
 
             btn.Visible = True
 
