@@ -55,7 +55,6 @@ Public Partial Class _Default
                 Session("CompName") = myip
                 DBConnectionDL.SetConnectionString = ConfigurationManager.ConnectionStrings("HighriseContractingWebConnectionString").ToString()
                 Session("mnuName") = "Contractors"
-                FormsAuthentication.SetAuthCookie(Session("RoleId"), True)
                 FormsAuthentication.SetAuthCookie(Session("username"), True)
 
                 'Doing similar to authentication service
@@ -157,6 +156,9 @@ Public Partial Class _Default
             Dim memberShipBL As New LicenseSubscriptionBL()
             Dim _applicationName As String = "/"
 
+            If Session("username") Is Nothing Then
+                Exit Sub
+            End If
             Dim _UserName As String = Session("username").ToString()
             Dim _IsLockedOut As Boolean = True
             Dim _MaxInvalidPasswordAttempts As Integer = Convert.ToInt32(System.Configuration.ConfigurationManager.AppSettings("MaxInvalidPasswordAttempts"))
