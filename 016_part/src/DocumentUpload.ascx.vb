@@ -59,6 +59,7 @@ Public Partial Class DocumentUpload
         End Get
         Set(ByVal value As String)
             ViewState("DocFilePath") = value
+            hdDocFilePath.Value = value
         End Set
     End Property
     Private Sub DownloadFile(ByVal Filename As String)
@@ -70,7 +71,7 @@ Public Partial Class DocumentUpload
             ds = doc_service.GetDocumentPath(DocTypeID, SessionManager.GUID)
 
 
-            Dim strFileName As String = ds.Tables(0).Rows(0).Item(2).ToString().Trim + Filename.Trim()
+            Dim strFileName As String = System.IO.Path.Combine(ds.Tables(0).Rows(0).Item(2).ToString().Trim, Filename.Trim())
             Dim fi As New System.IO.FileInfo(strFileName)
             Dim fs As FileStream
 
@@ -231,7 +232,7 @@ Public Partial Class DocumentUpload
                 lblErrorMessage.Visible = False
                 lblErrorMessage.InnerText = ""
 
-                My.Computer.FileSystem.RenameFile(GetDocumentFolder() + strFileName.Trim, strNewFileName)
+                My.Computer.FileSystem.RenameFile(System.IO.Path.Combine(GetDocumentFolder(), strFileName.Trim), strNewFileName)
             End If
 
             lstParams.Add(0)
@@ -262,7 +263,7 @@ Public Partial Class DocumentUpload
     Private Sub ExceptionHandler(ByVal ex As Exception, Optional ByVal strAdditionalInfo As String = "")
         Try
             lblErrorMessage.Visible = True
-
+            lblErrorMessage.InnerText = Services.ErrorHandlingService(ex, strAdditionalInfo)
 
         Catch exHandler As Exception
             Response.Write("<h1 style=""font-family: Arial, Helvetica, sans-serif; font-size: 14px; font-weight: bold; color: #FF0000"">Error in Application</h1> <br />" & exHandler.ToString())
@@ -286,7 +287,7 @@ Public Partial Class DocumentUpload
             Dim myFile As HttpPostedFile = objHttpFileCollection(0)
             Try
                 If (myFile.ContentLength > 0) Then
-                    If CheckFileExist(System.IO.Path.GetFileName(myFile.FileName)) = True Then
+                    If CheckFileExist((DocRefID() & "_" & DocType.ToString().Trim() & "_" & System.IO.Path.GetFileName(myFile.FileName).Trim()).Replace(",", " ")) = True Then
                         lblErrorMessage.Visible = True
                         lblErrorMessage.InnerText = "File Already Exist"
                         Exit Sub
@@ -408,7 +409,7 @@ Public Partial Class DocumentUpload
             sb = New StringBuilder()
             sb.Append("javascript:")
             sb.Append(" return ReturnDocuments(")
-            sb.Append("1:" & "'" & strFileName & "'")
+            sb.Append("1," & "'" & strFileName & "'")
             sb.Append(");")
             lnkbtnDownload.Attributes.Add("onclick", sb.ToString())
         End If
