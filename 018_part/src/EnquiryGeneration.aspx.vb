@@ -83,7 +83,7 @@ Partial Class EnquiryGeneration
         strScript.Append(message1)
         strScript.Append("</script>")
         ' False because the script tags are already added above.
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", strScript.ToString, False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", strScript.ToString, False)
     End Sub
     Protected Sub BindGrid()
         Dim datasetResult As DataSet
@@ -178,8 +178,8 @@ Partial Class EnquiryGeneration
     End Sub
     Protected Sub imgBtnLoadData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgBtnLoadData.Click
         Try
-            Me.BindGrid()
             GridViewPager.PagerCurrentPage = Me.GridViewPager.FirstPage
+            Me.BindGrid()
             GridViewPager.PopulatePager(Me.GridViewPager.PagerCurrentPage)
 
         Catch ex As Exception
