@@ -146,8 +146,7 @@ Partial Class UserControls_GSTRegistration
         Dim objdl As New DataAccessLayer.ContractorDL()
         Dim dt = New DataTable()
         Dim ds As New DataSet
-        ' Index 0 is the "Select" item, so nothing is fetched for it. The loop below then runs
-        ' over whatever rows the grid already holds.
+        ' Index 0 is the "Select" item, so nothing is fetched for it and the grid is emptied.
         If ddlSearchDropDown.SelectedIndex > 0 Then
             dt = objdl.GetDataGSTRegister(Val(ddlSearchDropDown.SelectedValue), 2)
             dt.TableName = "StatewiseReg"
@@ -156,6 +155,9 @@ Partial Class UserControls_GSTRegistration
             gvGstRegister.DataSource = dt
             gvGstRegister.DataBind()
             gvGstRegister.HeaderRow.TableSection = TableRowSection.TableHeader
+        Else
+            gvGstRegister.DataSource = Nothing
+            gvGstRegister.DataBind()
         End If
 
 
@@ -223,7 +225,7 @@ Partial Class UserControls_GSTRegistration
 
                 cbComposite.Checked = False
 
-            ElseIf hdfRegistered.Value = "1" Then
+            ElseIf hdfComposit.Value = "1" Then
 
                 cbComposite.Checked = True
 
