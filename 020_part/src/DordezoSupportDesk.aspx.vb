@@ -49,13 +49,16 @@ Partial Class DordezoSupportDesk
         ' ToString or CBool throws before any message is shown.
         If CBool(System.Configuration.ConfigurationManager.AppSettings.Item("ErrorLogInfo").ToString()) Then
             ' vbNullString is Nothing, so this only checks that the session key exists. An empty
-            ' string still sends an email.
+            ' string passes too.
             If System.Web.HttpContext.Current.Session("ErrorMessage") IsNot vbNullString Then
                 lbllblErrorMessge.Text = System.Web.HttpContext.Current.Session("ErrorMessage")
 
-                ' Load runs before the click handler on a postback, so pressing the login link
-                ' sends this email again while ErrorMessage stays in the session.
-                sendEmail(lbllblErrorMessge.Text, System.Configuration.ConfigurationManager.AppSettings("ModuleName"), SessionManager.BuildVersion, System.Web.HttpContext.Current.Session("UserName"), ip)
+                ' Load runs again on a refresh and before the click handler on a postback, so the
+                ' mailed message is kept in the session and the same message is mailed only once.
+                If System.Web.HttpContext.Current.Session("ErrorMessageMailed") <> lbllblErrorMessge.Text Then
+                    sendEmail(lbllblErrorMessge.Text, System.Configuration.ConfigurationManager.AppSettings("ModuleName"), SessionManager.BuildVersion, System.Web.HttpContext.Current.Session("UserName"), ip)
+                    System.Web.HttpContext.Current.Session("ErrorMessageMailed") = lbllblErrorMessge.Text
+                End If
             End If
 
         End If
@@ -111,7 +114,7 @@ Partial Class DordezoSupportDesk
 
                         ' This is fixed to "Network", so only the last branch below ever applies.
                         Dim deliveryMethod As String = "Network"
-                        Dim client As New System.Net.Mail.SmtpClient
+                        Using client As New System.Net.Mail.SmtpClient
 
                         client.UseDefaultCredentials = False
                         client.EnableSsl = False
@@ -130,6 +133,7 @@ Partial Class DordezoSupportDesk
                             client.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
                         End If
                         client.Send(mail)
+                        End Using
                     End Using
                 End If
 
