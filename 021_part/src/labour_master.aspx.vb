@@ -227,6 +227,7 @@ Public Class labour_master
             ddlstatus.SelectedValue = objlabourmaster.Status
             ddlLeavingReasons.SelectedValue = objlabourmaster.LeavingReasonID
             txtJoiningDate.Text = objlabourmaster.JoiningDate
+            txtleaveingdate.Text = objlabourmaster.LeavingDate
             txtfathername.Text = objlabourmaster.FatherName
             txtmothername.Text = objlabourmaster.MotherName
             txtmobile1.Text = objlabourmaster.Mobile1
@@ -378,7 +379,7 @@ Public Class labour_master
             ddlBloodGroup.DataTextField = "Blood_Group"
             ddlBloodGroup.DataValueField = "Blood_Group"
             ddlBloodGroup.DataBind()
-            ddlBloodGroup.Items.Insert(0, New ListItem("--Select--"))
+            ddlBloodGroup.Items.Insert(0, New ListItem("--Select--", ""))
             ddlBloodGroup.SelectedIndex = 0
         Catch ex As Exception
             Dim strBuilder As System.Text.StringBuilder = New System.Text.StringBuilder()
@@ -1425,7 +1426,7 @@ Public Class labour_master
             Return "{""Result"":""Success""}"
 
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + Newtonsoft.Json.JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
 
