@@ -73,7 +73,7 @@ Partial Public Class AccountsLinkages
         script.Append("<script language='javascript'>")
         script.Append(strScript)
         script.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", script.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", script.ToString(), False)
 
     End Sub
 

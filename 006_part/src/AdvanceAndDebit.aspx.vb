@@ -164,7 +164,7 @@ Partial Class AdvanceAndDebit
         sb.Append("<script language='javascript'>")
         sb.Append(script)
         sb.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", sb.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", sb.ToString(), False)
     End Sub
     Private Sub BindGrid()
         Try

@@ -146,7 +146,7 @@ Partial Public Class AdvanceandDebitEntry
         msgScript.Append("<script language='javascript'>")
         msgScript.Append(alert)
         msgScript.Append("</script>")
-        ScriptManager.RegisterStartupScript(Page, Me.GetType, "ajax", msgScript.ToString, False)
+        ScriptManager.RegisterStartupScript(Page, Me.GetType, "showMessage", msgScript.ToString, False)
     End Sub
 
     Private Sub FillExecby()

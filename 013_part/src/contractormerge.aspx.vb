@@ -106,7 +106,7 @@ Public Class ContractorMerge
         script.Append("<script language='javascript'>")
         script.Append(alertMsg)
         script.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "ajax", script.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "showMessage", script.ToString(), False)
     End Sub
 
 End Class

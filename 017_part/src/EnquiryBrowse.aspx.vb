@@ -78,7 +78,7 @@ Partial Class EnquiryBrowse
         msgBuilder.Append("<script language='javascript'>")
         msgBuilder.Append(msghead)
         msgBuilder.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", msgBuilder.ToString, False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", msgBuilder.ToString, False)
     End Sub
 
 

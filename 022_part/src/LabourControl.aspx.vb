@@ -90,7 +90,7 @@ Partial Public Class LabourControl
         sb.Append(Script)
         sb.Append("</script>")
         ' The script tags are written above, so automatic tag wrapping is turned off.
-        ScriptManager.RegisterStartupScript(Page, Me.GetType(), "ajax", sb.ToString, False)
+        ScriptManager.RegisterStartupScript(Page, Me.GetType(), "showMessage", sb.ToString, False)
     End Sub
 #End Region
 #Region "Bind Labour"

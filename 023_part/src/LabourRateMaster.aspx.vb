@@ -253,7 +253,7 @@ Public Class LabourRateMaster
         Dim sScript As New StringBuilder
         sScript.Append("<script language='javascript'>" & script & "</script>")
         ' addScriptTags is False because the script tags are added by hand above.
-        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "ajax", sScript.ToString, False)
+        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "showMessage", sScript.ToString, False)
     End Sub
 
     Private Sub BindGrid()

@@ -79,7 +79,7 @@ Partial Class LabourRequisition
         sb.Append("<script language='javascript'>")
         sb.Append(msg)
         sb.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", sb.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", sb.ToString(), False)
     End Sub
     Public Sub Bindgrid()
         Try

@@ -130,7 +130,7 @@ Public Class LabourRequisitionBrowse
         sb.Append("<script language='javascript'>")
         sb.Append(script)
         sb.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType, "ajax", sb.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType, "showMessage", sb.ToString(), False)
     End Sub
 
     Sub BindGrid()

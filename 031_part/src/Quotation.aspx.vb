@@ -189,7 +189,7 @@ Public Class Quotation
         strScript.Append("<script language='javascript'>")
         strScript.Append(script)
         strScript.Append("<" + "/script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", strScript.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", strScript.ToString(), False)
     End Sub
     Protected Sub TaxAndPaymentSchedule()
         Try

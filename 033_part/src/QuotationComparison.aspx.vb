@@ -130,7 +130,7 @@ Partial Public Class QuotationComparison
         sb.Append("<script language='javascript'>")
         sb.Append(text)
         sb.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType, "ajax", sb.ToString, False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType, "showMessage", sb.ToString, False)
     End Sub
 
 

@@ -144,9 +144,7 @@ Public Class QuotationComparisonBrowse
         cstext1.Append("<script language='javascript'>")
         cstext1.Append(sweetAlertFunction)
         cstext1.Append("</" & "script>")
-        ' This shares the key "ajax" with the Page_PreRender registration. ScriptManager keeps
-        ' only the first script registered under a given type and key in a request.
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", cstext1.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", cstext1.ToString(), False)
     End Sub
 #End Region
 

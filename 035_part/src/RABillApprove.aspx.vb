@@ -80,7 +80,7 @@ Partial Public Class RABillApprove
         strScriptBuilder.Append("<script language='javascript'>")
         strScriptBuilder.Append(strScript)
         strScriptBuilder.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", strScriptBuilder.ToString, False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", strScriptBuilder.ToString, False)
     End Sub
 #End Region
 

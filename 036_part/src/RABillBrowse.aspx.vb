@@ -203,7 +203,7 @@ Partial Class RABillBrowse
         objStringBuilder.Append("<script language='javascript'>")
         objStringBuilder.Append(strScript)
         objStringBuilder.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", objStringBuilder.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", objStringBuilder.ToString(), False)
     End Sub
 
 

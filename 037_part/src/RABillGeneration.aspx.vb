@@ -117,7 +117,7 @@ Partial Class RABillGeneration
         strScript.Append(msg)
         strScript.Append("</script>")
 
-        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "ajax", strScript.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "showMessage", strScript.ToString(), False)
     End Sub
 
 #End Region 'Functions

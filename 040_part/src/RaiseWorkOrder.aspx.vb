@@ -297,7 +297,7 @@ Public Class RaiseWorkOrder
         stb.Append("<script language='javascript'>")
         stb.Append(strCmdText)
         stb.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", stb.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", stb.ToString(), False)
     End Sub
     Private Sub BindGridView()
         Try

@@ -380,7 +380,7 @@ Public Class WorkCompletionBrowse
         cleanupScript.Append("<script language='javascript'>")
         cleanupScript.Append(strAlert)
         cleanupScript.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ajax", cleanupScript.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "showMessage", cleanupScript.ToString(), False)
     End Sub
     Private Sub ExceptionHandler(ex As Exception, strAdditionalInfo As String)
         Try

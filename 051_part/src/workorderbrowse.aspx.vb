@@ -546,7 +546,7 @@ Partial Class WorkOrderBrowse
         sb.Append("<script language='javascript'>")
         sb.Append(cstext)
         sb.Append("</script>")
-        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "ajax", sb.ToString(), False)
+        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "showMessage", sb.ToString(), False)
     End Sub
     Private Sub BindGrid()
         Try

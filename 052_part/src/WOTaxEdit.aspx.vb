@@ -61,7 +61,7 @@ Partial Public Class WOTaxEdit
         sb.Append("<script language='javascript'>")
         sb.Append(msg)
         sb.Append("</script>")
-        ScriptManager.RegisterStartupScript(Page, Me.GetType(), "ajax", sb.ToString(), False)
+        ScriptManager.RegisterStartupScript(Page, Me.GetType(), "showMessage", sb.ToString(), False)
     End Sub
 
 
