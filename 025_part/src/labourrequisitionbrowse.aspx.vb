@@ -331,8 +331,8 @@ Public Class LabourRequisitionBrowse
 
     Protected Sub imgBtnLoadData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgBtnLoadData.Click
         Try
-            Me.BindGrid()
             GridViewPager.PagerCurrentPage = GridViewPager.FirstPage
+            Me.BindGrid()
             GridViewPager.PopulatePager(GridViewPager.PagerCurrentPage)
 
         Catch ex As Exception

@@ -254,9 +254,9 @@ Public Class Quotation
     End Sub
     Protected Sub imgBtnLoadData_Click(sender As Object, e As EventArgs) Handles imgBtnLoadData.Click
         Try
+            GridViewPager.PagerCurrentPage = GridViewPager.FirstPage
             BindGrid()
             pnlFloatTo.Visible = False
-            GridViewPager.PagerCurrentPage = GridViewPager.FirstPage
             GridViewPager.PopulatePager(GridViewPager.PagerCurrentPage)
         Catch ex As Exception
             Dim strbuilder As New StringBuilder

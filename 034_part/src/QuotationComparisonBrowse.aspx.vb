@@ -219,10 +219,10 @@ Public Class QuotationComparisonBrowse
     Protected Sub imgBtnLoadData_Click(ByVal sender As Object, ByVal e As EventArgs) Handles imgBtnLoadData.Click
 
         Try
-            BindGrid()
-            ' The grid binds first, then the pager is moved back to the first page and its links
-            ' are rebuilt.
+            ' The pager is moved back to the first page before the grid binds, and its links
+            ' are rebuilt after.
             GridViewPager.PagerCurrentPage = GridViewPager.FirstPage
+            BindGrid()
             GridViewPager.PopulatePager(GridViewPager.PagerCurrentPage)
         Catch ex As Exception
             Dim strbExcMessage As New System.Text.StringBuilder
