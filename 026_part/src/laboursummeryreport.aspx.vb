@@ -45,6 +45,8 @@ Partial Class LabourSummeryReport
             If SearchPopupProject.SelectedValue > 0 And SearchPopWorkOrder.SelectedValue > 0 Then
                 Dim objDs As DataTable
                 Dim objDs1 As DataTable
+                ddlWORevNo.Items.Clear()
+                ddlRABillNo.Items.Clear()
                 objDs = objRABillDL.GetWORevisionNo(SearchPopupProject.SelectedValue, SearchPopWorkOrder.SelectedValue)
                 If objDs IsNot Nothing Then
                     If objDs.Rows.Count > 0 Then
@@ -231,7 +233,7 @@ Partial Class LabourSummeryReport
 
             If rdbtnlst.SelectedValue = 0 Then  'WOWise
                 SelectionFormula = "{Wo_header.WO_NO}=" & Val(SearchPopWorkOrder.SelectedValue) & " and {Wo_header.project_ID}=" & Val(SearchPopupProject.SelectedValue) & ""
-                If ddlWORevNo.Text <> "" Then
+                If ddlWORevNo.SelectedIndex > 0 Then
                     SelectionFormula = SelectionFormula & " and {WO_Detail.Revision} = " & Val(ddlWORevNo.SelectedValue)
                 End If
                 Dim myScript1 As String = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?" & "FileName=WOWise&SelectionFormulas=" & Server.UrlEncode(SelectionFormula.ToString()) & "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');</script>"
