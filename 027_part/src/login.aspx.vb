@@ -342,10 +342,14 @@ Partial Class Login
 
                     hdMachineName.Value = DetermineCompName(selfNetAddress)
                 Else
-                    compName = Dns.GetHostEntry(Request.ServerVariables("REMOTE_ADDR")).HostName
+                    Try
+                        compName = Dns.GetHostEntry(Request.ServerVariables("REMOTE_ADDR")).HostName
+                    Catch ex As Sockets.SocketException
+                        compName = String.Empty
+                    End Try
                     Dim host = compName.ToString.Split(".").ToList()
 
-                    hdMachineName.Value = host.First
+                    hdMachineName.Value = If(compName = String.Empty, Request.UserHostAddress, host.First)
                     hdIP.Value = Request.UserHostAddress
 
                 End If
