@@ -352,7 +352,8 @@ NextDR:
             End Try
 
         Catch ex As Exception
-
+            Dim strAdditionalInfo As New StringBuilder
+            ExceptionHandler(ex, strAdditionalInfo.ToString)
         End Try
 
 
