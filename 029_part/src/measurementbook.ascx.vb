@@ -256,7 +256,7 @@ Partial Class UserControls_MeasurementBook
         dt = New DataTable
         Dim obj As New WorkCompletionBL
         dt = obj.GetTaskMeasurements(HdRowID.Value)
-        Dim totalSum As Integer = 0
+        Dim totalSum As Decimal = 0
         For Each row As DataRow In dt.Rows
             totalSum += row("Qty")
         Next
@@ -363,7 +363,11 @@ Partial Class UserControls_MeasurementBook
             gvDocument.EditIndex = -1
 
             'Bring edit row back to Normal Grid Display
-            BindGrid()
+            Dim dt As DataTable = MakeMeasurementBook()
+            CalculateMB(dt)
+            dt = AddRowToGrid(dt)
+            gvDocument.DataSource = dt
+            gvDocument.DataBind()
             'We need to maintain state of user controls
             RaiseEvent MaintainControlState()
 
