@@ -206,7 +206,7 @@ Public Class QuotationBrowse
             If dsQuoteDetails.Tables(0).Rows.Count > 0 Then
                 Dim dtpage As DataTable = (From MyTable In dsQuoteDetails.Tables(0)
                                         Select MyTable
-                                    Skip pageIndex * GridViewPager.PagerDataContainerSize Take GridViewPager.PagerDataContainerSize).CopyToDataTable
+                                    Take GridViewPager.PagerDataContainerSize).CopyToDataTable
 
                 gvQuotation.DataSource = dsQuoteDetails.Tables(0)
                 gvQuotation.DataBind()
@@ -373,12 +373,13 @@ Public Class QuotationBrowse
                 HttpContext.Current.Response.Write("</B>")
                 HttpContext.Current.Response.Write("</Td>")
             Next
-            HttpContext.Current.Response.Write("<TR>")
+            HttpContext.Current.Response.Write("</TR>")
 
             'Add the data rows.
 
             For Each row As DataRow In dt.Rows
                 colValue = ""
+                HttpContext.Current.Response.Write("<TR>")
                 For i As Integer = 0 To dt.Columns.Count - 1
                     HttpContext.Current.Response.Write("<Td>")
                     Response.Write(colValue + HttpUtility.HtmlEncode(Convert.ToString(row(i))))
