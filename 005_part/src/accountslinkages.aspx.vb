@@ -97,7 +97,7 @@ Partial Public Class AccountsLinkages
             strSuccess = _ACCLinkBeal.ACNTLINKInertUpdate(AccLinkDet)
             str = "{""Result"":""Success""}"
         Catch ex As Exception
-            str = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            str = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
         Return str
     End Function
@@ -114,7 +114,7 @@ Partial Public Class AccountsLinkages
             str = "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dt) & "}"
 
         Catch ex As Exception
-            str = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            str = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
         Return str
     End Function
@@ -130,7 +130,7 @@ Partial Public Class AccountsLinkages
             str = "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dt) & "}"
 
         Catch ex As Exception
-            str = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            str = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
         Return str
     End Function
@@ -165,7 +165,7 @@ Partial Public Class AccountsLinkages
             End If
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dt) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -192,7 +192,7 @@ Partial Public Class AccountsLinkages
             End If
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(ds.Tables(0)) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -222,7 +222,7 @@ Partial Public Class AccountsLinkages
             End If
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dt) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -253,7 +253,7 @@ Partial Public Class AccountsLinkages
             End If
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(ds.Tables(0)) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -285,7 +285,7 @@ Partial Public Class AccountsLinkages
             End If
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dt) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -316,7 +316,7 @@ Partial Public Class AccountsLinkages
             End If
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(ds.Tables(0)) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -342,7 +342,7 @@ Partial Public Class AccountsLinkages
             End If
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dt) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 #End Region

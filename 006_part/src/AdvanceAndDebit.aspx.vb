@@ -80,7 +80,7 @@ Partial Class AdvanceAndDebit
             Dim dttypeList As DataTable = objAdvanceAndDebitDL.LoadDebitCreditType(Option_Id)
             response = "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dttypeList) & "}"
         Catch ex As Exception
-            response = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            response = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
 
         Return response

@@ -59,7 +59,7 @@ Partial Public Class AdvanceandDebitEntry
             Dim dtdebit As DataTable = oAdvDL.GetAccountSDetailFromProject(ProjNo)
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtdebit) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -73,7 +73,7 @@ Partial Public Class AdvanceandDebitEntry
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtracheck) + "}"
 
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -85,7 +85,7 @@ Partial Public Class AdvanceandDebitEntry
             oWOH.Refresh()
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(oWOH.WOTYPE) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -100,7 +100,7 @@ Partial Public Class AdvanceandDebitEntry
 
             Return StrResult
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 #End Region

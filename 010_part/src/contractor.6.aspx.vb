@@ -443,7 +443,7 @@ jHeaderRow.css('top', gridview_header_top_position + 'px');
             objNewBridgeDL.InsertUpdateGSTReg(objGst1)
             Return "{""Result"":""Success""}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & Newtonsoft.Json.JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
     <WebMethod()>

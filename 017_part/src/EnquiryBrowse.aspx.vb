@@ -125,7 +125,7 @@ Partial Class EnquiryBrowse
             ' first table as an array of row objects.
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dsData.Tables(0)) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -155,7 +155,7 @@ Partial Class EnquiryBrowse
 
 
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 

@@ -200,7 +200,7 @@ Public Class LabourRateMaster
             ' "Error" with ErrorDesc. Json.NET writes the DataTable as an array of row objects.
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtblLabourCategoryList) + "}"
         Catch exp As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + exp.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(exp.Message) + "}"
         End Try
     End Function
 
@@ -213,7 +213,7 @@ Public Class LabourRateMaster
             dtblLabourCategoryList = objLabourRateMaster.GetUnitDetailsLabourwise(Val(LabourId))
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtblLabourCategoryList) + "}"
         Catch exp As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + exp.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(exp.Message) + "}"
         End Try
     End Function
 
@@ -225,7 +225,7 @@ Public Class LabourRateMaster
             Dim Output() As Double = oblrateMasterDL.GetTaxCalculations(Convert.ToInt32(TaxId), Convert.ToDouble(rate))
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(Output) + "}"
         Catch exp As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + exp.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(exp.Message) + "}"
         End Try
     End Function
     <WebMethod()> _
@@ -238,7 +238,7 @@ Public Class LabourRateMaster
             Dim output As DataTable = oblrateMasterDL.GetTaxSchemeIdWise(Convert.ToInt32(TaxId))
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(output) + "}"
         Catch exp As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + exp.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(exp.Message) + "}"
         End Try
     End Function
 

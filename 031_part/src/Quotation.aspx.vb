@@ -482,7 +482,7 @@ Public Class Quotation
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(Ds.Tables(0)) + "}"
         Catch ex As Exception
 
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 End Class

@@ -70,7 +70,7 @@ Partial Public Class QuotationComparison
             ' rows of the first table.
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(Result.Tables(0)) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json)>
@@ -96,7 +96,7 @@ Partial Public Class QuotationComparison
 
 
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
     Private Sub ExceptionHandler(ByVal ex As Exception, ByVal strAdditionalInfo As String)

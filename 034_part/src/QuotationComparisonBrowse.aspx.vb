@@ -374,7 +374,7 @@ Public Class QuotationComparisonBrowse
                 Return "{""Result"":""" & "Success" & """,""Code"":""" & "0" & """,""Data"":" & """" & String.Empty & """}"
             End If
         Catch ex As Exception
-            Return "{""Result"":""" & "Error" & """,""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""" & "Error" & """,""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 

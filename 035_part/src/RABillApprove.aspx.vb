@@ -54,7 +54,7 @@ Partial Public Class RABillApprove
             dtWorkOrder = SearchBL.GetWorkOrderListFromWODetailUC(0, 0, projNo, "", SessionManager.GUID)
             Return "{""Result"":""Success"",""Data"":" + Newtonsoft.Json.JsonConvert.SerializeObject(dtWorkOrder.Tables(0)) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + Newtonsoft.Json.JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -67,7 +67,7 @@ Partial Public Class RABillApprove
             dtTable = RABill.GetWONOAndRABillNO(projNo, WONo, Checked)
             Return "{""Result"":""Success"",""Data"":" + Newtonsoft.Json.JsonConvert.SerializeObject(dtTable) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + Newtonsoft.Json.JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 #End Region

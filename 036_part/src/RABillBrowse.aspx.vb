@@ -68,7 +68,7 @@ Partial Class RABillBrowse
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(odt) + "}"
         Catch x As Exception
 
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + x.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(x.Message) + "}"
         End Try
     End Function
 
@@ -118,7 +118,7 @@ Partial Class RABillBrowse
                 ElseIf reportid = 5 Then
                     dsRABIll = objRABILLDL.ExpRpt_ProjRABill(PrintSelectedItemWise, ProjId, TreeID, ContNo, LabourNo, WONo, RevisionID, RaBillsNo, dtFromDate, dtToDate, Status, index)
                 End If
-                If dsRABIll.Tables(2) IsNot Nothing AndAlso dsRABIll.Tables(2).Rows.Count > 0 Then
+                If dsRABIll.Tables.Count > 2 AndAlso dsRABIll.Tables(2).Rows.Count > 0 Then
                     TotalPages = dsRABIll.Tables(0).Rows(0)("Total_Pages").ToString()
                     FileName = New ExportExcelFileList
                     Dim objResultArray As ArrayList = New ArrayList
@@ -579,10 +579,14 @@ Partial Class RABillBrowse
 
             Response.Flush()
             Response.End()
+        Catch tae As System.Threading.ThreadAbortException
+            Throw
         Catch ex As Exception
             Dim sb As New StringBuilder()
             sb.Append("User=" & Session("username"))
             sb.Append("; Comp=" & Session("CompName"))
+            ExceptionHandler(ex, sb.ToString())
+            ShowMessage(ex.Message.ToString(), "error")
         End Try
     End Sub
 
@@ -663,12 +667,13 @@ Partial Class RABillBrowse
                         Dim wor_var_amt_Rece As Double = Format(Val(varRetentionAmount) * Val(Rate) * Val(Ps_Percent) * 0.01, "###.00")
                         wor_var_amt = wor_var_amt_Rece
                         dtMat = objRABill.GetMatAmount(Val(newWCId), Session("username"), Session("compname"))
-                        If dtMat.Rows.Count > 0 And (Not dtMat.Rows(0)(0) Is Nothing And Val(dtMat.Rows(0)(0).ToString) > 0) Then
+                        If dtMat.Rows.Count > 0 AndAlso (Not dtMat.Rows(0)(0) Is Nothing And Val(dtMat.Rows(0)(0).ToString) > 0) Then
                             material_advance_amt = prev_qty
                         End If
+                        MAXRETFLAG = False
                         If Val(max_ret) > 0 Then
                             If Val(wo_tot_ret) > 0 Then
-                                If Val(wo_tot_ret) < Val(max_ret > 0) Then
+                                If Val(wo_tot_ret) < Val(max_ret) Then
                                     If retftag = 0 Then
                                         ProtentionAmount = Format(Math.Round((wor_var_amt_Rece + Val(material_advance_amt)) * Val(variationretAmount) * 0.01), "###.00")
                                     Else
@@ -793,7 +798,7 @@ Partial Class RABillBrowse
                         Dim StOnRateVar As Double = Convert.ToDouble(IIf(Convert.ToString(drv("ST_On_Ratevar")) = "", "0", Convert.ToString(drv("ST_On_Ratevar"))))
                         Dim StOnQtyVar As Double = Convert.ToDouble(IIf(Convert.ToString(drv("ST_On_Qtyvar")) = "", "0", Convert.ToString(drv("ST_On_Qtyvar"))))
                         Dim StOnPer As Double = Convert.ToDouble(IIf(Convert.ToString(drv("ST_On_Per")) = "", "0", Convert.ToString(drv("ST_On_Per"))))
-                        Dim service_tax_amount As Double = CDbl(Convert.ToString(drv("Service_Tax")))
+                        Dim service_tax_amount As Double = Convert.ToDouble(IIf(Convert.ToString(drv("Service_Tax")) = "", "0", Convert.ToString(drv("Service_Tax"))))
                         Dim varserviceTaxAmt As Double = Convert.ToDouble(IIf(Convert.ToString(drv("Service_Tax")) = "", "0", Convert.ToString(drv("Service_Tax"))))
                         Dim ReceiverServiceTax As Double = 0
                         Dim RetentionAmount As Double = Convert.ToDouble(IIf(Convert.ToString(drv("Retaintion")) = "", "0", Convert.ToString(drv("Retaintion"))))
@@ -827,12 +832,13 @@ Partial Class RABillBrowse
                         Dim wor_var_amt_Rece As Double = Format(Val(varRetentionAmount) * Val(Rate) * Val(Ps_Percent) * 0.01, "###.00")
                         wor_var_amt = wor_var_amt_Rece
                         dtMat = objRABill.GetMatAmount(Val(newWCId), Session("username"), Session("compname"))
-                        If dtMat.Rows.Count > 0 And (Not dtMat.Rows(0)(0) Is Nothing And Val(dtMat.Rows(0)(0).ToString) > 0) Then
+                        If dtMat.Rows.Count > 0 AndAlso (Not dtMat.Rows(0)(0) Is Nothing And Val(dtMat.Rows(0)(0).ToString) > 0) Then
                             material_advance_amt = prev_qty
                         End If
+                        MAXRETFLAG = False
                         If Val(max_ret) > 0 Then
                             If Val(wo_tot_ret) > 0 Then
-                                If Val(wo_tot_ret) < Val(max_ret > 0) Then
+                                If Val(wo_tot_ret) < Val(max_ret) Then
                                     If retftag = 0 Then
                                         ProtentionAmount = Format(Math.Round((wor_var_amt_Rece + Val(material_advance_amt)) * Val(variationretAmount) * 0.01), "###.00")
                                     Else
@@ -1124,7 +1130,11 @@ Partial Class RABillBrowse
                 gvRABillDetailBrowse.HeaderRow.TableSection = TableRowSection.TableHeader
 
             End If
-            BindGrid_RAHeader()
+            If TabContainer1.ActiveTabIndex = "0" Then
+                BindGrid_RAHeader()
+            Else
+                BindGrid_RADetail()
+            End If
         Catch ex As Exception
             Dim sb As New StringBuilder()
             sb.Append("User=" & Session("username"))

@@ -141,7 +141,7 @@ Partial Class RABillGeneration
 
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(ds.Tables(0)) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -156,7 +156,7 @@ Partial Class RABillGeneration
             dtType = oDaLayer.GetExecutedByList(WONO, SessionManager.GUID)
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtType) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -171,7 +171,7 @@ Partial Class RABillGeneration
             dtAcct = oDaLayer.GetWOAcctAmountPerDetails(WONO)
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtAcct) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -186,7 +186,7 @@ Partial Class RABillGeneration
             dtTDS = oDaLayer.GetTDSAccountDetails(TDSAC)
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtTDS) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -201,7 +201,7 @@ Partial Class RABillGeneration
             dtWCT = oDaLayer.GetWCTPercent(WCTACNO, 0)
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtWCT) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -218,7 +218,7 @@ Partial Class RABillGeneration
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtType) + "}"
 
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
     End Function
@@ -236,7 +236,7 @@ Partial Class RABillGeneration
 
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(oRatemaster) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -250,7 +250,7 @@ Partial Class RABillGeneration
             dtType = oDaLayer.GetLabourList(SessionManager.GUID, hdWONo)
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtType) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -264,7 +264,7 @@ Partial Class RABillGeneration
             dtType = oDaLayer.GetStateIdByWO(hdWONo)
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtType) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
     <WebMethod()>
@@ -278,7 +278,7 @@ Partial Class RABillGeneration
 
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(ds.Tables(0)) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 
@@ -297,7 +297,7 @@ Partial Class RABillGeneration
                 jsonResult = "{""Result"":""Success"",""Data"":""False""}"
             End If
         Catch ex As Exception
-            jsonResult = "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            jsonResult = "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
         Return jsonResult
     End Function
@@ -337,7 +337,7 @@ Partial Class RABillGeneration
 
             Return "{""Result"":""Success"",""Status"":""" + strContReg + """,""Color"":""" + strContRegColor + """}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
     End Function
 

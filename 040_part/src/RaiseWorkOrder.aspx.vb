@@ -183,7 +183,7 @@ Public Class RaiseWorkOrder
             dsBudget = dlWO.GetTDSandWCTTDSAccountList(Val(projNo), 0)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dsBudget.Tables(1)) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json)> _
@@ -196,7 +196,7 @@ Public Class RaiseWorkOrder
             dsBudget = dlWO.GetTDSandWCTTDSAccountList(Val(projNo), 0)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dsBudget.Tables(0)) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -209,7 +209,7 @@ Public Class RaiseWorkOrder
             dtWO = dlWO.GetWOType()
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dtWO) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json)> _
@@ -221,7 +221,7 @@ Public Class RaiseWorkOrder
             dtWO = dlWO.GetStatewiseRegNos(contractorid)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dtWO) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -236,7 +236,7 @@ Public Class RaiseWorkOrder
             dtBudget = dlWO.GetServiceTax_SchemeList(contractorid)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dtBudget) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -249,7 +249,7 @@ Public Class RaiseWorkOrder
             dtWO = dlWO.GetWOList(PRojNo, contractorid, WoType)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dtWO) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
     <WebMethod()> _
@@ -260,7 +260,7 @@ Public Class RaiseWorkOrder
             Dim dtWO As DataTable = dlWO.GetWOrkOrder(Wo)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(dtWO) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 

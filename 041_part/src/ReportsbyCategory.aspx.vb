@@ -73,7 +73,7 @@ Partial Class ReportsbyCategory
 
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(objWoList) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -87,7 +87,7 @@ Partial Class ReportsbyCategory
             objWoList = objRABillDL.GetMWCBills(WONO)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(objWoList) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -102,7 +102,7 @@ Partial Class ReportsbyCategory
             objWoList = objRABillDL.GetAllSuppliers()
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(objWoList) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -116,7 +116,7 @@ Partial Class ReportsbyCategory
             objWoList = objRABillDL.GetAllSuppliers()
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(objWoList) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -137,7 +137,7 @@ Partial Class ReportsbyCategory
 
             Return "{""Result"":""Success"",""Advance"":" & JsonConvert.SerializeObject(ApprovedAdvanceAmount) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
     <System.Web.Services.WebMethod()>
@@ -153,7 +153,7 @@ Partial Class ReportsbyCategory
 
             Return "{""Result"":""Success"",""WoOriginal"":" & JsonConvert.SerializeObject(dblOriginalvalue) & ",""WORevisionValue"":" & JsonConvert.SerializeObject(dblRevisionvalue) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -166,7 +166,7 @@ Partial Class ReportsbyCategory
 
             Return "{""Result"":""Success"",""Uname"":" & JsonConvert.SerializeObject(System.Web.HttpContext.Current.Session("username")) & ",""CompName"":" & JsonConvert.SerializeObject(System.Web.HttpContext.Current.Session("CompName")) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -180,7 +180,7 @@ Partial Class ReportsbyCategory
             objLibList = objRateMasterDL.GetLibraryList(SessionManager.GUID)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(objLibList) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -194,7 +194,7 @@ Partial Class ReportsbyCategory
             objCat = objReportsDL.GetCategoryListLibWise(LibNo)
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(objCat) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 
@@ -215,7 +215,7 @@ Partial Class ReportsbyCategory
             End If
             Return "{""Result"":""Success"",""Code"":""0"",""Data"":""" & String.Empty & """}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
 
         End Try
     End Function
@@ -932,7 +932,7 @@ Partial Class ReportsbyCategory
 
             Return "{""Result"":""Success"",""Data"":" & JsonConvert.SerializeObject(objApprovedWoList) & "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
     End Function
 #End Region

@@ -226,7 +226,7 @@ Public Class WorkCompletionBrowse
             json = result
             json = "{""Result"":""Success"",""Data"":" + json + "}"
         Catch ex As Exception
-            json = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            json = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
         Return json
     End Function
@@ -249,7 +249,7 @@ Public Class WorkCompletionBrowse
             json = result
             json = "{""Result"":""Success"",""Data"":" + json + "}"
         Catch ex As Exception
-            json = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            json = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
         Return json
     End Function
@@ -271,7 +271,7 @@ Public Class WorkCompletionBrowse
                 json = "{""Result"":""Success"",""Code"":""0"",""Data"":""""}"
             End If
         Catch ex As Exception
-            json = "{""Result"":""Error"",""ErrorDesc"":""" & ex.Message & """}"
+            json = "{""Result"":""Error"",""ErrorDesc"":" & JsonConvert.SerializeObject(ex.Message) & "}"
         End Try
         Return json
     End Function

@@ -83,7 +83,7 @@ Partial Class WorkOrderBrowse
             dtWorkOrderStatus = objWODL.GetWOStatus()
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtWorkOrderStatus) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
     End Function
@@ -99,7 +99,7 @@ Partial Class WorkOrderBrowse
             dtWOType = objWODL.GetWOType()
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dtWOType) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
     End Function
@@ -115,7 +115,7 @@ Partial Class WorkOrderBrowse
 
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(dt) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
     End Function
@@ -133,7 +133,7 @@ Partial Class WorkOrderBrowse
 
             Return "{""Result"":""Success"",""Data"":" + JsonConvert.SerializeObject(ds.Tables(0)) + "}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
     End Function
@@ -1759,7 +1759,7 @@ Partial Class WorkOrderBrowse
             m = MaterialRequest.InsertUpdateRemark(Convert.ToInt32(objMaterialRequest.Header_ID), Convert.ToInt32(objMaterialRequest.Detail_ID), objMaterialRequest.Description, objMaterialRequest.RemDate, objMaterialRequest.Ref_ID, 0, "", SessionManager.GUID, 4)
             Return "{""Result"":""Success"",""Ref_ID"":""" + objMaterialRequest.Ref_ID.ToString() + """}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
     End Function
@@ -1776,7 +1776,7 @@ Partial Class WorkOrderBrowse
             m = MaterialRequest.RemarkDetail_Delete(Convert.ToInt32(objMaterialRequest.Detail_ID), objMaterialRequest.UserName, "")
             Return "{""Result"":""Success""}"
         Catch ex As Exception
-            Return "{""Result"":""Error"",""ErrorDesc"":""" + ex.Message + """}"
+            Return "{""Result"":""Error"",""ErrorDesc"":" + JsonConvert.SerializeObject(ex.Message) + "}"
         End Try
 
     End Function
