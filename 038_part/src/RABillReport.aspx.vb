@@ -69,6 +69,7 @@ Partial Class RABillReport
 
                 ' Bills are looked up by work order alone.
                 Dim dtRabill As DataTable = objDBRABill.GetRABills(SearchPopWorkOrder.SelectedValue)
+                ddlRABillNo.Items.Clear()
                 If dtRabill IsNot Nothing AndAlso dtRabill.Rows.Count > 0 Then
                     ddlRABillNo.DataSource = dtRabill
                     ddlRABillNo.DataTextField = "RABill_SrNo"
@@ -307,8 +308,8 @@ Partial Class RABillReport
             Dim objreport As New ReportsDL
             Dim rptdt As New DataTable
 
-            ' Only the project and the work order are checked before printing. The contractor and
-            ' the bill are not.
+            ' The project, the work order and the bill are checked before printing. The contractor
+            ' is not.
             If SearchPopupProject.SelectedValue <= 0 Then
                 lblErrorMessage.InnerText = "Select Project"
                 lblErrorMessage.Visible = True
@@ -317,11 +318,14 @@ Partial Class RABillReport
                 lblErrorMessage.InnerText = "Select Work Order"
                 lblErrorMessage.Visible = True
                 Return
+            ElseIf Val(ddlRABillNo.SelectedValue) <= 0 Then
+                lblErrorMessage.InnerText = "Select RA Bill"
+                lblErrorMessage.Visible = True
+                Return
             Else
 
                 ' Builds a report selection formula from the chosen bill. For example, bill value
-                ' "15" gives "{Work_Completion.raBill_id} = 15". With no bill chosen, it filters
-                ' on 0.
+                ' "15" gives "{Work_Completion.raBill_id} = 15".
                 SelectionFormula = "{Work_Completion.raBill_id} = " & Val(ddlRABillNo.SelectedValue)
 
                 Dim strScript As String = "<script language ='javascript' type ='text/javascript'>window.open('ViewContractorReport.aspx?FileName=RABillPrint&RABill=" + ddlRABillNo.SelectedValue + "&SelectionFormulas=" + Server.UrlEncode(SelectionFormula.ToString()) + "', '_blank', 'toolbar=yes, scrollbars=yes, resizable=yes, top=0, left=0, width=1000, height=650');</script>"
