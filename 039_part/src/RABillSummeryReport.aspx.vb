@@ -31,6 +31,7 @@ Partial Class RABillSummeryReport
             Dim p As New ReportsDL
 
             dt = p.GetSummeryId(Convert.ToDateTime(Me.txtSummaryFromDate.Text).ToString("yyyy-MM-dd"), Convert.ToDateTime(Me.txtToSummaryDate.Text).ToString("yyyy-MM-dd"))
+            Me.ddlSummaryId.Items.Clear()
             If dt IsNot Nothing Then
                 If dt.Rows.Count > 0 Then
                     Me.ddlSummaryId.DataSource = dt
@@ -171,6 +172,7 @@ Partial Class RABillSummeryReport
 
                 ' bind RABill serial no dropdown
                 WorkOrderDt = Onj.GetRABills(Me.SearchPopWorkOrder.SelectedValue)
+                Me.ddlRABillNo.Items.Clear()
                 If WorkOrderDt IsNot Nothing Then
                     If WorkOrderDt.Rows.Count > 0 Then
                         Me.ddlRABillNo.DataSource = WorkOrderDt
