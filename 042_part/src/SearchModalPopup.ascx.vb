@@ -450,7 +450,7 @@ Partial Class UserControls_SearchModalPopup
                 ' the label.
                 id = CInt(Convert.ToString(CommandtArgument))
             Else
-                id = CInt(String.Empty)
+                id = 0
             End If
 
 
@@ -480,6 +480,7 @@ Partial Class UserControls_SearchModalPopup
 
             Dim msg As New Text.StringBuilder()
             msg.Append("User=" & Session("username"))
+            Services.ErrorHandlingService(ex, msg.ToString())
         End Try
     End Sub
     ''' <summary>
@@ -509,6 +510,9 @@ Partial Class UserControls_SearchModalPopup
 
             Dim msg As New Text.StringBuilder()
             msg.Append("User=" & Session("username"))
+            lblNoDataMessage.InnerText = Services.ErrorHandlingService(ex, msg.ToString())
+            lblNoDataMessage.Visible = True
+            ModalSearchPopup.Show()
         End Try
     End Sub
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
