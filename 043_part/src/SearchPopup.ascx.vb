@@ -235,7 +235,7 @@ Public Class UserControls_SearchPopup
             str = txtSearch.Text.Trim()
         End If
         objds = Me.GetSearchResult(str)
-        If (objds IsNot Nothing) Then
+        If (objds IsNot Nothing) AndAlso objds.Tables.Count > 0 Then
             If objds.Tables(0).Rows.Count > 0 Then
                 'bind the gridview here
                 gvSearch.DataSource = objds
@@ -434,9 +434,8 @@ Public Class UserControls_SearchPopup
             If ID <> "" Then
                 iID = CInt(Convert.ToString(ID))
             Else
-                ' An empty argument throws here. The Catch below then ends the handler with no
-                ' selection made.
-                iID = CInt(String.Empty)
+                ' An empty argument gives 0, which is treated below as nothing selected.
+                iID = 0
             End If
 
             ' GetLibraryNo must return at least one row for projects. With none, Rows(0) throws
@@ -464,6 +463,7 @@ Public Class UserControls_SearchPopup
         Catch ex As Exception
             Dim sb As New StringBuilder
             sb.Append("User=" & Session("username"))
+            Services.ErrorHandlingService(ex, sb.ToString())
         End Try
     End Sub
 
@@ -650,7 +650,7 @@ Public Class UserControls_SearchPopup
                 AutoCompleteExtenderSearchList.TargetControlID = "txtSearchGrid"
             Case 14
                 AutoCompleteExtenderSearchList.ContextKey = Me.AutoExtenderContextKey
-                AutoCompleteExtenderSearchList.ServiceMethod = "  GetWorkOrderList"
+                AutoCompleteExtenderSearchList.ServiceMethod = "GetWorkOrderList"
             Case 15
                 AutoCompleteExtenderSearchList.TargetControlID = "txtSearchGrid"
                 AutoCompleteExtenderSearchList.ContextKey = Me.AutoExtenderContextKey
@@ -662,7 +662,7 @@ Public Class UserControls_SearchPopup
             Case 18
             Case 19
                 AutoCompleteExtenderSearchList.ContextKey = Me.AutoExtenderContextKey
-                AutoCompleteExtenderSearchList.ServiceMethod = "  GetContractorList"
+                AutoCompleteExtenderSearchList.ServiceMethod = "GetContractorList"
             Case 20
             Case 21
                 AutoCompleteExtenderSearchList.ContextKey = Me.AutoExtenderContextKey
@@ -673,11 +673,11 @@ Public Class UserControls_SearchPopup
             Case 25
             Case 26
                 AutoCompleteExtenderSearchList.ContextKey = Me.AutoExtenderContextKey
-                AutoCompleteExtenderSearchList.ServiceMethod = "  GetSupplierListProjectWise"
+                AutoCompleteExtenderSearchList.ServiceMethod = "GetSupplierListProjectWise"
 
             Case 27
                 AutoCompleteExtenderSearchList.ContextKey = Me.AutoExtenderContextKey
-                AutoCompleteExtenderSearchList.ServiceMethod = "  GetWorkOrderListFromWODetail"
+                AutoCompleteExtenderSearchList.ServiceMethod = "GetWorkOrderListFromWODetail"
 
             Case 28 'equipment library list
                 AutoCompleteExtenderSearchList.ContextKey = Me.AutoExtenderContextKey
