@@ -508,15 +508,15 @@ Partial Public Class Taxschemes
         Dim ServiceTaxSchemeID As Integer
         Dim result As Integer = 0
         Dim BillMode As Integer = 0
-        ' This records the server process's OS account, not Session("username") as the other saves
+        ' This records the logged-in user from Session("username"), as the other saves
         ' do.
-        UserName = Environment.UserName
+        UserName = CStr(Session("username"))
         HostName = Dns.GetHostName()
         selectednode = New System.Web.UI.WebControls.TreeNode
         selectednode = tvOrganizationType.SelectedNode
 
         ' Account links can be saved only for a scheme node (depth 2).
-        If (CInt(selectednode.Depth) = 1 Or CInt(selectednode.Depth) = 0) Then
+        If (selectednode Is Nothing OrElse CInt(selectednode.Depth) = 1 OrElse CInt(selectednode.Depth) = 0) Then
             ShowMessage("Please Select Proper node", "error")
             Exit Sub
         End If
@@ -552,15 +552,15 @@ Partial Public Class Taxschemes
     Protected Sub btnCloseST_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCloseST.Click
         pnlST.Visible = False
         ' Clearing the selection lets a later click on the same node count as a change again.
-        tvOrganizationType.SelectedNode.Selected = False
+        If tvOrganizationType.SelectedNode IsNot Nothing Then tvOrganizationType.SelectedNode.Selected = False
     End Sub
     Protected Sub btnCloseSTAccLink_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCloseSTAccLink.Click
         pnlST.Visible = False
-        tvOrganizationType.SelectedNode.Selected = False
+        If tvOrganizationType.SelectedNode IsNot Nothing Then tvOrganizationType.SelectedNode.Selected = False
     End Sub
     Protected Sub btnCloseOT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCloseOT.Click
         pnlOT.Visible = False
-        tvOrganizationType.SelectedNode.Selected = False
+        If tvOrganizationType.SelectedNode IsNot Nothing Then tvOrganizationType.SelectedNode.Selected = False
     End Sub
     Protected Sub ddlCompany_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ddlCompany.SelectedIndexChanged
         displayAccontlinkdata()
