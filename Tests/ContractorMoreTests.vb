@@ -146,7 +146,7 @@ Public Class ContractorMoreTests
         Dim cat = CInt(Scalar("INSERT INTO SyroTec..Labour_Category (Lib_No, Category_name) VALUES (@L, 'Masonry'); SELECT MAX(Category_code) FROM SyroTec..Labour_Category WHERE Lib_No = @L", "@L", o.LibNo))
         Dim page = o.Site.PostBack(List, o.Site.GetPage(List), New Dictionary(Of String, String) From {{C & "ddlLibrary", CStr(o.LibNo)}}, C & "ddlLibrary")
         Dim report = OpenedReport(o, o.Site.PostBack(List, page, New Dictionary(Of String, String) From {{C & "chkContList$0", CStr(cat)}, {C & "btnPrint", "Print"}}))
-        Assert.Contains("Selection: {Contractor_Category.Category_Code} = " & cat & " and {Contractor.GUID} = " & o.User.GUID, report)
+        Assert.Contains("Selection: ({Contractor_Category.Category_Code} = " & cat & ") and {Contractor.GUID} = " & o.User.GUID, report)
         report = OpenedReport(o, o.Site.PostBack(List, page, New Dictionary(Of String, String) From {{C & "btnPrintAll", "Print All"}}))
         Assert.Contains("Selection: {Contractor.GUID} = " & o.User.GUID, report)
     End Sub

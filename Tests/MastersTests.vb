@@ -282,7 +282,7 @@ Public Class ContractorReportTests
         Dim site = New TestUser().SignedIn()
         Dim list = site.GetPage("ViewContractorReport.aspx?FileName=ContractorList&ContractorList=" & Uri.EscapeDataString("7;9"))
         Assert.Contains("Contractors_List_Category.rpt", list)
-        Assert.Contains("{Contractor_Category.Category_Code} = 7 OR {Contractor_Category.Category_Code} = 9 and {Contractor.GUID} = 0", list)
+        Assert.Contains("({Contractor_Category.Category_Code} = 7 OR {Contractor_Category.Category_Code} = 9) and {Contractor.GUID} = 0", list)
         Assert.Contains("contractors_List.rpt", site.GetPage("ViewContractorReport.aspx?FileName=AllContractorList"))
         Dim payment = site.GetPage("ViewContractorReport.aspx?FileName=PaymentSummery&FromDate=01/04/2026&ToDate=31/03/2027&sbSelectionFormula_payment=" & Uri.EscapeDataString("{RA_Bills.Proj_no} in [1,2]"))
         Assert.Contains("Contractors_Payment_Report.rpt", payment)

@@ -144,14 +144,17 @@ Public Class ViewContractorReport
                         sWorkCatarray = sWorkStatus.Split(sList)
                         For i As Integer = 0 To sWorkCatarray.Count - 1
                             If (strSBTotalAmtVal.ToString() = "") Then
-                                strSBTotalAmtVal.Append("{Contractor_Category.Category_Code} = " & sWorkCatarray(i) & "")
+                                strSBTotalAmtVal.Append("{Contractor_Category.Category_Code} = " & CInt(sWorkCatarray(i)) & "")
                             Else
 
-                                strSBTotalAmtVal.Append(" OR {Contractor_Category.Category_Code} = " & sWorkCatarray(i) & "")
+                                strSBTotalAmtVal.Append(" OR {Contractor_Category.Category_Code} = " & CInt(sWorkCatarray(i)) & "")
                             End If
                         Next
                     End If
-                    strSBTotalAmtVal.Append(" and {Contractor.GUID} = " & iGUID & "")
+                    If strSBTotalAmtVal.Length > 0 Then
+                        strSBTotalAmtVal.Insert(0, "(").Append(") and ")
+                    End If
+                    strSBTotalAmtVal.Append("{Contractor.GUID} = " & iGUID & "")
                     objReportDocument.RecordSelectionFormula = strSBTotalAmtVal.ToString()
                 Case "AllContractorList" 'contractor vise work order vise
                     strReportName = Services.ReportCall("contractors_List.rpt")
@@ -202,8 +205,8 @@ Public Class ViewContractorReport
                 Case "PaymentSummery"
                     strReportName = Services.ReportCall("Contractors_Payment_Report.rpt")
                     objReportDocument.Load(strReportName)
-                    objReportDocument.DataDefinition.FormulaFields.Item("Fromdate").Text = dtFromDate
-                    objReportDocument.DataDefinition.FormulaFields.Item("ToDate").Text = dtToDate
+                    objReportDocument.DataDefinition.FormulaFields.Item("Fromdate").Text = "Date(" & Format(dtFromDate, "yyyy, M, d") & ")"
+                    objReportDocument.DataDefinition.FormulaFields.Item("ToDate").Text = "Date(" & Format(dtToDate, "yyyy, M, d") & ")"
                     objReportDocument.SetParameterValue("Fromdate", dtFromDate)
                     objReportDocument.SetParameterValue("todate", dtToDate)
                     strSBTotalAmtVal.Append(Me.Request.QueryString("sbSelectionFormula_payment").ToString())
@@ -211,8 +214,8 @@ Public Class ViewContractorReport
                 Case "PaymentDetail"
                     strReportName = Services.ReportCall("Contractors_Payment_Report_det1.rpt")
                     objReportDocument.Load(strReportName)
-                    objReportDocument.DataDefinition.FormulaFields.Item("FromDate").Text = dtFromDate
-                    objReportDocument.DataDefinition.FormulaFields.Item("ToDate").Text = dtToDate
+                    objReportDocument.DataDefinition.FormulaFields.Item("FromDate").Text = "Date(" & Format(dtFromDate, "yyyy, M, d") & ")"
+                    objReportDocument.DataDefinition.FormulaFields.Item("ToDate").Text = "Date(" & Format(dtToDate, "yyyy, M, d") & ")"
                     objReportDocument.SetParameterValue("From", dtFromDate)
                     objReportDocument.SetParameterValue("to", dtToDate)
                     strSBTotalAmtVal.Append(Me.Request.QueryString("sbSelectionFormula_payment").ToString())
@@ -220,8 +223,8 @@ Public Class ViewContractorReport
                 Case "DateTracking"
                     strReportName = Services.ReportCall("Cont_DateTracking_Report.rpt")
                     objReportDocument.Load(strReportName)
-                    objReportDocument.DataDefinition.FormulaFields.Item("FromDate").Text = dtFromDate
-                    objReportDocument.DataDefinition.FormulaFields.Item("ToDate").Text = dtToDate
+                    objReportDocument.DataDefinition.FormulaFields.Item("FromDate").Text = "Date(" & Format(dtFromDate, "yyyy, M, d") & ")"
+                    objReportDocument.DataDefinition.FormulaFields.Item("ToDate").Text = "Date(" & Format(dtToDate, "yyyy, M, d") & ")"
                     objReportDocument.SetParameterValue("Fromdate", dtFromDate)
                     objReportDocument.SetParameterValue("todate", dtToDate)
                     strSBTotalAmtVal.Append(Me.Request.QueryString("sbSelectionFormula_payment").ToString())
