@@ -110,7 +110,7 @@ Partial Public Class ViewLabourReqReports : Inherits PageBase : Implements Syste
     Private Sub DisplayReport()
         Try
             Dim sbQuery As New StringBuilder
-            Dim rptDoc As New ReportDocument
+            Dim rptDoc As ReportDocument = objReportDocument
             Dim strReportPath As String
             Dim intRetVal As Integer = 0
             Dim QueryRpt As String = ""
