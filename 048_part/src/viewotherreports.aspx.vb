@@ -149,7 +149,6 @@ Public Class ViewOtherReports
     Private Sub DisplayReport()
         'Code for Viewing the Reports Incode on View_date
         Try
-            Dim objReportDocument As New ReportDocument
             Dim strSqlStatement As New StringBuilder
             Dim Bill_Id As Int32
             Dim WONo, ExecutedBy, Labno, ContNo, ProjNo, WORevNo As Int32
@@ -240,6 +239,7 @@ Public Class ViewOtherReports
 
                             WONo = CType(criteria("WONO"), Int32)
                             WONOName = CType(criteria("WONOName"), String)
+                            WORevNo = CType(criteria("WORevNo"), Int32)
                             ExecutedBy = CType(criteria("ExecutedBy"), Int32)
                             ExecuteByName = CType(criteria("ExecutedByName"), String)
 
@@ -327,7 +327,7 @@ Public Class ViewOtherReports
                             Dt2 = CType(Request.QueryString("ToDate"), Date)
                             ' Bill_Date is the start. When ToDate is given it bounds the range;
                             ' otherwise only the Bill_Date day is selected.
-                            strSqlStatement.Append(" and {Issue.Issue_Date}= date(" + CType(Dt1.Year, String) + "," + CType(Dt1.Month, String) + " ," + CType(Dt1.Day, String) + ") to date(" + CType(Dt2.Year, String) + "," + CType(Dt2.Month, String) + " ," + CType(Dt2.Day, String) + ")")
+                            strSqlStatement.Append(" and {Issue.Issue_Date} in date(" + CType(Dt1.Year, String) + "," + CType(Dt1.Month, String) + " ," + CType(Dt1.Day, String) + ") to date(" + CType(Dt2.Year, String) + "," + CType(Dt2.Month, String) + " ," + CType(Dt2.Day, String) + ")")
                         Else
                             strSqlStatement.Append(" and {Issue.Issue_Date}= date(" + CType(Dt1.Year, String) + "," + CType(Dt1.Month, String) + " ," + CType(Dt1.Day, String) + ")")
 
