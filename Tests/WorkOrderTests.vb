@@ -314,7 +314,7 @@ Public Class WorkOrderTests
         Dim sel As New Dictionary(Of String, String) From {{C & "gvWoTaxEdit$ctl02$cbSelect", "on"}, {C & "gvWoTaxEdit$ctl03$cbSelect", "on"}, {C & "txtTaxValue", "7"}, {C & "ddlApplyAll", "0"}, {C & "imgbtnApplyAll", "x"}}
         Assert.Contains(Alert("Please Select Tax Type"), o.Site.PostBack(TaxPage, lines, sel))
         sel(C & "ddlApplyAll") = "1"
-        Assert.Equal(2, Regex.Matches(o.Site.PostBack(TaxPage, lines, sel), "txtVatPer_\d"" [^>]*value=""7""|value=""7""[^>]*txtVatPer_\d""").Count)
+        Assert.Equal(2, Regex.Matches(o.Site.PostBack(TaxPage, lines, sel), "txtVatPer_\d"" [^>]*value=""7.00""|value=""7.00""[^>]*txtVatPer_\d""").Count)
     End Sub
 
     <Fact>

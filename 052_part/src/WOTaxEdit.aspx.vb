@@ -176,7 +176,7 @@ Partial Public Class WOTaxEdit
                 End If
 
                 decTaxableAmt = Val(Val(txtQuantity.Text) * Val(Val(txtRate.Text)))
-                decAllTax += decTaxableAmt
+                decAllTax = decTaxableAmt
 
                 decAllTax = decAllTax + (decAllTax * Val(decVatPer) * Val(decVatOnPer) * 0.0001) + (decAllTax * Val(decST) * Val(decSTOn) * 0.0001)
                 decTotalTax = 0.0
@@ -232,10 +232,10 @@ Partial Public Class WOTaxEdit
                 arrList.Add(hdnRate.Value)
                 objWOTEdit = New HEntityFramework.WOTaxEdit
                 objWOTEdit.WODetail_Id = CType(lblWODetailId.Text, Integer)
-                objWOTEdit.VAT = CType(txtVatPer.Text.Trim, Decimal)
-                objWOTEdit.VATON = CType(txtVatOnPer.Text.Trim, Decimal)
-                objWOTEdit.ST = CType(txtSTPer.Text.Trim, Decimal)
-                objWOTEdit.STON = CType(txtSTOnPer.Text.Trim, Decimal)
+                objWOTEdit.VAT = CType(If(txtVatPer.Text.Trim = String.Empty, "0", txtVatPer.Text.Trim), Decimal)
+                objWOTEdit.VATON = CType(If(txtVatOnPer.Text.Trim = String.Empty, "0", txtVatOnPer.Text.Trim), Decimal)
+                objWOTEdit.ST = CType(If(txtSTPer.Text.Trim = String.Empty, "0", txtSTPer.Text.Trim), Decimal)
+                objWOTEdit.STON = CType(If(txtSTOnPer.Text.Trim = String.Empty, "0", txtSTOnPer.Text.Trim), Decimal)
                 objWOTEdit.User_Name = Session("username").ToString.Trim
                 objWOTEdit.Comp_Name = CType(Session("CompName"), String)
                 objWOTEdit.TrailType = 1
@@ -601,7 +601,7 @@ Partial Public Class WOTaxEdit
                     chk = row.FindControl("cbSelect")
                     If chk.Checked Then
                         txtMaterialItemNo = row.FindControl("txtVatPer")
-                        txtMaterialItemNo.Text = String.Format("{0:F2}", txtTaxValue.Text.Trim)
+                        txtMaterialItemNo.Text = String.Format("{0:F2}", Val(txtTaxValue.Text.Trim))
                     End If
                 Next
             ElseIf ddlApplyAll.SelectedValue = 2 Then
@@ -609,7 +609,7 @@ Partial Public Class WOTaxEdit
                     chkMtrApplyAll = MTRrow.FindControl("cbSelect")
                     If chkMtrApplyAll.Checked Then
                         txtMtrItemNo = MTRrow.FindControl("txtVatOnPer")
-                        txtMtrItemNo.Text = String.Format("{0:F2}", txtTaxValue.Text.Trim)
+                        txtMtrItemNo.Text = String.Format("{0:F2}", Val(txtTaxValue.Text.Trim))
                     End If
                 Next
             ElseIf ddlApplyAll.SelectedValue = 3 Then
@@ -617,7 +617,7 @@ Partial Public Class WOTaxEdit
                     chkLbrApplyAll = LBRrow.FindControl("cbSelect")
                     If chkLbrApplyAll.Checked Then
                         txtLbrItemNo = LBRrow.FindControl("txtSTPer")
-                        txtLbrItemNo.Text = String.Format("{0:F2}", txtTaxValue.Text.Trim)
+                        txtLbrItemNo.Text = String.Format("{0:F2}", Val(txtTaxValue.Text.Trim))
                     End If
                 Next
             ElseIf ddlApplyAll.SelectedValue = 4 Then
@@ -625,7 +625,7 @@ Partial Public Class WOTaxEdit
                     chkOtherApplyAll = Otherrow.FindControl("cbSelect")
                     If chkOtherApplyAll.Checked Then
                         txtOtherItemNo = Otherrow.FindControl("txtSTOnPer")
-                        txtOtherItemNo.Text = String.Format("{0:F2}", txtTaxValue.Text.Trim)
+                        txtOtherItemNo.Text = String.Format("{0:F2}", Val(txtTaxValue.Text.Trim))
                     End If
                 Next
 
