@@ -50,6 +50,7 @@ Partial Public Class WPCReport
     Private Sub BindRABill()
         Try
             Dim objRA As New DataAccessLayer.RABillDL
+            ddlRABillNo.Items.Clear()
             If (SearchPopupProject.SelectedValue > 0 And SearchPopWorkOrder.SelectedValue > 0) Then
                 Dim dtRABill As DataTable = objRA.GetRABills(SearchPopWorkOrder.SelectedValue)
 
@@ -208,7 +209,7 @@ Partial Public Class WPCReport
                 lblErrorMessage.InnerText = "Select Work Order"
                 lblErrorMessage.Visible = True
                 Return
-            ElseIf (ddlRABillNo.SelectedValue = 0) Then
+            ElseIf (Val(ddlRABillNo.SelectedValue) = 0) Then
                 lblErrorMessage.InnerText = "Select RA Bill"
                 lblErrorMessage.Visible = True
                 Return
