@@ -24,9 +24,9 @@ Public Class ContractorMergeDL
 
             intStatus = objSqlHelper.ExecuteStoredProcedure("SP_Web_ContractorMerge_Offline", dictParam, Nothing, Nothing)
         Catch sqlEx As SqlException
-            Return sqlEx.Message.ToString
+            Throw
         Catch ex As Exception
-            Return ex.Message.ToString
+            Throw
         End Try
         Return intStatus
 
