@@ -121,8 +121,9 @@ Public Class DataAccess
         htParameters.Add("@RoleName", RoleName)
 
         Dim dt As DataTable = objSqlHelper.GetMultipleResultSets(cmdName, htParameters, Nothing).Tables(0)
-        Dim obj As Object = dt.Rows(0)("RoleId")
-        If (obj Is Nothing) Then
+        Dim obj As Object = Nothing
+        If dt.Rows.Count > 0 Then obj = dt.Rows(0)("RoleId")
+        If (obj Is Nothing OrElse obj Is DBNull.Value) Then
             Return Nothing
         Else
             Return obj
