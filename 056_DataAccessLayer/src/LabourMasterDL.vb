@@ -556,11 +556,11 @@ Public Class LabourMasterDL
                 entLabourDetails.DOB = DateTime.Now
             End If
             entLabourDetails.TelephoneResidence = dtResult.Rows(0)("Tel_Permanent").ToString()
-            ' Tel_Temporary is read into TelephoneOffice1 and Tel_Office into TelephoneOffice2.
+            ' Tel_Office is read into TelephoneOffice1 and Tel_Temporary into TelephoneOffice2.
             ' InsertUpdateLabourMaster writes TelephoneOffice1 to @Tel_Office and TelephoneOffice2
             ' to @Tel_Temporary, so keep both methods in step when changing either.
-            entLabourDetails.TelephoneOffice1 = dtResult.Rows(0)("Tel_Temporary").ToString()
-            entLabourDetails.TelephoneOffice2 = dtResult.Rows(0)("Tel_Office").ToString()
+            entLabourDetails.TelephoneOffice1 = dtResult.Rows(0)("Tel_Office").ToString()
+            entLabourDetails.TelephoneOffice2 = dtResult.Rows(0)("Tel_Temporary").ToString()
             entLabourDetails.Email1 = dtResult.Rows(0)("Email1").ToString()
             entLabourDetails.Email2 = dtResult.Rows(0)("Email2").ToString()
             entLabourDetails.Mobile1 = dtResult.Rows(0)("Mobile1").ToString()
