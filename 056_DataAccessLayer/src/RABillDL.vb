@@ -262,7 +262,7 @@ Public Class RABillDL
 
                                 ConsumeUsedRecoveryObj.Add(ConsumeUsedRecovery)
                             Next
-                            isBudgetRecoverySuccess = False
+                            If isBudgetRecoverySuccess Then
                             Try
                                 isBudgetRecoverySuccess = delConsumeBudget(ConsumeUsedRecoveryObj)
                             Catch ex As BudgetException
@@ -270,11 +270,10 @@ Public Class RABillDL
                             Catch ex As Exception
                                 Throw New Exception(ex.Message.Trim())
                             End Try
-                        Else
-                            isBudgetRecoverySuccess = True
+                            End If
                         End If
                         'ONLY EXTRA AMOUNT BILL IDS CHECKED HERE FOR RECOVERY 
-                        If Convert.ToString(BudgetHeadIds).Split(",").Count > 0 Then
+                        If Convert.ToString(BudgetHeadIds).Trim().Length > 0 Then
                             Dim cntr As Integer = 0
                             ' BudgetHeadIds and BudgetAmounts are parallel comma lists and must
                             ' have the same count. strBudgetAmounts(cntr) throws when the amounts
@@ -294,7 +293,7 @@ Public Class RABillDL
                                 cntr = cntr + 1
                                 ConsumeUsedRecoveryObj.Add(ConsumeUsedRecovery)
                             Next
-                            isBudgetRecoverySuccess = False
+                            If isBudgetRecoverySuccess Then
                             Try
                                 isBudgetRecoverySuccess = delConsumeBudget(ConsumeUsedRecoveryObj)
                             Catch ex As BudgetException
@@ -302,8 +301,7 @@ Public Class RABillDL
                             Catch ex As Exception
                                 Throw New Exception(ex.Message.Trim())
                             End Try
-                        Else
-                            isBudgetRecoverySuccess = True
+                            End If
                         End If
 
 
@@ -720,6 +718,7 @@ Public Class RABillDL
                         If TotalAmt < Math.Abs(Convert.ToDouble(dt.Rows(I)("Amount"))) Then
                             Exit For
                         End If
+                        IsPresent = False
                         ' This looks for a column that already carries this CVoucher_Id in row 1,
                         ' so a repeated id reuses that column instead of adding a second one.
                         ' Voucher cells are String typed. Val over Convert.ToString turns an empty
@@ -730,9 +729,9 @@ Public Class RABillDL
                                 dtCVDetails.Rows(2)(J) = dt.Rows(I)("Amount")
                                 IsPresent = True
                                 Dim amnt As Double = Val(Convert.ToString(dtCVDetails.Rows(2)(J)))
-                                If dtCVDetails.Rows(0)(dtCVDetails.Columns.Count - 1) Like "CN*" Then
+                                If dtCVDetails.Rows(0)(J) Like "CN*" Then
                                     If dtCVDetails.Rows.Count > StartCVCol Then
-                                        dtCVDetails.Rows(2)(dtCVDetails.Columns.Count - 1) = amnt
+                                        dtCVDetails.Rows(2)(J) = amnt
                                     End If
                                 ElseIf dtCVDetails.Rows(0)(J) Like "DN*" Then
                                     ' This is the same debit split as for a new column, applied to
@@ -951,7 +950,7 @@ Public Class RABillDL
                     Dim WBIds As String = ""
                     Dim BudgetAmount As String = ""
                     Dim isBudgetRecoverySuccess As Boolean = False
-                    Dim isBudgetValidateSuccess As Boolean
+                    Dim isBudgetValidateSuccess As Boolean = True
                     Dim ConsumeUsedRecoveryObj As New List(Of BudgetConsumeRecovery)
                     ' Field(Of T) in the queries below requires CVoucher_Type as smallint,
                     ' CVoucher_Id and WB_Id as int, and Amount as decimal. A different column type
@@ -1081,7 +1080,7 @@ Public Class RABillDL
                                 BudgetAmounts = BudgetAmounts.Remove(BudgetAmounts.LastIndexOf(","))
                             End If
 
-                            isBudgetValidateSuccess = False
+                            If isBudgetValidateSuccess Then
                             Try
                                 isBudgetValidateSuccess = delValidateBudget(BudgetIds, BudgetAmounts)
                             Catch ex As BudgetException
@@ -1089,6 +1088,7 @@ Public Class RABillDL
                             Catch ex As Exception
                                 Throw New Exception(ex.Message.Trim())
                             End Try
+                            End If
                         Else
                             isBudgetRecoverySuccess = True
                         End If
@@ -1098,7 +1098,9 @@ Public Class RABillDL
                         ' amount. Debit notes are consumed with their own amount and credit notes
                         ' with it negated. rabillDelete uses the opposite signs for the same note
                         ' types.
-                        If dcAmountList.Count > 0 Then
+                        If Not isBudgetValidateSuccess Then
+                            isBudgetRecoverySuccess = False
+                        ElseIf dcAmountList.Count > 0 Then
                             'Here Consume Budget
                             For Each dc In dcAmountList
                                 Dim ConsumeUsedRecovery As New BudgetConsumeRecovery
@@ -1138,7 +1140,7 @@ Public Class RABillDL
                                 ConsumeUsedRecoveryObj.Add(ConsumeUsedRecovery)
                             Next
                             'Call For Budget 
-                            isBudgetRecoverySuccess = False
+                            If isBudgetRecoverySuccess Then
                             Try
                                 isBudgetRecoverySuccess = delConsumeBudget(ConsumeUsedRecoveryObj)
                             Catch ex As BudgetException
@@ -1146,8 +1148,7 @@ Public Class RABillDL
                             Catch ex As Exception
                                 Throw New Exception(ex.Message.Trim())
                             End Try
-                        Else
-                            isBudgetRecoverySuccess = True
+                            End If
                         End If
                     Else
                         isBudgetRecoverySuccess = True
@@ -1157,7 +1158,7 @@ Public Class RABillDL
                     ' amounts, and must have the same count. Each id goes through Convert.ToInt32
                     ' and each amount through CDbl, which reads the current culture's decimal
                     ' separator. A bad entry throws and rolls the whole bill back.
-                    If Convert.ToString(arrList(44)).Split(",").Count > 0 Then
+                    If isBudgetRecoverySuccess AndAlso Convert.ToString(arrList(44)).Trim().Length > 0 Then
                         'Call For Budget 
                         Try
                             isBudgetValidateSuccess = delValidateBudget(arrList(44), arrList(45))
@@ -1186,6 +1187,7 @@ Public Class RABillDL
                             ConsumeUsedRecoveryObj.Add(ConsumeUsedRecovery)
                         Next
                         isBudgetRecoverySuccess = False
+                        If isBudgetValidateSuccess Then
                         Try
                             isBudgetRecoverySuccess = delConsumeBudget(ConsumeUsedRecoveryObj)
                         Catch ex As BudgetException
@@ -1193,13 +1195,13 @@ Public Class RABillDL
                         Catch ex As Exception
                             Throw New Exception(ex.Message.Trim())
                         End Try
-                    Else
-                        isBudgetRecoverySuccess = True
+                        End If
                     End If
                     '----END BUDGET RECOVERY CODE AMOUNT-----'
                     If isBudgetRecoverySuccess Then
                         trns.Commit()
                     Else
+                        RABill_Details = "Fail;Issue while Budget Consumption"
                         trns.Rollback()
                     End If
                 Else
