@@ -302,6 +302,7 @@ Public Class RaiseWorkOrderDL
                         objTrans.Commit()
                     Else
                         objTrans.Rollback()
+                        Return "Fail"
                     End If
                 Else
                     ' Without a budget check the collected consumption list is never used.
@@ -490,6 +491,7 @@ Public Class RaiseWorkOrderDL
                     objTrans.Commit()
                 Else
                     objTrans.Rollback()
+                    Return "Fail"
                 End If
             Else
                 objTrans.Commit()
@@ -500,7 +502,9 @@ Public Class RaiseWorkOrderDL
                 WO_No = WODetail_Id
             Else
                 WO_No = "Fail"
-                objTrans.Rollback()
+                If objTrans.Connection IsNot Nothing Then
+                    objTrans.Rollback()
+                End If
             End If
 
 
