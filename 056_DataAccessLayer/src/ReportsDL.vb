@@ -73,7 +73,7 @@ Public Class ReportsDL
     Public Function GetProjectList(ByVal RoleId As String, ByVal GUID As Integer, ByVal UserId As String) As DataTable
         Dim sqlH As New SQLHelper()
         Dim arrParams As New Dictionary(Of String, Object)()
-        arrParams.Add("@RoleId", "")
+        arrParams.Add("@RoleId", RoleId)
         arrParams.Add("@GUID", GUID)
         arrParams.Add("@UserId", UserId)
         Return sqlH.GetSingleTableResultSet(Catalog.Purchase & "..SP_Web_GetProjectList", arrParams)
