@@ -290,11 +290,7 @@ Public Class SQLHelper
                             param.Direction = ParameterDirection.InputOutput
                             If param.DbType = DbType.String Then
                                 intIdx = outParams.IndexOf(param.ParameterName)
-                                For Each size As Integer In outParamsSize
-                                    If outParamsSize.IndexOf(size) = intIdx Then
-                                        param.Size = size
-                                    End If
-                                Next
+                                param.Size = outParamsSize(intIdx)
 
                             End If
                         End If
@@ -303,6 +299,7 @@ Public Class SQLHelper
             End If
 
             valReader = objCmd.ExecuteXmlReader
+            valReader.Close()
 
             If outParams IsNot Nothing Then
                 For Each strName As String In outParams
