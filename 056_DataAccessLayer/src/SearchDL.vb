@@ -15,9 +15,9 @@ Public Class SearchDL
         Dim Params As Dictionary(Of String, Object) = New Dictionary(Of String, Object)
         Params.Add("@Project_Name", strPojName)
         Params.Add("@RoleId", "")
-        ' Page 0 with 100 rows is sent on every call of this method.
-        Params.Add("@PageIndex", 0)
-        Params.Add("@PageSize", 100)
+        ' The caller's page index and page size are sent as given.
+        Params.Add("@PageIndex", intCurrentPageIndex)
+        Params.Add("@PageSize", intPageSize)
         ' @IsRight is 1 here. GetProjectistUCWithoutRights sends 0 to the same parameter name on
         ' another procedure.
         Params.Add("@IsRight", 1)
