@@ -61,8 +61,8 @@ Public Class TaxschemesDL
         CommandParameter.Add("@ServiceReceiver_Contribution", Receiver)
         CommandParameter.Add("@Remark", Remark)
         CommandParameter.Add("@User_Name", UserName)
-        CommandParameter.Add("@Host_Name ", HostName)
-        CommandParameter.Add("@GUID ", GUID)
+        CommandParameter.Add("@Host_Name", HostName)
+        CommandParameter.Add("@GUID", GUID)
 
         Return objsqlhelper.ExecuteStoredProcedure("SP_STScheme_InsertUpdate", CommandParameter)
     End Function
