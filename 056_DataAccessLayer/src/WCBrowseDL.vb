@@ -186,7 +186,7 @@ Public Class WCBrowseDL
         dtWO_Detail = objSQLHelper.GetQueryResults(strQuery)
         If Not IsNothing(dtWO_Detail) Then
             If dtWO_Detail.Rows.Count > 0 Then
-                Return CInt(dtWO_Detail.Rows(0)(0))
+                Return CDbl(dtWO_Detail.Rows(0)(0))
             Else
                 Return 0
             End If
@@ -204,7 +204,7 @@ Public Class WCBrowseDL
         dtWO_Detail = objSQLHelper.GetQueryResults(strQuery)
         If Not IsNothing(dtWO_Detail) Then
             If dtWO_Detail.Rows.Count > 0 Then
-                Return CInt(dtWO_Detail.Rows(0)(0))
+                Return CDbl(dtWO_Detail.Rows(0)(0))
             Else
                 Return 0
             End If
@@ -278,7 +278,7 @@ Public Class WCBrowseDL
         ds = objSQLhelper.GetMultipleResultSets(strProdName, CommandParameter)
         If Not IsNothing(ds) Then
             If ds.Tables.Count > 0 Then
-                If ds.Tables(0).Rows(0).Item("rabill_id") > 0 Then
+                If ds.Tables(0).Rows.Count > 0 AndAlso Not IsDBNull(ds.Tables(0).Rows(0).Item("rabill_id")) AndAlso ds.Tables(0).Rows(0).Item("rabill_id") > 0 Then
                     Return True
                 Else
                     Return False
