@@ -436,6 +436,7 @@ Public Class WODL
                         Else
 
                             sqlTrans.Rollback()
+                            ArrResult(2) = "Budget could not be recovered for WO Detail Id:" & WODetail_Id
 
 
                         End If
