@@ -355,7 +355,7 @@ Public Class WorkOrderTests
             {C & "txtPFEmplPer", "12"}, {C & "txtPFEmprPer", "13"}, {C & "txtESIEmployee", "1"}, {C & "txtESIEmployer", "3"}, {C & "txtInsuranceESI", "0"},
             {C & "txtLabourCessOn", "0"}, {C & "txtLabourCess", "1"}, {C & "btnSaveWO", "Save"}})
         Assert.Contains(Alert("Record Saved Successfully!!!"), saved)
-        Assert.Equal(tds & "|" & st & "|27|60|12|Tower masonry II", CStr(Scalar("SELECT CONCAT(TDS_Account, '|', ServiceTax_Scheme_ID, '|', State_Id, '|', WCT_On_Per, '|', PF_Empl_Per, '|', WO_Title) FROM HighriseContracting..WO_Header WHERE WO_No = @W", "@W", wo)))
+        Assert.Equal(tds & "|" & st & "|27|60|12|Tower masonry II|1", CStr(Scalar("SELECT CONCAT(TDS_Account, '|', ServiceTax_Scheme_ID, '|', State_Id, '|', WCT_On_Per, '|', PF_Empl_Per, '|', WO_Title, '|', Labour_Cess_Per) FROM HighriseContracting..WO_Header WHERE WO_No = @W", "@W", wo)))
         Assert.Contains("<option selected=""selected"" value=""27"">Maharashtra</option>", TaxLines(o, wo))
     End Sub
 

@@ -74,10 +74,10 @@ Public Class WOTaxEditDL
         Dim lstBudgetConsumeRecoveryRMD As List(Of BudgetConsumeRecovery) = New List(Of BudgetConsumeRecovery)()
         Dim intResult As Integer = 0
         Try
-            ' detailid lives outside the loop, so only the first detail call sends 0. A later one
-            ' sends the id returned for an earlier row.
+            ' detailid is reset for each row, so every detail call sends 0.
             Dim detailid As Integer = 0
             For Each item As WOTaxEdit In objWOTaxEdit.WODetailList
+                detailid = 0
                 Dim htParams = New Dictionary(Of String, Object)
                 Dim inputparamarr As ArrayList
                 inputparamarr = item.arrList
@@ -234,8 +234,8 @@ Public Class WOTaxEditDL
         htpar.Add("@PF_Empr_Per", objWOTEdit.PF_Empr_Per)
         htpar.Add("@ESI_Empl_Per", objWOTEdit.ESI_Empl_Per)
         htpar.Add("@ESI_Empr_Per", objWOTEdit.ESI_Empr_Per)
-        htpar.Add("@Labour_Cess_OnPer", objWOTEdit.Labour_Cess_Per)
-        htpar.Add("@Labour_Cess_Per", objWOTEdit.Labour_Cess_OnPer)
+        htpar.Add("@Labour_Cess_OnPer", objWOTEdit.Labour_Cess_OnPer)
+        htpar.Add("@Labour_Cess_Per", objWOTEdit.Labour_Cess_Per)
         htpar.Add("@Insurance_Per", objWOTEdit.Insurance_Cess_Per)
         htpar.Add("@WO_Title", objWOTEdit.WO_Title)
 
