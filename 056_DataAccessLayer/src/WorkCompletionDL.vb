@@ -19,7 +19,7 @@ Public Class WorkCompletionDL
         ''''''''''''''''''''Declare if any input parameter defined in stored procedure''''''''
         dictParam.Add("@ProjNo", intProjNo)
         dictParam.Add("@labour_no", inlabour_no)
-        dictParam.Add("@cont_no ", intcont_no)
+        dictParam.Add("@cont_no", intcont_no)
         dictParam.Add("@Wo_no", intwo_no)
         dictParam.Add("@Tree_id", strTreeId)
         ' The procedure must return at least one result set, because Tables(0) is read below
