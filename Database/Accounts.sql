@@ -49,7 +49,7 @@ CREATE TABLE IF NOT EXISTS Accounts.State (
 
 -- Contractors
 USE Accounts;
--- Issue 8 (Contractors): procedures of the Accounts database that the contractor pages reach.
+-- Contractors: procedures of the Accounts database that the contractor pages reach.
 CREATE DATABASE IF NOT EXISTS Accounts;
 USE Accounts;
 DELIMITER //
@@ -68,8 +68,7 @@ DELIMITER ;
 
 -- Masters and contractor reports
 USE Accounts;
--- Issue 9 (masters and contractor reports): procedures of the Accounts database.
--- Tables: /work/scratch/tables/Accounts.*.sql (Company, Account).
+-- Masters and contractor reports: procedures of the Accounts database.
 CREATE DATABASE IF NOT EXISTS Accounts;
 USE Accounts;
 DELIMITER //
@@ -92,6 +91,6 @@ DELIMITER ;
 
 -- RA bills
 USE Accounts;
--- Issue 16 (RA bills): Accounts changes.
+-- RA bills: Accounts changes.
 -- The percentage a TDS or WCT account deducts (RABillGeneration's GetTDSAccountDetails / GetWCTPercent).
 ALTER TABLE Accounts.Account ADD COLUMN IF NOT EXISTS Tax_Per DOUBLE NOT NULL DEFAULT 0;

@@ -286,7 +286,7 @@ CREATE TABLE IF NOT EXISTS AdminTool.Page_Controls (
 
 -- Contractors
 USE AdminTool;
--- Issue 8 (Contractors): AdminTool procedures of the mandatory-field settings on Contractor.aspx.
+-- Contractors: AdminTool procedures of the mandatory-field settings on Contractor.aspx.
 CREATE DATABASE IF NOT EXISTS AdminTool;
 USE AdminTool;
 DELIMITER //

@@ -47,7 +47,7 @@ CREATE TABLE IF NOT EXISTS H2kAdmin.WorkFlow_Transaction (
 
 -- Work order browse
 USE H2kAdmin;
--- Issue 14 (workorderbrowse.aspx): procedures in H2kAdmin.
+-- workorderbrowse.aspx: procedures in H2kAdmin.
 CREATE DATABASE IF NOT EXISTS H2kAdmin;
 DELIMITER //
 

@@ -959,8 +959,7 @@ CREATE TABLE IF NOT EXISTS HighriseContracting.ra_Bill_Summary (
 
 -- Contractors
 USE HighriseContracting;
--- Issue 8 part 2 (ContractorInsurance.aspx, accountslinkages.aspx, SearchModalPopup.ascx): procedures of HighriseContracting.
--- Tables: /work/scratch/tables/HighriseContracting.Insurance_Details.sql, HighriseContracting.Policy_Type.sql.
+-- ContractorInsurance.aspx, accountslinkages.aspx, SearchModalPopup.ascx: procedures of HighriseContracting.
 CREATE DATABASE IF NOT EXISTS HighriseContracting;
 USE HighriseContracting;
 DELIMITER //
@@ -1063,8 +1062,7 @@ INSERT IGNORE INTO HighriseContracting.Policy_Type (PolicyType_Id, GUID, RefType
 
 -- Contractors
 USE HighriseContracting;
--- Issue 8 (Contractors): procedures of the HighriseContracting database that the contractor pages reach.
--- Tables: /work/scratch/tables/HighriseContracting.*.sql (Contractor, Contractor_Group, Contractor_Category, ...).
+-- Contractors: procedures of the HighriseContracting database that the contractor pages reach.
 CREATE DATABASE IF NOT EXISTS HighriseContracting;
 USE HighriseContracting;
 DELIMITER //
@@ -1429,8 +1427,7 @@ DELIMITER ;
 
 -- Masters and contractor reports
 USE HighriseContracting;
--- Issue 9 (masters and contractor reports): procedures of the HighriseContracting database.
--- Tables: /work/scratch/tables/HighriseContracting.*.sql (Organization_Type, ServiceTax_Scheme, ServiceTaxSchemes_AccLink, ...).
+-- Masters and contractor reports: procedures of the HighriseContracting database.
 CREATE DATABASE IF NOT EXISTS HighriseContracting;
 USE HighriseContracting;
 
@@ -1630,8 +1627,7 @@ DELIMITER ;
 
 -- Labour
 USE HighriseContracting;
--- Issue 10 (Labour): procedures and seed data in HighriseContracting.
--- Tables: /work/scratch/tables/HighriseContracting.{Employee,Blood_Group,Employee_Status,Title,Leaving_Reason,Employment_Type,
+-- Labour: procedures and seed data in HighriseContracting.
 -- Labour_Control,LRM_Header,LRM_Detail,Contractor}.sql, SyroTec.{Project,Labour,Unit}.sql, HighrisePurchase.Tax_Scheme.sql
 DELIMITER //
 
@@ -1894,7 +1890,7 @@ INSERT IGNORE INTO HighriseContracting.Employment_Type (EmpType_Id, Emp_Type) VA
 
 -- Labour requisition
 USE HighriseContracting;
--- Issue 11: labour requisition (024 LabourRequisition.aspx, 025 labourrequisitionbrowse.aspx).
+-- Labour requisition (024 LabourRequisition.aspx, 025 labourrequisitionbrowse.aspx).
 -- Labour_Requisition.ReqStatus_Id: 0 pending, 1 approved, 2 cancelled.
 USE HighriseContracting;
 DELIMITER //
@@ -2036,7 +2032,7 @@ DELIMITER ;
 
 -- Enquiries and quotations
 USE HighriseContracting;
--- Issue 12 (enquiries and quotations): procedures of HighriseContracting. Tables: /work/scratch/tables/.
+-- Enquiries and quotations: procedures of HighriseContracting.
 USE HighriseContracting;
 
 -- EnquiryGeneration.aspx load: the labour a project needs (T0 one row per labour), the requisitions (T1) and the WBS
@@ -2516,7 +2512,7 @@ DELIMITER ;
 
 -- Work orders
 USE HighriseContracting;
--- Issue 13 (work orders: RaiseWorkOrder.aspx, WOTaxEdit.aspx): procedures in HighriseContracting.
+-- Work orders: RaiseWorkOrder.aspx, WOTaxEdit.aspx: procedures in HighriseContracting.
 CREATE DATABASE IF NOT EXISTS HighriseContracting;
 DELIMITER //
 
@@ -2854,7 +2850,7 @@ DELIMITER ;
 
 -- Work order browse
 USE HighriseContracting;
--- Issue 14 (workorderbrowse.aspx, ViewWOBudgetReport.aspx): procedures in HighriseContracting.
+-- workorderbrowse.aspx, ViewWOBudgetReport.aspx: procedures in HighriseContracting.
 CREATE DATABASE IF NOT EXISTS HighriseContracting;
 ALTER TABLE HighriseContracting.WO_Detail ADD COLUMN IF NOT EXISTS Status_Remark VARCHAR(1000) NULL;
 ALTER TABLE HighriseContracting.WO_Detail ADD COLUMN IF NOT EXISTS Status_User VARCHAR(100) NULL;
@@ -3226,7 +3222,7 @@ DELIMITER ;
 
 -- Work completion
 USE HighriseContracting;
--- Issue 15: work completion (WorkCompletionBrowse.aspx, measurementbook.ascx).
+-- Work completion (WorkCompletionBrowse.aspx, measurementbook.ascx).
 DELIMITER //
 
 -- Kinds of debit and credit notes (seed).
@@ -3460,8 +3456,8 @@ DELIMITER ;
 
 -- RA bills
 USE HighriseContracting;
--- Issue 16 (RA bills: generate, approve, browse): procedures, columns and seeds the jobs of RABillGeneration.aspx,
--- RABillApprove.aspx and RABillBrowse.aspx reach. Table RABills: /work/scratch/tables/HighriseContracting.RABills.sql.
+-- RA bills: generate, approve, browse: procedures, columns and seeds the jobs of RABillGeneration.aspx,
+-- RABillApprove.aspx and RABillBrowse.aspx reach.
 
 -- The tax amounts (T1..T8 of the line's tax scheme) and other amount an RA bill puts on a work completion.
 ALTER TABLE HighriseContracting.Work_Completion ADD COLUMN IF NOT EXISTS T1_Amt DOUBLE NOT NULL DEFAULT 0,
@@ -3572,7 +3568,7 @@ DELIMITER ;
 
 DELIMITER //
 
--- sp_web_GetRABills (GETRAbillNo): issue17's file.
+-- sp_web_GetRABills (GETRAbillNo).
 
 -- RA bills of the browse filter into temporary table rab_sel: dates on the bill date (NULL or '', a date box left empty:
 -- no limit), then bill, contractor, project,
@@ -4053,7 +4049,7 @@ DELIMITER ;
 
 -- RA-bill reports
 USE HighriseContracting;
--- Issue 17 (RA-bill reports, reports by category, browse-report viewer): HighriseContracting procedures.
+-- RA-bill reports, reports by category, browse-report viewer: HighriseContracting procedures.
 DELIMITER //
 
 -- RABillDL.GetRABills (RABillReport.aspx, RABillSummeryReport.aspx): the bills of a work order, by number.
@@ -4161,7 +4157,7 @@ INSERT IGNORE INTO HighriseContracting.Report_Master (Report_Id, Group_Id, Repor
 
 -- Advances, debits and credits
 USE HighriseContracting;
--- Issue 18: advances, debits and credits (AdvanceAndDebit.aspx, advanceanddebitentry.aspx).
+-- Advances, debits and credits (AdvanceAndDebit.aspx, advanceanddebitentry.aspx).
 DELIMITER //
 
 -- AdvanceAndDebitDL.GetAdvanceAndDebitsBrowse (paged in memory by the DL): the organisation's contractor vouchers
@@ -4402,7 +4398,7 @@ END //
 DELIMITER ;
 
 -- Reports by category: MWC bills and the approved advance amount
--- Issue 17 remainder: ReportsbyCategory.aspx WebMethods GetMWCBillNo and GetVoucherAmt (ReportsDL.GetMWCBills, GetVoucherAmount).
+-- ReportsbyCategory.aspx WebMethods GetMWCBillNo and GetVoucherAmt (ReportsDL.GetMWCBills, GetVoucherAmount).
 DELIMITER //
 
 -- The MWC bills of a work order for the MWC bill list: no MWC bill table exists, so the RA bills of the work order that take

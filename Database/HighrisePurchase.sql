@@ -82,7 +82,7 @@ CREATE TABLE IF NOT EXISTS HighrisePurchase.Tax_Scheme (
 
 -- Contractors
 USE HighrisePurchase;
--- Issue 8 part 2: counts that accountslinkages.aspx's lookup WebMethods compare their cached lists with (SearchBL, LabourControlBL, RateMasterDL).
+-- Counts that accountslinkages.aspx's lookup WebMethods compare their cached lists with (SearchBL, LabourControlBL, RateMasterDL).
 CREATE DATABASE IF NOT EXISTS HighrisePurchase;
 USE HighrisePurchase;
 DELIMITER //
@@ -109,7 +109,7 @@ DELIMITER ;
 
 -- Contractors
 USE HighrisePurchase;
--- Issue 8 (Contractors): procedures of the HighrisePurchase database that the contractor pages reach.
+-- Contractors: procedures of the HighrisePurchase database that the contractor pages reach.
 CREATE DATABASE IF NOT EXISTS HighrisePurchase;
 USE HighrisePurchase;
 DELIMITER //
@@ -171,8 +171,7 @@ DELIMITER ;
 
 -- Masters and contractor reports
 USE HighrisePurchase;
--- Issue 9 (masters and contractor reports): procedures of the HighrisePurchase database.
--- Tables: /work/scratch/tables/SyroTec.Project.sql.
+-- Masters and contractor reports: procedures of the HighrisePurchase database.
 CREATE DATABASE IF NOT EXISTS HighrisePurchase;
 USE HighrisePurchase;
 DELIMITER //
@@ -188,7 +187,7 @@ DELIMITER ;
 
 -- Labour
 USE HighrisePurchase;
--- Issue 10 (Labour): procedures in HighrisePurchase. Tables: /work/scratch/tables/SyroTec.Project.sql, HighrisePurchase.Tax_Scheme.sql.
+-- Labour: procedures in HighrisePurchase.
 DELIMITER //
 
 -- LabourControlDL.GetProjectistLibraryWise: the organisation's projects on library lib_no.
@@ -228,7 +227,7 @@ DELIMITER ;
 
 -- Labour requisition
 USE HighrisePurchase;
--- Issue 11: report staging of the labour requisition print (024 LabourRequisition.aspx).
+-- Report staging of the labour requisition print (024 LabourRequisition.aspx).
 USE HighrisePurchase;
 DELIMITER //
 
@@ -253,7 +252,7 @@ DELIMITER ;
 
 -- Work orders
 USE HighrisePurchase;
--- Issue 13 (work orders): procedures in HighrisePurchase.
+-- Work orders: procedures in HighrisePurchase.
 CREATE DATABASE IF NOT EXISTS HighrisePurchase;
 DELIMITER //
 
@@ -305,7 +304,7 @@ DELIMITER ;
 
 -- Work order browse
 USE HighrisePurchase;
--- Issue 14 (workorderbrowse.aspx): procedures in HighrisePurchase.
+-- workorderbrowse.aspx: procedures in HighrisePurchase.
 CREATE DATABASE IF NOT EXISTS HighrisePurchase;
 DELIMITER //
 
@@ -321,7 +320,7 @@ DELIMITER ;
 
 -- RA bills
 USE HighrisePurchase;
--- Issue 16 (RA bills): HighrisePurchase procedures.
+-- RA bills: HighrisePurchase procedures.
 DELIMITER //
 
 -- A contractor's (Ref_Type 2) GST registration in a state.
@@ -347,7 +346,7 @@ DELIMITER ;
 
 -- RA-bill reports
 USE HighrisePurchase;
--- Issue 17 (RA-bill reports, reports by category, browse-report viewer): HighrisePurchase procedures.
+-- RA-bill reports, reports by category, browse-report viewer: HighrisePurchase procedures.
 DELIMITER //
 
 -- ReportsDL.GetAllSuppliers (ReportsbyCategory.aspx GetSupplier / GetMenu): every supplier.

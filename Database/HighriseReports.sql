@@ -7,7 +7,7 @@ USE HighriseReports;
 
 -- Contractors
 USE HighriseReports;
--- Issue 8 part 2: Excel export of ContractorInsurance.aspx (ContractorDL.ExpRpt_InsuranceDetails), shape of the
+-- Excel export of ContractorInsurance.aspx (ContractorDL.ExpRpt_InsuranceDetails), shape of the
 -- SP_Cont_ExpRpt_* procedures: T0 {Total_Pages, ReportFileName, LogoFilePath}, T1 heading lines, T2 rows (1000 a page).
 -- Filters as the page's print formula: Policy_Start in From_Date..To_Date; Work_Status -1 = all;
 -- Policy_Status -1 all, 0 live (end on or after today), 1 expired (end before today), 2 no end date.
@@ -53,7 +53,7 @@ DELIMITER ;
 
 -- Labour
 USE HighriseReports;
--- Issue 10 (Labour): Excel export procedures in HighriseReports (shape: T0 Total_Pages, ReportFileName,
+-- Labour: Excel export procedures in HighriseReports (shape: T0 Total_Pages, ReportFileName,
 -- LogoFilePath; T1 heading lines; T2 the rows of page PageIndex, 1-based).
 CREATE DATABASE IF NOT EXISTS HighriseReports;
 DELIMITER //
@@ -90,7 +90,7 @@ DELIMITER ;
 
 -- Labour requisition
 USE HighriseReports;
--- Issue 11: Excel exports of the labour requisition pages (T0 {Total_Pages, ReportFileName, LogoFilePath}, T1 heading, T2 rows; 1000 rows a page).
+-- Excel exports of the labour requisition pages (T0 {Total_Pages, ReportFileName, LogoFilePath}, T1 heading, T2 rows; 1000 rows a page).
 USE HighriseReports;
 DELIMITER //
 
@@ -144,7 +144,7 @@ DELIMITER ;
 
 -- Work order browse
 USE HighriseReports;
--- Issue 14 (workorderbrowse.aspx Excel summary): export procedures in HighriseReports (shape: T0 Total_Pages,
+-- workorderbrowse.aspx Excel summary: export procedures in HighriseReports (shape: T0 Total_Pages,
 -- ReportFileName, LogoFilePath; T1 heading lines; T2 the rows of page PageIndex, 1-based, 1000 rows a page).
 CREATE DATABASE IF NOT EXISTS HighriseReports;
 DELIMITER //
@@ -217,7 +217,7 @@ DELIMITER ;
 
 -- Work completion
 USE HighriseReports;
--- Issue 15: Excel export of WorkCompletionBrowse.aspx.
+-- Excel export of WorkCompletionBrowse.aspx.
 DELIMITER //
 
 -- WCBrowseBL.ExpRpt_WCDebitBrowse: the filtered completions (as the browse filters them) with the debit and credit
@@ -272,7 +272,7 @@ DELIMITER ;
 
 -- RA bills
 USE HighriseReports;
--- Issue 16 (RA bills): the Excel summaries of RABillBrowse.aspx (ExcelSummary): the work-order, labour, contractor
+-- RA bills: the Excel summaries of RABillBrowse.aspx (ExcelSummary): the work-order, labour, contractor
 -- and project-wise lists of the filtered RA bills, 1000 rows a page (PageIndex from 1).
 DELIMITER //
 
@@ -372,7 +372,7 @@ DELIMITER ;
 
 -- RA-bill reports
 USE HighriseReports;
--- Issue 17 (RA-bill reports, reports by category, browse-report viewer): HighriseReports export procedures.
+-- RA-bill reports, reports by category, browse-report viewer: HighriseReports export procedures.
 DELIMITER //
 
 -- ContractorDL.ExpRpt_ContractorsList (ReportsbyCategory.aspx excelAll): the organisation's contractors,
@@ -607,7 +607,7 @@ DELIMITER ;
 
 -- Advances, debits and credits
 USE HighriseReports;
--- Issue 18: the Excel export of AdvanceAndDebit.aspx.
+-- The Excel export of AdvanceAndDebit.aspx.
 CREATE DATABASE IF NOT EXISTS HighriseReports;
 DELIMITER //
 

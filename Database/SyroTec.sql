@@ -113,7 +113,7 @@ CREATE TABLE IF NOT EXISTS SyroTec.Unit (
 
 -- Contractors
 USE SyroTec;
--- Issue 8 part 2: labour of a library category (SearchBL.LabourListCategoryAndProjectWiseUC: accountslinkages.aspx
+-- Labour of a library category (SearchBL.LabourListCategoryAndProjectWiseUC: accountslinkages.aspx
 -- GetLabourListFromLibCat, SearchModalPopup type 35/44) with its count, and the project list count (GetProjectList).
 CREATE DATABASE IF NOT EXISTS SyroTec;
 USE SyroTec;
@@ -146,8 +146,7 @@ DELIMITER ;
 
 -- Masters and contractor reports
 USE SyroTec;
--- Issue 9 (masters and contractor reports): procedures of the SyroTec database.
--- Tables: /work/scratch/tables/SyroTec.*.sql (Labour_Category).
+-- Masters and contractor reports: procedures of the SyroTec database.
 CREATE DATABASE IF NOT EXISTS SyroTec;
 USE SyroTec;
 DELIMITER //
@@ -164,7 +163,7 @@ DELIMITER ;
 
 -- Labour
 USE SyroTec;
--- Issue 10 (Labour): procedures in SyroTec. Tables: /work/scratch/tables/SyroTec.{Labour,Unit}.sql.
+-- Labour: procedures in SyroTec.
 -- The labour library is a tree by Tree_ID: each level adds three characters to its parent's Tree_ID
 -- ('001' top level, '001002' under it); a labour with children is a group.
 DELIMITER //
@@ -208,7 +207,7 @@ DELIMITER ;
 
 -- Work orders
 USE SyroTec;
--- Issue 13 (work orders): procedures in SyroTec.
+-- Work orders: procedures in SyroTec.
 CREATE DATABASE IF NOT EXISTS SyroTec;
 DELIMITER //
 
@@ -226,7 +225,7 @@ DELIMITER ;
 
 -- Work completion
 USE SyroTec;
--- Issue 15: lookups for WorkCompletionBrowse.aspx.
+-- Lookups for WorkCompletionBrowse.aspx.
 DELIMITER //
 
 -- SearchDL.GetAllLabourListUC: the labour items of the library (of the project's library when LibNo is 0) whose name
@@ -245,7 +244,7 @@ DELIMITER ;
 
 -- RA bills
 USE SyroTec;
--- Issue 16 (RA bills): SyroTec procedures.
+-- RA bills: SyroTec procedures.
 DELIMITER //
 
 -- A project's budget lock setting (0: none configured).
@@ -259,7 +258,7 @@ DELIMITER ;
 
 -- RA-bill reports
 USE SyroTec;
--- Issue 17 (RA-bill reports, reports by category, browse-report viewer): SyroTec procedures.
+-- RA-bill reports, reports by category, browse-report viewer: SyroTec procedures.
 DELIMITER //
 
 -- SearchDL.GetProjectistUC / GetProjectistUCWithoutRights (SearchPopup.ascx, SearchModalPopup.ascx): the

@@ -46,7 +46,7 @@ USE TELDAREXAdmin;
 
 -- Work completion
 USE TELDAREXAdmin;
--- Issue 15: documents shown by appimagegallery.ascx.
+-- Documents shown by appimagegallery.ascx.
 DELIMITER //
 
 -- WorkCompletionDL.GetAppDocuments: the files kept for a record (Ref_ID) of a document type, with the type's folder.

@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Advances, debits and credits (issue 18): AdvanceAndDebit.aspx through the running site.
+' Advances, debits and credits: AdvanceAndDebit.aspx through the running site.
 Public Class AdvanceTests
 
     Private Const Page As String = "AdvanceAndDebit.aspx"

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Contractors (issue 8, second part): ContractorInsurance.aspx, accountslinkages.aspx and the search popup, through the running site.
+' Contractors: ContractorInsurance.aspx, accountslinkages.aspx and the search popup, through the running site.
 Public Class ContractorMoreTests
 
     Private Const C As String = "ctl00$contentMain$"

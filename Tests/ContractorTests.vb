@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Contractors (issue 8): Contractor.aspx with its GST registration control, through the running site.
+' Contractors: Contractor.aspx with its GST registration control, through the running site.
 Public Class ContractorTests
 
     Private Const Page As String = "Contractor.aspx"

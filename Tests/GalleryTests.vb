@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' appimagegallery.ascx (issue 15) as RABillGeneration.aspx shows it: the Photos link of an unbilled completion.
+' appimagegallery.ascx as RABillGeneration.aspx shows it: the Photos link of an unbilled completion.
 Public Class GalleryTests
 
     Private Const C As String = "ctl00$contentMain$"

@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Masters on Mono (issue 22): taxschemes.aspx's Close buttons, the database's messages on taxschemes.aspx and
+' Masters on Mono: taxschemes.aspx's Close buttons, the database's messages on taxschemes.aspx and
 ' getTemplateDetails.aspx, deleting the only template shown, through the running site.
 Public Class MastersOnMonoTests
 

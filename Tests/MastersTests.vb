@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Masters (issue 9): taxschemes.aspx (organisation types, service tax schemes and their account links), through the running site.
+' Masters: taxschemes.aspx (organisation types, service tax schemes and their account links), through the running site.
 Public Class TaxSchemesTests
 
     Private Const Page As String = "taxschemes.aspx"
@@ -183,7 +183,7 @@ Public Class TaxSchemesTests
 
 End Class
 
-' Masters (issue 9): getTemplateDetails.aspx (payment-schedule templates: browse, page methods, delete), through the running site.
+' Masters: getTemplateDetails.aspx (payment-schedule templates: browse, page methods, delete), through the running site.
 Public Class PSTemplateTests
 
     Private Const Page As String = "getTemplateDetails.aspx"
@@ -253,7 +253,7 @@ Public Class PSTemplateTests
 
 End Class
 
-' Contractor reports (issue 9): ContractorListReport.aspx and the report viewer ViewContractorReport.aspx, through the running site.
+' Contractor reports: ContractorListReport.aspx and the report viewer ViewContractorReport.aspx, through the running site.
 Public Class ContractorReportTests
 
     Private Const C As String = "ctl00$contentMain$"

@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' RA bills (issue 16): RABillApprove.aspx, RABillBrowse.aspx and RABillGeneration.aspx through the running site.
+' RA bills: RABillApprove.aspx, RABillBrowse.aspx and RABillGeneration.aspx through the running site.
 Public Class RABillTests
 
     Private Const C As String = "ctl00$contentMain$"

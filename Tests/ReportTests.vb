@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' RA-bill reports, reports by category and the browse-report viewer (issue 17), through the running site.
+' RA-bill reports, reports by category and the browse-report viewer, through the running site.
 Public Class ReportTests
 
     Private Const C As String = "ctl00$contentMain$"

@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' SearchPopup.ascx (issue 9) for the search types its host pages set: project (1), contractor (3), work order (27).
+' SearchPopup.ascx for the search types its host pages set: project (1), contractor (3), work order (27).
 Public Class SearchPopupTests
 
     Private Const C As String = "ctl00$contentMain$"

@@ -4,7 +4,7 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' The program's start (issue 7): login up to the licence check, the hand-over to Default.aspx, MainMaster, the error
+' The program's start: login up to the licence check, the hand-over to Default.aspx, MainMaster, the error
 ' pages and the notification service, through the running site.
 Public Class StartTests
 

@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Work completion (issue 15): WorkCompletionBrowse.aspx with its measurement book, through the running site.
+' Work completion: WorkCompletionBrowse.aspx with its measurement book, through the running site.
 Public Class WorkCompletionTests
 
     Private Const Page As String = "WorkCompletionBrowse.aspx"

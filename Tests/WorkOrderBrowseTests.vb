@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Work order browse (issue 14): workorderbrowse.aspx through the running site.
+' Work order browse: workorderbrowse.aspx through the running site.
 Public Class WorkOrderBrowseTests
 
     Private Const Page As String = "workorderbrowse.aspx"

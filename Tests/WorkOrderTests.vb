@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Work orders (issue 13): RaiseWorkOrder.aspx and WOTaxEdit.aspx with the budget server (BudgetServices.asmx),
+' Work orders: RaiseWorkOrder.aspx and WOTaxEdit.aspx with the budget server (BudgetServices.asmx),
 ' through the running site.
 Public Class WorkOrderTests
 
