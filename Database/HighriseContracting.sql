@@ -1890,7 +1890,7 @@ INSERT IGNORE INTO HighriseContracting.Employment_Type (EmpType_Id, Emp_Type) VA
 
 -- Labour requisition
 USE HighriseContracting;
--- Labour requisition (024 LabourRequisition.aspx, 025 labourrequisitionbrowse.aspx).
+-- Labour requisition (LabourRequisition.aspx, labourrequisitionbrowse.aspx).
 -- Labour_Requisition.ReqStatus_Id: 0 pending, 1 approved, 2 cancelled.
 USE HighriseContracting;
 DELIMITER //
@@ -2015,7 +2015,7 @@ BEGIN
   ORDER BY r.Requisition_Id;
 END //
 
--- 026: the work order's value as first ordered (Original_Qty) and as now revised (Qty), for the RA-bill-wise report.
+-- laboursummeryreport.aspx: the work order's value as first ordered (Original_Qty) and as now revised (Qty), for the RA-bill-wise report.
 DROP PROCEDURE IF EXISTS SP_Web_GetWOOriginalValue //
 CREATE PROCEDURE SP_Web_GetWOOriginalValue(IN WONo INT)
 BEGIN

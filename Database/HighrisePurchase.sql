@@ -227,7 +227,7 @@ DELIMITER ;
 
 -- Labour requisition
 USE HighrisePurchase;
--- Report staging of the labour requisition print (024 LabourRequisition.aspx).
+-- Report staging of the labour requisition print (LabourRequisition.aspx).
 USE HighrisePurchase;
 DELIMITER //
 

@@ -94,7 +94,7 @@ USE HighriseReports;
 USE HighriseReports;
 DELIMITER //
 
--- 024: the staged lines (SP_Rpt_Procurenment_Insert) of the user and organisation for the project's tasks whose start less lead time
+-- LabourRequisition.aspx: the staged lines (SP_Rpt_Procurenment_Insert) of the user and organisation for the project's tasks whose start less lead time
 -- falls between FromDate and ToDate.
 DROP PROCEDURE IF EXISTS SP_Cont_ExpRpt_LabReq //
 CREATE PROCEDURE SP_Cont_ExpRpt_LabReq(IN ProjNo INT, IN User_Name VARCHAR(100), IN FromDate DATETIME, IN ToDate DATETIME, IN GUID INT, IN PageIndex INT)
@@ -120,7 +120,7 @@ BEGIN
   DROP TEMPORARY TABLE IF EXISTS tmpExpLabReq;
 END //
 
--- 025: the requisitions staged by SP_RptLabourRequisition_Insert for the user and host; ProjName, Req_Date and Labour_Name are the filters' text.
+-- labourrequisitionbrowse.aspx: the requisitions staged by SP_RptLabourRequisition_Insert for the user and host; ProjName, Req_Date and Labour_Name are the filters' text.
 DROP PROCEDURE IF EXISTS SP_Cont_ExpRpt_LabReqBrowse //
 CREATE PROCEDURE SP_Cont_ExpRpt_LabReqBrowse(IN ProjName VARCHAR(300), IN Req_Date VARCHAR(300), IN Labour_Name VARCHAR(300), IN User_Name VARCHAR(100),
   IN Host_Name VARCHAR(100), IN GUID INT, IN PageIndex INT)

@@ -1,8 +1,8 @@
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Labour requisition through the running site: LabourRequisition.aspx (024), labourrequisitionbrowse.aspx (025) and
-' their report viewer ViewLabourReqReports.aspx (047).
+' Labour requisition through the running site: LabourRequisition.aspx, labourrequisitionbrowse.aspx and
+' their report viewer ViewLabourReqReports.aspx.
 Public Class LabourRequisitionTests
 
     Private Const F As String = "ctl00$contentMain$"
@@ -305,7 +305,7 @@ Public Class LabourRequisitionTests
         Assert.True(IO.File.Exists(ExcelFile(exported)), exported)
     End Sub
 
-    ' laboursummeryreport.aspx (026): a project with a work order (lines 10 -> 12 x 100 and 5 x 20, revisions 0 and 1) and an RA bill.
+    ' laboursummeryreport.aspx: a project with a work order (lines 10 -> 12 x 100 and 5 x 20, revisions 0 and 1) and an RA bill.
     <Fact>
     Public Sub LabourSummary_Print_OpensEachReportTypeForThePickedWorkOrder()
         Dim user As New TestUser()

@@ -1,5 +1,5 @@
 ' Stands in for the suite's budget web service (IBudgetServices, SOAP), which was not shipped: the server
-' that 054's proxy BudgetService.BudgetServices calls at the appSetting BudgetService.BudgetServices
+' that BudgetService's proxy BudgetService.BudgetServices calls at the appSetting BudgetService.BudgetServices
 ' (Web/BudgetServices.asmx). It answers from the budget tables in SyroTec through the App's SQL Server
 ' connection: Budget_Config (a project's Use_BudgetLock), Budget_CompanyConfig, Budget_Header (a WBS budget
 ' head: released amount and valid-till date) and Budget_Consume (consumptions negative, recoveries positive).
