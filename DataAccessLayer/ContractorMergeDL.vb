@@ -14,20 +14,14 @@ Public Class ContractorMergeDL
         Dim lstoutputparameter As New List(Of String)
         Dim lstOutputParamType As New List(Of Integer)
         Dim intStatus As Integer = 0
-        Try
-            Dim dictParam As New Dictionary(Of String, Object)
+        Dim dictParam As New Dictionary(Of String, Object)
 
-            dictParam.Add("@OldContractor_Id", objContractorMergeOffline.intContractorTobeMerge)
-            dictParam.Add("@NewContractor_Id", objContractorMergeOffline.intContractorMergeInto)
-            dictParam.Add("@UserName", objContractorMergeOffline.strUserName)
-            dictParam.Add("@HostName", objContractorMergeOffline.strHostName)
+        dictParam.Add("@OldContractor_Id", objContractorMergeOffline.intContractorTobeMerge)
+        dictParam.Add("@NewContractor_Id", objContractorMergeOffline.intContractorMergeInto)
+        dictParam.Add("@UserName", objContractorMergeOffline.strUserName)
+        dictParam.Add("@HostName", objContractorMergeOffline.strHostName)
 
-            intStatus = objSqlHelper.ExecuteStoredProcedure("SP_Web_ContractorMerge_Offline", dictParam, Nothing, Nothing)
-        Catch sqlEx As SqlException
-            Throw
-        Catch ex As Exception
-            Throw
-        End Try
+        intStatus = objSqlHelper.ExecuteStoredProcedure("SP_Web_ContractorMerge_Offline", dictParam, Nothing, Nothing)
         Return intStatus
 
     End Function

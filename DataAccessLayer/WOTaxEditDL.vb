@@ -74,10 +74,9 @@ Public Class WOTaxEditDL
         Dim lstBudgetConsumeRecoveryRMD As List(Of BudgetConsumeRecovery) = New List(Of BudgetConsumeRecovery)()
         Dim intResult As Integer = 0
         Try
-            ' detailid is reset for each row, so every detail call sends 0.
-            Dim detailid As Integer = 0
             For Each item As WOTaxEdit In objWOTaxEdit.WODetailList
-                detailid = 0
+                ' detailid starts at 0 for each row, so every detail call sends 0.
+                Dim detailid As Integer = 0
                 Dim htParams = New Dictionary(Of String, Object)
                 Dim inputparamarr As ArrayList
                 inputparamarr = item.arrList

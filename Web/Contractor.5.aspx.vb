@@ -113,12 +113,7 @@ Partial Public Class Contractor
             If ddlOrgType.SelectedValue > 0 And hdContractorNo.Value > 0 Then
                 Dim intgetGroupid As Integer = 0
                 intgetGroupid = objContractorDL.InsertUpdateGroup(hdContractorNo.Value, ddlGroupName.SelectedValue, Session("username"))
-                If hdisConfirm.Value = False Then
-                    ShowMessage("Record could not save.Change Organization Type", "error")
-                    Exit Sub
-                Else
-                    objContractorDL.UpdateContractorServiceTax(hdContractorNo.Value)
-                End If
+                objContractorDL.UpdateContractorServiceTax(hdContractorNo.Value)
             End If
 
             ' Categories are replaced, not merged. Existing rows are removed first and then every

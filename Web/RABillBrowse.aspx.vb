@@ -1124,15 +1124,10 @@ Partial Class RABillBrowse
             If TabContainer1.ActiveTabIndex = "0" Then
                 Me.gvRABillHeaderBrowse.EditIndex = -1
                 gvRABillHeaderBrowse.HeaderRow.TableSection = TableRowSection.TableHeader
-
+                BindGrid_RAHeader()
             Else
                 Me.gvRABillDetailBrowse.EditIndex = -1
                 gvRABillDetailBrowse.HeaderRow.TableSection = TableRowSection.TableHeader
-
-            End If
-            If TabContainer1.ActiveTabIndex = "0" Then
-                BindGrid_RAHeader()
-            Else
                 BindGrid_RADetail()
             End If
         Catch ex As Exception
