@@ -24,7 +24,8 @@ Public Class LabourRequisitionDL
         ds = objSqlHelper.GetMultipleResultSets(Catalog.Contracting & "..SP_Web_GetLabourRequisition", htInputParams)
         ' pageIndex and intPageSize are never sent to the procedure. It returns every row that
         ' matches the filters, and paging is applied here afterwards. Only the first result set is
-        ' paged and returned; any further tables are dropped.
+        ' paged and returned; any further tables are dropped. The page returned stays in
+        ' FilterDataPageWise's DataSet, whose RecordCount table the pages read for the pager.
         Dataresult = objSqlHelper.FilterDataPageWise(ds.Tables(0), pageIndex, intPageSize)
 
         Return Dataresult.Tables(0)

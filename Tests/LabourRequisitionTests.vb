@@ -70,6 +70,27 @@ Public Class LabourRequisitionTests
     End Sub
 
     <Fact>
+    Public Sub Requisition_Load_PagesTheRequirementAndStartsAgainOnTheFirstPage()
+        Dim user As New TestUser()
+        Dim r As New Requirement(user)
+        For i = 3 To 12
+            Dim labour = CInt(Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name, Tree_ID) SELECT Lib_No, @N, '003' FROM SyroTec..Labour WHERE Labour_No = @M; SELECT LAST_INSERT_ID()", "@N", "Worker" & i, "@M", r.Mason))
+            Scalar("INSERT INTO SyroTec..Task_Labour (Task_No, Labour_No, Qty_Required) VALUES (@T, @L, 1);" &
+                   "INSERT INTO HighriseContracting..Labour_Control (Labour_No, Proj_No, Lead_Time) VALUES (@L, @P, 7)", "@T", r.Footing, "@L", labour, "@P", r.Project)
+        Next
+        Dim site = user.SignedIn()
+        Dim rows = Function(page As String) Regex.Matches(page, "gvLabourresulthead_ctl\d+_lblqty_\d+""").Count
+
+        Dim first = LoadRequirement(site, r)
+        Dim second = site.PostBack("LabourRequisition.aspx", first, Fields(), F & "GridViewPager$lnkNext")
+        Dim reloaded = site.PostBack("LabourRequisition.aspx", second, Fields("imgBtnLoadData", "Load", "hdProjNo", CStr(r.Project), "rbGroupby", "0"))
+
+        Assert.Contains("of 2 (12 records)", first)
+        Assert.Equal(2, rows(second))
+        Assert.Equal(10, rows(reloaded))
+    End Sub
+
+    <Fact>
     Public Sub Requisition_WBSFilter_LimitsTheRequirementToTheChosenTask()
         Dim user As New TestUser()
         Dim r As New Requirement(user)
@@ -114,7 +135,7 @@ Public Class LabourRequisitionTests
         Dim page = LoadRequirement(site, r)
 
         Dim refused = site.PostBack("LabourRequisition.aspx", site.GetPage("LabourRequisition.aspx"), Fields("imgBtnPrint", "Print"))
-        Dim printed = site.PostBack("LabourRequisition.aspx", page, Fields("imgBtnPrint", "Print"))
+        Dim printed = site.PostBack("LabourRequisition.aspx", page, Fields("imgBtnPrint", "Print", "hdLabourCategory", ""))
 
         Assert.Contains("text:'Please select Project', type:'error'", refused)
         Assert.Contains("PrintAll('ViewLabourReqReports.aspx?FileName=LabourRequisition&FromDate=", printed)
@@ -226,6 +247,21 @@ Public Class LabourRequisitionTests
         Assert.Contains(">" & ids(2) & "<", page)
         Assert.DoesNotContain(">" & ids(3) & "<", page)
         Assert.Contains(">Approved<", page)
+    End Sub
+
+    <Fact>
+    Public Sub Browse_Load_PagesTenRequisitionsAtATime()
+        Dim user As New TestUser()
+        Dim r As New Requirement(user)
+        For i = 1 To 8
+            r.AddRequisition(r.Column, r.Mason, i, 0)
+        Next
+        Dim site = user.SignedIn()
+        Dim ids As Integer() = Nothing
+
+        Dim page = Browse(site, r, ids)
+
+        Assert.Contains("of 2 (11 records)", page)
     End Sub
 
     <Fact>

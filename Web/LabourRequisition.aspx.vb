@@ -131,7 +131,7 @@ Partial Class LabourRequisition
             gvLabourresulthead_RowDataBound(gvLabourresulthead, Nothing)
             Dim intRecordCount As Integer = 0
             If (Not dtresult Is Nothing AndAlso dtresult.Rows.Count > 0) Then
-                intRecordCount = dtresult.Rows.Count
+                intRecordCount = dtresult.DataSet.Tables(1).Rows(0)("RecordCount")
             End If
             GridViewPager.PagerRecordCount = intRecordCount
             Dim d As Double = Convert.ToDouble(Decimal.Divide(CType(intRecordCount, Decimal), CType(GridViewPager.PagerDataContainerSize, Decimal)))
@@ -187,8 +187,8 @@ Partial Class LabourRequisition
     End Sub
     Protected Sub imgBtnLoadData_Click(sender As Object, e As EventArgs) Handles imgBtnLoadData.Click
         Try
-            Bindgrid()
             GridViewPager.PagerCurrentPage = GridViewPager.FirstPage
+            Bindgrid()
             GridViewPager.PopulatePager(GridViewPager.PagerCurrentPage)
             CollapsiblePanelExtender3.ClientState = False
             CollapsiblePanelExtender1.ClientState = True
@@ -368,7 +368,7 @@ Partial Class LabourRequisition
             If Not IsNothing(WBSTreePopUp.SelectedNodeTreeId) Then
                 strAccTaskNo = WBSTreePopUp.SelectedNodeTreeId
             End If
-            Dim lblID As Integer = hdLabourCategory.Value
+            Dim lblID As Integer = Val(hdLabourCategory.Value)
             Dim strDateFilter As String = "", strProjectFilter As String = "", strCategoryFilter As String = ""
             Dim objRpt As New DataAccessLayer.ReportsDL
             Dim dtRpt As New DataTable
@@ -468,7 +468,7 @@ Partial Class LabourRequisition
             If Not IsNothing(WBSTreePopUp.SelectedNodeTreeId) Then
                 strAccTaskNo = WBSTreePopUp.SelectedNodeTreeId
             End If
-            Dim lblID As Integer = hdLabourCategory.Value
+            Dim lblID As Integer = Val(hdLabourCategory.Value)
             Dim strDateFilter As String = "", strProjectFilter As String = "", strCategoryFilter As String = ""
             Dim objRpt As New DataAccessLayer.ReportsDL
             Dim dtRpt As New DataTable

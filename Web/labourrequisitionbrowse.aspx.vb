@@ -177,7 +177,7 @@ Public Class LabourRequisitionBrowse
             TotalCount = 0
             If Not labreqdt Is Nothing Then
                 If labreqdt.Rows.Count > 0 Then
-                    TotalCount = labreqdt.Rows.Count
+                    TotalCount = labreqdt.DataSet.Tables(1).Rows(0)("RecordCount")
                 End If
             End If
 
