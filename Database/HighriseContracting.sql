@@ -3594,13 +3594,13 @@ BEGIN
              AND (IFNULL(Revision, 0) = 0 OR d.Revision = Revision)));
 END //
 
--- Browse of RA bill headers, paged (PageIndex from 0): the page's rows, the count, the totals per status.
+-- Browse of RA bill headers, paged (PageIndex from 0; PageSize 0 all rows): the page's rows, the count, the totals per status.
 DROP PROCEDURE IF EXISTS HighriseContracting.SP_Web_GetRABill_Header //
 CREATE PROCEDURE HighriseContracting.SP_Web_GetRABill_Header(IN FromDate VARCHAR(30), IN ToDate VARCHAR(30), IN RABill_No INT, IN Cont_No INT,
   IN Proj_No INT, IN labour_no INT, IN WO_No INT, IN TreeId VARCHAR(100), IN Is_Approved INT, IN Revision INT, IN ExecBy INT,
   IN User_Name VARCHAR(100), IN PageIndex INT, IN PageSize INT)
 BEGIN
-  DECLARE n INT DEFAULT IF(IFNULL(PageSize, 0) > 0, PageSize, 10);
+  DECLARE n INT DEFAULT IFNULL(NULLIF(PageSize, 0), 100000);
   DECLARE s INT DEFAULT GREATEST(IFNULL(PageIndex, 0), 0) * n;
   CALL HighriseContracting.RABill_Select(FromDate, ToDate, RABill_No, Cont_No, Proj_No, labour_no, WO_No, TreeId, Is_Approved, Revision, ExecBy, User_Name);
   SELECT b.RA_BillNo, b.RABill_SrNo, DATE_FORMAT(b.`Date`, '%d/%m/%Y') AS `Date`, DATE_FORMAT(b.Due_Date, '%d/%m/%Y') AS Due_Date,

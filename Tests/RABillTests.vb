@@ -232,13 +232,18 @@ Public Class RABillTests
     <Fact>
     Public Sub Browse_Export_WritesTheListedBillsAsTabSeparatedRows()
         Dim o As New Org()
+        For i = 1 To 10
+            Scalar("INSERT INTO HighriseContracting..RABills (RABill_SrNo, `Date`, Due_Date, Proj_No, Cont_No, WO_No, Tot_Amt, Ret_Amt, Exec_By, User_Name) " &
+                   "SELECT 1, `Date`, Due_Date, Proj_No, Cont_No, WO_No, 5, 0, Exec_By, User_Name FROM HighriseContracting..RABills WHERE RA_BillNo = @B", "@B", o.Bill)
+        Next
         o.SecondBill()
         Dim list = o.Browse()
         Dim sheet = o.Post("RABillBrowse.aspx", list, New Dictionary(Of String, String) From {{C & "btnExport", "Export"}})
         Dim lines = sheet.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
         Assert.StartsWith("RA_BillNo" & vbTab & "RABill_SrNo", lines(0))
         Assert.Contains(vbTab & "700" & vbTab, lines(1))
-        Assert.Contains(vbTab & "1250" & vbTab, lines(2))
+        Assert.Equal(13, lines.Length)
+        Assert.Contains(vbTab & "1250" & vbTab, lines(12))
     End Sub
 
     <Fact>

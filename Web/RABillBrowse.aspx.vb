@@ -501,7 +501,7 @@ Partial Class RABillBrowse
             If TabContainer1.ActiveTabIndex = "0" Then
 
                 Dim dsRABIll As DataSet
-                dsRABIll = objRABILLDL.GetRABillBrowse_RAHeader(pgIndex, GridViewPager.PagerDataContainerSize, Me.txtFromDate.Text, Me.txtToDate.Text, Val(Me.hdRabillNo.Value), Val(Me.hdContractor.Value), Val(Me.hdProjNo.Value), Val(Me.hdLabourList.Value), Val(Me.hdWONo.Value), strtreepath, Val(Me.hdStatus.Value), Val(Me.hdWORevision.Value), Val(Me.hdExeBy.Value), txtUserName.Text.Trim)
+                dsRABIll = objRABILLDL.GetRABillBrowse_RAHeader(pgIndex, 0, Me.txtFromDate.Text, Me.txtToDate.Text, Val(Me.hdRabillNo.Value), Val(Me.hdContractor.Value), Val(Me.hdProjNo.Value), Val(Me.hdLabourList.Value), Val(Me.hdWONo.Value), strtreepath, Val(Me.hdStatus.Value), Val(Me.hdWORevision.Value), Val(Me.hdExeBy.Value), txtUserName.Text.Trim)
                 dt = dsRABIll.Tables(0)
             Else
                 Dim dsRABIll As DataSet
@@ -517,7 +517,7 @@ Partial Class RABillBrowse
                     Me.hdWBSTreeid.Value = WBSTreePopUp.SelectedNodeTreeId
                 End If
 
-                dsRABIll = objRABILLDL.GetRABillBrowse_RADetail(pgIndex, GridViewPager.PagerDataContainerSize, Me.txtFromDate.Text, Me.txtToDate.Text, interchgeRANO, Val(Me.hdContractor.Value), Val(Me.hdProjNo.Value), Val(Me.hdLabourList.Value), Val(Me.hdWONo.Value), strtreepath, Val(Me.hdStatus.Value), Val(Me.hdWORevision.Value), Val(Me.hdExeBy.Value))
+                dsRABIll = objRABILLDL.GetRABillBrowse_RADetail(pgIndex, 0, Me.txtFromDate.Text, Me.txtToDate.Text, interchgeRANO, Val(Me.hdContractor.Value), Val(Me.hdProjNo.Value), Val(Me.hdLabourList.Value), Val(Me.hdWONo.Value), strtreepath, Val(Me.hdStatus.Value), Val(Me.hdWORevision.Value), Val(Me.hdExeBy.Value))
 
                 Dim dtcum As New DataTable
                 dtcum.Columns.Add("RABill_SrNo")
