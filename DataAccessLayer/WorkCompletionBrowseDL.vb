@@ -117,11 +117,9 @@ Public Class WorkCompletionBrowseDL
     End Function
 
     ''' <summary>
-    ''' Amount is an Integer here, unlike the Double in InsertContVoucher, so fractional amounts
-    ''' never reach this procedure. The function always returns Nothing and does not report whether
-    ''' the insert succeeded.
+    ''' The function always returns Nothing and does not report whether the insert succeeded.
     ''' </summary>
-    Public Function InsertContVoucherDetails(CV_Id As Integer, WODetail_Id As Integer, Amount As Integer, Ref_Id As Integer) As String
+    Public Function InsertContVoucherDetails(CV_Id As Integer, WODetail_Id As Integer, Amount As Double, Ref_Id As Integer) As String
         Dim sqlHelper As New SQLHelper()
         Dim dictParam As Dictionary(Of String, Object)
         Dim tabResult As New DataSet()

@@ -181,10 +181,10 @@ Public Class WorkCompletionTests
         Assert.Contains(org.WoSrNo, popup)
         Dim footer = Regex.Match(popup, "name=""(" & Regex.Escape(C) & "gvWorkCompletionBrowse\$ctl\d+\$)txtAmount""").Groups(1).Value
         Dim result = org.Post(popup, New Dictionary(Of String, String) From {
-            {footer & "ddlDrCrType_Id", "2"}, {footer & "txtAmount", "250"}, {footer & "txtNarration", "Late work"},
+            {footer & "ddlDrCrType_Id", "2"}, {footer & "txtAmount", "250.5"}, {footer & "txtNarration", "Late work"},
             {footer & "txtRemark", "r1"}, {footer & "btnAdd", "Add"}, {C & "rbldrcr", "1"}})
-        Assert.Equal(250.0, CDbl(Scalar("SELECT Amount FROM HighriseContracting..Cont_Voucher WHERE WC_Id = @W AND CVoucher_Type = 1 AND DrCrType_Id = 2 AND Cont_No = @C", "@W", org.Wc1, "@C", org.ContNo)))
-        Assert.Equal(250.0, CDbl(Scalar("SELECT d.Amount FROM HighriseContracting..CV_Detail d JOIN HighriseContracting..Cont_Voucher v ON v.CVoucher_Id = d.CV_Id WHERE v.WC_Id = @W AND d.WODetail_Id = @D", "@W", org.Wc1, "@D", org.WoDetail)))
+        Assert.Equal(250.5, CDbl(Scalar("SELECT Amount FROM HighriseContracting..Cont_Voucher WHERE WC_Id = @W AND CVoucher_Type = 1 AND DrCrType_Id = 2 AND Cont_No = @C", "@W", org.Wc1, "@C", org.ContNo)))
+        Assert.Equal(250.5, CDbl(Scalar("SELECT d.Amount FROM HighriseContracting..CV_Detail d JOIN HighriseContracting..Cont_Voucher v ON v.CVoucher_Id = d.CV_Id WHERE v.WC_Id = @W AND d.WODetail_Id = @D", "@W", org.Wc1, "@D", org.WoDetail)))
         Assert.Contains("Late work", result)
         Assert.Contains("Penalty", result)
     End Sub
