@@ -510,12 +510,12 @@ Public Class LabourMasterDL
             If dtResult.Rows(0)("DOJ").ToString() <> "" Then
                 entLabourDetails.JoiningDate = dtResult.Rows(0)("DOJ").ToString()
             Else
-                entLabourDetails.JoiningDate = DateTime.Now
+                entLabourDetails.JoiningDate = New Date(1901, 1, 1)
             End If
             If dtResult.Rows(0)("DOL").ToString() <> "" Then
                 entLabourDetails.LeavingDate = dtResult.Rows(0)("DOL").ToString()
             Else
-                entLabourDetails.LeavingDate = DateTime.Now
+                entLabourDetails.LeavingDate = New Date(1901, 1, 1)
             End If
             entLabourDetails.LeavingReasonID = Convert.ToInt32(dtResult.Rows(0)("Reason_Of_Leaving").ToString())
             entLabourDetails.EmploymentTypeId = Convert.ToInt32((dtResult.Rows(0)("Employment_Type").ToString()))
@@ -539,7 +539,7 @@ Public Class LabourMasterDL
                 entLabourDetails.PFStartDate = dtResult.Rows(0)("PF_DOJ").ToString()
 
             Else
-                entLabourDetails.PFStartDate = DateTime.Now
+                entLabourDetails.PFStartDate = New Date(1901, 1, 1)
             End If
             entLabourDetails.UAN = dtResult.Rows(0)("UAN").ToString()
 
@@ -553,7 +553,7 @@ Public Class LabourMasterDL
             If dtResult.Rows(0)("Birth_date").ToString() <> "" Then
                 entLabourDetails.DOB = dtResult.Rows(0)("Birth_date").ToString()
             Else
-                entLabourDetails.DOB = DateTime.Now
+                entLabourDetails.DOB = New Date(1901, 1, 1)
             End If
             entLabourDetails.TelephoneResidence = dtResult.Rows(0)("Tel_Permanent").ToString()
             ' Tel_Office is read into TelephoneOffice1 and Tel_Temporary into TelephoneOffice2.
