@@ -153,6 +153,7 @@ Public Class AdvanceAndDebitDL
                         objTrans.Commit()
                     Else
                         objTrans.Rollback()
+                        strMessage = "Fail"
                     End If
                 Else
                     objTrans.Commit()

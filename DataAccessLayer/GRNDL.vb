@@ -434,7 +434,7 @@ Public Class GRNDL
     ''' comes back when there is no table or no row, so callers cannot tell a missing rate from a
     ''' rate of zero.
     ''' </summary>
-    Public Function CalculateWeightedRateForMaterial(ByVal Storeno As Integer, ByVal intMaterialNo As Integer, ByVal Brandid As Integer) As Integer
+    Public Function CalculateWeightedRateForMaterial(ByVal Storeno As Integer, ByVal intMaterialNo As Integer, ByVal Brandid As Integer) As Double
 
         Dim SQLObj As New SQLHelper, ds As New DataSet, dt As New DataTable
         Dim Params As New Dictionary(Of String, Object)

@@ -601,7 +601,7 @@ Public Class EncryptDecryptQueryString
             Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
             Return encoding.GetString(ms.ToArray())
         Catch e As Exception
-            Return e.Message
+            Return String.Empty
         End Try
     End Function
 

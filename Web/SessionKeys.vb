@@ -88,75 +88,75 @@ Public Class SessionKeys
         Try
             Select Case strPageName
                 Case "Advertisment.aspx"
-                    dtAdvertisment = Nothing
+                    HttpContext.Current.Session.Remove(dtAdvertisment)
 
                 Case "AssignTo.aspx"
 
                 Case "Default.aspx"
 
                 Case "Employee.aspx"
-                    dtEmployee = Nothing
+                    HttpContext.Current.Session.Remove(dtEmployee)
 
                 Case "EnquiryAnalysis.aspx"
-                    dtEnquiry = Nothing
+                    HttpContext.Current.Session.Remove(dtEnquiry)
 
                 Case "Enquiry.aspx"
-                    MasterData = Nothing
-                    Broker = Nothing
-                    Building = Nothing
-                    Unit = Nothing
-                    Projno = Nothing
+                    HttpContext.Current.Session.Remove(MasterData)
+                    HttpContext.Current.Session.Remove(Broker)
+                    HttpContext.Current.Session.Remove(Building)
+                    HttpContext.Current.Session.Remove(Unit)
+                    HttpContext.Current.Session.Remove(Projno)
 
                 Case "EnquirySearch.aspx"
-                    SESSION_DT_PROJECTS = Nothing
-                    SESSION_DT_ENQUIRY_SEARCH_RESULTS = Nothing
+                    HttpContext.Current.Session.Remove(SESSION_DT_PROJECTS)
+                    HttpContext.Current.Session.Remove(SESSION_DT_ENQUIRY_SEARCH_RESULTS)
 
                 Case "FinanceArrangement.aspx"
-                    dtFinanceArrangements = Nothing
+                    HttpContext.Current.Session.Remove(dtFinanceArrangements)
 
                 Case "Followup.aspx"
-                    dtFollowup = Nothing
-                    objDs = Nothing
-                    EnquiryData = Nothing
+                    HttpContext.Current.Session.Remove(dtFollowup)
+                    HttpContext.Current.Session.Remove(objDs)
+                    HttpContext.Current.Session.Remove(EnquiryData)
 
                 Case "Login.aspx"
                     'Unwanted session key "login", It has to be nothing while logout
-                    login = Nothing
+                    HttpContext.Current.Session.Remove(login)
 
                 Case "MasterOtherInfo.aspx"
-                    strTempProspectLocation = Nothing
-                    strTempAreaRequirement = Nothing
-                    strTempSofFunding = Nothing
-                    strTempSofEnquiry = Nothing
-                    strTempEnquirystage = Nothing
-                    strTempCommunity = Nothing
-                    strTempParkingtype = Nothing
-                    strTempParking = Nothing
-                    strTempProspectGrade = Nothing
-                    strTempFinalResult = Nothing
-                    strTempLocation = Nothing
-                    strTempOccupation = Nothing
-                    activeTab_MasterOtherInfo = Nothing
+                    HttpContext.Current.Session.Remove(strTempProspectLocation)
+                    HttpContext.Current.Session.Remove(strTempAreaRequirement)
+                    HttpContext.Current.Session.Remove(strTempSofFunding)
+                    HttpContext.Current.Session.Remove(strTempSofEnquiry)
+                    HttpContext.Current.Session.Remove(strTempEnquirystage)
+                    HttpContext.Current.Session.Remove(strTempCommunity)
+                    HttpContext.Current.Session.Remove(strTempParkingtype)
+                    HttpContext.Current.Session.Remove(strTempParking)
+                    HttpContext.Current.Session.Remove(strTempProspectGrade)
+                    HttpContext.Current.Session.Remove(strTempFinalResult)
+                    HttpContext.Current.Session.Remove(strTempLocation)
+                    HttpContext.Current.Session.Remove(strTempOccupation)
+                    HttpContext.Current.Session.Remove(activeTab_MasterOtherInfo)
 
                 Case "Masters.aspx"
-                    strTempEnquiryType = Nothing
-                    strTempCustomerType = Nothing
-                    strTempCity = Nothing
-                    strTempBudget = Nothing
-                    strTempFloor = Nothing
-                    strTempNationality = Nothing
-                    strTempActionTaken = Nothing
-                    strTempFirstQuestion = Nothing
-                    strTempSalesPoint = Nothing
-                    strTempPublication = Nothing
+                    HttpContext.Current.Session.Remove(strTempEnquiryType)
+                    HttpContext.Current.Session.Remove(strTempCustomerType)
+                    HttpContext.Current.Session.Remove(strTempCity)
+                    HttpContext.Current.Session.Remove(strTempBudget)
+                    HttpContext.Current.Session.Remove(strTempFloor)
+                    HttpContext.Current.Session.Remove(strTempNationality)
+                    HttpContext.Current.Session.Remove(strTempActionTaken)
+                    HttpContext.Current.Session.Remove(strTempFirstQuestion)
+                    HttpContext.Current.Session.Remove(strTempSalesPoint)
+                    HttpContext.Current.Session.Remove(strTempPublication)
 
-                    strTempPosition = Nothing
+                    HttpContext.Current.Session.Remove(strTempPosition)
 
-                    strTempPosition = Nothing
-                    activeTab_Master = Nothing
+                    HttpContext.Current.Session.Remove(strTempPosition)
+                    HttpContext.Current.Session.Remove(activeTab_Master)
 
                 Case "Organization.aspx"
-                    dtOrganizations = Nothing
+                    HttpContext.Current.Session.Remove(dtOrganizations)
 
                 Case "PendingFollowups.aspx"
 
