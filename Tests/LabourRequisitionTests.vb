@@ -75,8 +75,9 @@ Public Class LabourRequisitionTests
         Dim r As New Requirement(user)
         For i = 3 To 12
             Dim labour = CInt(Scalar("INSERT INTO SyroTec..Labour (Lib_No, Labour_Name, Tree_ID) SELECT Lib_No, @N, '003' FROM SyroTec..Labour WHERE Labour_No = @M; SELECT LAST_INSERT_ID()", "@N", "Worker" & i, "@M", r.Mason))
-            Scalar("INSERT INTO SyroTec..Task_Labour (Task_No, Labour_No, Qty_Required) VALUES (@T, @L, 1);" &
-                   "INSERT INTO HighriseContracting..Labour_Control (Labour_No, Proj_No, Lead_Time) VALUES (@L, @P, 7)", "@T", r.Footing, "@L", labour, "@P", r.Project)
+            Dim task = CInt(Scalar("INSERT INTO SyroTec..Task (ProjNO, tasknm, Tree_Id, Task_Type, Status, Start_dt) VALUES (@P, @N, @T, 4, 2, CURDATE() + INTERVAL 5 DAY); SELECT LAST_INSERT_ID()", "@P", r.Project, "@N", "Wall" & i, "@T", i & "."))
+            Scalar("INSERT INTO SyroTec..Task_Labour (Task_No, Labour_No, Qty_Required) VALUES (@T, @L, 1), (@T, @M, 1);" &
+                   "INSERT INTO HighriseContracting..Labour_Control (Labour_No, Proj_No, Lead_Time) VALUES (@L, @P, 7)", "@T", task, "@L", labour, "@M", r.Mason, "@P", r.Project)
         Next
         Dim site = user.SignedIn()
         Dim rows = Function(page As String) Regex.Matches(page, "gvLabourresulthead_ctl\d+_lblqty_\d+""").Count
@@ -86,6 +87,7 @@ Public Class LabourRequisitionTests
         Dim reloaded = site.PostBack("LabourRequisition.aspx", second, Fields("imgBtnLoadData", "Load", "hdProjNo", CStr(r.Project), "rbGroupby", "0"))
 
         Assert.Contains("of 2 (12 records)", first)
+        Assert.Equal(12, Regex.Matches(first, "gvLabourresulthead\$ctl03\$gvLabourresultdetail\$ctl\d+\$lblqtyDetail""").Count)
         Assert.Equal(2, rows(second))
         Assert.Equal(10, rows(reloaded))
     End Sub
@@ -244,8 +246,8 @@ Public Class LabourRequisitionTests
         Dim page = Browse(site, r, ids)
 
         Assert.Contains("(3 records)", page)
-        Assert.Contains(">" & ids(2) & "<", page)
-        Assert.DoesNotContain(">" & ids(3) & "<", page)
+        Assert.Matches("lblRequisitionid[^>]*>" & ids(2) & "<", page)
+        Assert.DoesNotMatch("lblRequisitionid[^>]*>" & ids(3) & "<", page)
         Assert.Contains(">Approved<", page)
     End Sub
 

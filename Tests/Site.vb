@@ -49,7 +49,7 @@ Public Class SiteClient
         For Each field In fields
             form(field.Key) = field.Value
         Next
-        Dim body = String.Join("&", form.Select(Function(f) Uri.EscapeDataString(f.Key) & "=" & Uri.EscapeDataString(f.Value)))
+        Dim body = String.Join("&", form.Select(Function(f) WebUtility.UrlEncode(f.Key) & "=" & WebUtility.UrlEncode(f.Value)))
         Return Send("POST", path, "application/x-www-form-urlencoded", body, referer)
     End Function
 

@@ -220,7 +220,7 @@ Partial Class LabourRequisition
                     Dim lblLabourNo = DirectCast(gvr.FindControl("hdlabourno"), HiddenField)
                     Dim gvRequisitionDetails As GridView = DirectCast(gvr.FindControl("gvLabourresultdetail"), GridView)
                     dtrequisitionDetail = rqd.GetRequisitionAllDetails(Val(hdProjNo.Value), Convert.ToDateTime(txtFromDate.Text), Convert.ToDateTime(txtToDate.Text),
-                                                        Labourcat, lblLabourNo.Value, strAccTaskNo, rbGroupby.SelectedValue, 1, 0, PagerCurrentPage, GridViewPager.PagerDataContainerSize)
+                                                        Labourcat, lblLabourNo.Value, strAccTaskNo, rbGroupby.SelectedValue, 1, 0, 0, 0)
                     gvRequisitionDetails.Columns(2).Visible = False
                     gvRequisitionDetails.Columns(3).Visible = True
                     gvRequisitionDetails.Columns(4).Visible = True
@@ -246,7 +246,7 @@ Partial Class LabourRequisition
                     Dim lblTaskNo = DirectCast(gvr.FindControl("hdtaskno"), HiddenField)
                     Dim gvresultdata As GridView = DirectCast(gvr.FindControl("gvLabourresultdetail"), GridView)
                     dtresultdetail = rqd.GetRequisitionAllDetails(Val(hdProjNo.Value), Convert.ToDateTime(txtFromDate.Text), Convert.ToDateTime(txtToDate.Text),
-                                                        Val(hdLabourCategory.Value), 0, strAccTaskNo, rbGroupby.SelectedValue, 1, lblTaskNo.Value, PagerCurrentPage, GridViewPager.PagerDataContainerSize)
+                                                        Val(hdLabourCategory.Value), 0, strAccTaskNo, rbGroupby.SelectedValue, 1, lblTaskNo.Value, 0, 0)
                     dtresultdetail.Columns.Add("TaskNm")
                     gvresultdata.Columns(2).Visible = True
                     gvresultdata.Columns(3).Visible = False
