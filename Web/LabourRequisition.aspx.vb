@@ -212,7 +212,6 @@ Partial Class LabourRequisition
                 strAccTaskNo = WBSTreePopUp.SelectedNodeTreeId
             End If
             Dim Labourcat As Integer = Val(hdLabourCategory.Value)
-            Dim PagerCurrentPage As Integer = GridViewPager.PagerCurrentPage - GridViewPager.DataContainerPageIndexPageNumberDifference
 
             If rbGroupby.SelectedValue = 0 Then
                 For Each gvr As GridViewRow In gvLabourresulthead.Rows
